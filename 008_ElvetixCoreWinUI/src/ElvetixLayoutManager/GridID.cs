@@ -1,0 +1,15 @@
+namespace Elvetix.Core.Win.UI.ElvetixLayoutManager
+{
+    /// <summary>
+    /// None is 0, the default for an unset ID; the other values follow declaration order, so insert
+    /// new members at the end.
+    /// </summary>
+    public enum GridID
+    {
+        None,
+        Manifest,
+        RecientLocation,
+        AssetScanHistory,
+        PurchaseOrderLineItems,
+    }
+}

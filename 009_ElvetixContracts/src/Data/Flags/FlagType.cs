@@ -1,0 +1,16 @@
+using System.Runtime.Serialization;
+
+namespace Elvetix.Contracts.Data.Flags
+{
+    [DataContract]
+    public enum FlagType
+    {
+        /// <summary>
+        /// Says whether a flag applies to an asset or a recipient.
+        /// </summary>
+        [EnumMember]
+        Asset = 0,
+        [EnumMember]
+        Recipient = 1,
+    }
+}

@@ -1,0 +1,17 @@
+using System;
+using System.Runtime.Serialization;
+
+namespace Elvetix.Core.Tasks.Actions
+{
+    [Serializable]
+    [DataContract]
+    [ZenneRixTaskAction("ProcessTemplate", "Process Template Action",
+        GroupName = "Tasks",
+        SupportedInput = new[] { ActionDataTypes.DataTable, ActionDataTypes.Number, ActionDataTypes.String },
+        SupportedOutput = ActionDataTypes.String)]
+    public class ProcessTemplateActionProps : TaskActionPropertiesBase
+    {
+        // This has no DataMember attribute, so it is left out of data contract serialization.
+        public string Template { get; set; }
+    }
+}

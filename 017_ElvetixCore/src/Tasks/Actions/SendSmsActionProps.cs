@@ -1,0 +1,33 @@
+using System;
+using System.Runtime.Serialization;
+
+namespace Elvetix.Core.Tasks.Actions
+{
+    [Serializable]
+    [DataContract]
+    [ZenneRixTaskAction("SendSms", "Send SMS",
+        GroupName = "Notification Actions",
+        SupportedInput = new[] { ActionDataTypes.Any })]
+    public class SendSmsActionProps : TaskActionPropertiesBase
+    {
+        [TaskProperty("PhoneNumber", Required = true)]
+        [SupportsTemplates]
+        public string PhoneNumber { get; set; }
+
+        [TaskProperty("CarrierId", Required = true)]
+        public string CarrierId { get; set; }
+
+        [TaskProperty("Message", Required = true)]
+        [SupportsTemplates]
+        public string Message { get; set; }
+
+        // The key "CarrierId" is the same key used by CarrierId above.
+        [TaskProperty("CarrierId", DefaultValue = 320)]
+        public int MaxMessageLength { get; set; }
+
+        public override string ToString()
+        {
+            return string.Format("Send SMS to {0} ({1})", PhoneNumber, CarrierId);
+        }
+    }
+}

@@ -1,0 +1,7 @@
+Public Enum CannotSwitchManifestModeReason
+    ''' <summary>
+    ''' None is zero, the default when nothing blocks switching.
+    ''' </summary>
+    None
+    AssetsAlreadyInManifest
+End Enum

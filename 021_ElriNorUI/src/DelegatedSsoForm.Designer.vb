@@ -1,0 +1,4 @@
+Partial Class DelegatedSsoForm
+    Inherits System.Windows.Forms.Form
+
+End Class

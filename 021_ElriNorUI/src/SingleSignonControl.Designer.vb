@@ -1,0 +1,8 @@
+Imports Infragistics.Win.Misc
+
+Partial Class SingleSignonControl
+    Inherits UserControl
+
+    Private WithEvents btnSignIn As UltraButton
+
+End Class
