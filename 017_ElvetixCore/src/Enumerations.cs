@@ -25,6 +25,7 @@ namespace Elvetix.Core
 			/// Values 1 and 2 are unused.
 			/// </summary>
 			SetIntraMobileSetting = 3,
+			SetElvetixMobileSetting = SetIntraMobileSetting,
 
 			GetMobileField,
 
@@ -284,9 +285,27 @@ namespace Elvetix.Core
 		[System.Runtime.Serialization.EnumMember]
 		[System.ComponentModel.Description("Android Sync Service")]
 		AndroidSyncService = 103,
+		[System.Runtime.Serialization.EnumMember]
+		[System.ComponentModel.Description("Email Agent")]
+		EmailAgent = 104,
+		[System.Runtime.Serialization.EnumMember]
+		[System.ComponentModel.Description("BRIVOBEX Host")]
+		BRIVOBEXHost = 105,
+		[System.Runtime.Serialization.EnumMember]
+		[System.ComponentModel.Description("Server")]
+		Server = 106,
+		[System.Runtime.Serialization.EnumMember]
+		[System.ComponentModel.Description("Elvetix System")]
+		ElvetixSystem = 107,
 		/// <summary>
 		/// This member has no EnumMember or Description, unlike every other member here.
 		/// </summary>
-		TrackMy_Web = 200
+		TrackMy_Web = 200,
+
+		// Other names of the members above, as the client parts spell them.
+		Undefined = Unspecified,
+		Speed = Desktop,
+		SpeedConsole = Desktop,
+		DesktopClient = Desktop
 	}
 }

@@ -116,5 +116,6 @@ namespace Elvetix.Contracts.Data
         /// </summary>
         [EnumMember]
         ExternalCarrierNames = 20, //IntraVarInfoCollection
+        ActiveUserList = Usernames,
     }
 }

@@ -164,5 +164,34 @@ namespace Elvetix.Contracts.Security
         /// </summary>
         [EnumMember]
         DesktopPrintSettingsEdit = 500,            // DesktopPrintSettingsEdit for Kiosks.
+        // Names the desktop client checks; each stands for the access function it guards.
+        ReceiveVerifyScreen = UpdateSC,
+        ReceiveMailToAsset = UpdateSC,
+        SortScreen = SortSC,
+        DoneMailToDestination = SortSC,
+        FindDoneContainers = Search,
+        RenderReports = Report,
+        M66 = Report,
+        DesignReportandSaveManifest = Report,
+        ManageReports = AdminReports,
+        AccessPreferences = EditClientSettings,
+        PREFMENU_ACCESS = EditClientSettings,
+        AddAlerts = Flags,
+        AddExternalCarriers = AddCustomCarrier,
+        AdministerRecipientRecords = AdminRecips,
+        AssetData = EditItem,
+        DesignLabels = Labels,
+        DesignDataCaptureLabels = Labels,
+        ManageLayouts = Layouts,
+        DesignLayouts = ScreenLayoutCreate,
+        Administrator = AdminScreenLayouts,
+        HISTORY_LISTS_KEYWORDS = AdminHistVar,
+        ManageUsersAndCompanyInformation = AllowMC,
+        [EnumMember]
+        ConsoleAccess = 67,                      // May use the desktop client and keep its configuration.
+        [EnumMember]
+        ProhibitItemDefinitionChanges = 68,      // May not add item variable values.
+        [EnumMember]
+        ProhibitHistoryDefinitionChanges = 69,   // May not add history variable values.
     }
 }

@@ -53,7 +53,14 @@ namespace Elvetix.Core.AdvancedRelationships
 			[Obsolete]HVar7,
 			[Obsolete]HVar8,
 			[Obsolete]HVar9,
-			[Obsolete]HVar10
+			[Obsolete]HVar10,
+
+			// Other names of the members above.
+			CurrentAssetId = CurrentID,
+			DestinationId = DestinationID,
+			OwnerId = OwnerID,
+			ItemVariable = ItemVar,
+			HistoryVariable = HVar
 		}
 
 		public enum ValueAssignmentOptions
@@ -132,7 +139,10 @@ namespace Elvetix.Core.AdvancedRelationships
 			Recipient_RecipVar9 = 9,
 			Recipient_RecipVar10 = 10,
 			Recipient_Fullname = 11,
-			Recipient_RecipType = 12
+			Recipient_RecipType = 12,
+			/// <summary>A column named at run time.</summary>
+			Dynamic = 13,
+			FullName = Recipient_Fullname
 		}
 	}
 
@@ -152,6 +162,8 @@ namespace Elvetix.Core.AdvancedRelationships
 			Sort = 2,
 			ToDo = 4,
 			ManifestScreens = ReceiveUpdate | Sort | ToDo,
+			GenBoxing = 8,
+			Processing = 16,
 		}
 
 		// Icon Names and other settings for the Admin interface depend on these from zero
@@ -232,7 +244,12 @@ namespace Elvetix.Core.AdvancedRelationships
 			FieldValueChanged,
 			KeyPressed,
 			FieldValue,
-			Event
+			Event,
+
+			// Other names of the members above.
+			FormVariable = FieldValueChanged,
+			KeyPress = KeyPressed,
+			IntraEvent = Event
 		}
 
 		/// <summary>

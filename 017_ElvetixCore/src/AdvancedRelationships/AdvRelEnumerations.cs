@@ -43,7 +43,10 @@ namespace Elvetix.Core.AdvancedRelationships
 			FocusedField,
 			ClientConfigValue,
 			FieldValue,
-			Event
+			Event,
+
+			// Other name of FocusedField.
+			FieldHasFocus = FocusedField
 		}
 
 		/// <summary>
@@ -162,7 +165,12 @@ namespace Elvetix.Core.AdvancedRelationships
 			None,
 			BeforeSubmitAssets,
 			AfterSubmitAssets,
-			AfterLogin
+			AfterLogin,
+
+			// Other names of the members above.
+			BeforeSubmit = BeforeSubmitAssets,
+			AfterSubmit = AfterSubmitAssets,
+			EnteredIntra = AfterLogin
 		}
 	}
 }

@@ -12,5 +12,13 @@ namespace Elvetix.Core.Configuration
             // Plain text replacement into the XSL template; the values are not escaped for XML.
             return Resources.GlobalConfigMerge_template.Replace("{Host}", host).Replace("{Port}", port.ToString()).Replace("{Protocol}", protocol.ToString());
         } 
+
+        /// <summary>
+        /// Starts a ClickOnce application from its deployment address (the shell opens it).
+        /// </summary>
+        public static void LaunchApplication(string url)
+        {
+            System.Diagnostics.Process.Start(new System.Diagnostics.ProcessStartInfo(url) { UseShellExecute = true });
+        }
     }
 }

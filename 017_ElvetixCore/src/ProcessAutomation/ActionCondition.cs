@@ -1,4 +1,3 @@
-using Elvetix.Core.Scripting;
 using Newtonsoft.Json;
 
 namespace Elvetix.Core.ProcessAutomation

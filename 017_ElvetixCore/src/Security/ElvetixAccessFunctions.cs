@@ -170,7 +170,7 @@ namespace Elvetix.Core.Security
             XmlDocument doc = new XmlDocument();
             // Parses the embedded XML resource on every call, returning a fresh collection each
             // time.
-            doc.LoadXml(Resources.ElvetixAccessFunctionsList);
+            doc.LoadXml(Resources.IntraAccessFunctionsList);
 
             ElvetixAccessFunctionDescriptionCollection res = new ElvetixAccessFunctionDescriptionCollection();
 

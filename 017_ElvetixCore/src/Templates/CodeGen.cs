@@ -323,6 +323,9 @@ namespace Elvetix.Core.Templates
     }
     public class TemplateEngineSettings
     {
+        private string _templateDocFormat;
+        private string _rootVarContextName;
+
         public TemplateEngineSettings()
         {
             // The last assignment wins, so the effective default format is html; each assignment

@@ -1,5 +1,4 @@
 using System;
-using C5;
 using System.Collections.Generic;
 using System.Linq;
 using System.Text;
@@ -305,7 +304,7 @@ namespace Elvetix.Core.Utilities
         /// Returns null rather than an empty SecureString for null or "", and the result is
         /// read-only.
         /// </summary>
-        public static SecureString ToSecureString(string value)
+        public static SecureString ToSecureString(this string value)
         {
             SecureString ss = null;
 

@@ -41,7 +41,7 @@ namespace Elvetix.Core.Utilities
         }
 
 
-        public static bool IsNullableType(Type t)
+        public static bool IsNullableType(this Type t)
         {
             return t.IsGenericType && t.GetGenericTypeDefinition() == typeof(Nullable<>);
         }

@@ -1,5 +1,4 @@
 using System;
-using C5;
 using System.Runtime.Serialization;
 using System.Xml.Serialization;
 

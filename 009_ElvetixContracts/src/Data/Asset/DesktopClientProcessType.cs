@@ -18,5 +18,25 @@ namespace Elvetix.Contracts.Data.Asset
         Pickup = 3,
         [EnumMember]
         SearchUpdate = 4,
+        // Other names the client uses for the same screens (see 011 GetClientSettingsPerScreen).
+        ToDo = Pickup,
+        ToDos = Pickup,
+        TaskList = Pickup,
+        Pick = Pickup,
+        Dock = Pickup,
+        ReceiveUpdate = Receive,
+        ReceiveVerify = Receive,
+        Processing = Receive,
+        SortBagOut = Sort,
+        GenBoxing = Sort,
+        AssetDetailsUpdate = SearchUpdate,
+        [EnumMember]
+        Recall = 5,
+        [EnumMember]
+        Label = 6,
+        [EnumMember]
+        Inventory = 7,
+        [EnumMember]
+        Error = -1,
     }
 }

@@ -1,5 +1,4 @@
 using System.Runtime.Serialization;
-using Elvetix.Core.Extensions;
 
 namespace Elvetix.Contracts.Data.Asset
 {

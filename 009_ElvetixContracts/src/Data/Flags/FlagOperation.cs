@@ -16,5 +16,8 @@ namespace Elvetix.Contracts.Data.Flags
         Delete = 2,
         [EnumMember]
         Expire = 3,
+        Add = AddOrUpdate,
+        Edit = AddOrUpdate,
+        Remove = Delete,
     }
 }

@@ -12,5 +12,11 @@ namespace Elvetix.Contracts.Data.Flags
         Asset = 0,
         [EnumMember]
         Recipient = 1,
+        AssetAlert = Asset,
+        AssetFlag = Asset,
+        Application = Asset,
+        PersonLocation = Recipient,
+        RecipientFlag = Recipient,
+        Circuit = Recipient,
     }
 }

@@ -30,5 +30,8 @@ namespace Elvetix.Contracts.Data.Groups
         AccountDisabled = 8,
         [EnumMember]
         InvalidUsernameOrPassword = 9,
+        InvalidPassword = CannotReusePassword,
+        PasswordPolicyNotMet = PasswordComplexityNotMet,
+        InvalidUserAccount = UserNotAllowedToChangePassword,
     }
 }

@@ -34,5 +34,6 @@ namespace Elvetix.Contracts.Data.Groups
         /// </summary>
         [EnumMember]
         ConsecutiveCharactersNotAllowed = 129,
+        NoError = None,
     }
 }

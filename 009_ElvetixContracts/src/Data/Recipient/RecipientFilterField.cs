@@ -47,5 +47,12 @@ namespace Elvetix.Contracts.Data.Recipient
         RecipVar9 = 19,	
         [EnumMember]
         RecipVar10 = 20,	
+        Name = Fullname,
+        DynamicList = RecipientType,
+        DynamicFlag = RecipientType,
+        Status = Enabled,
+        DataReady = Enabled,
+        [EnumMember]
+        Special = 21,
     }
 }

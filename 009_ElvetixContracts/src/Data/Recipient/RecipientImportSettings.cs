@@ -1,6 +1,5 @@
 using System.Runtime.Serialization;
 using System.ServiceModel;
-using Elvetix.Contracts.Service;
 
 namespace Elvetix.Contracts.Data.Recipient
 {

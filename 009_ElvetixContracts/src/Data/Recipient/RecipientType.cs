@@ -12,5 +12,7 @@ namespace Elvetix.Contracts.Data.Recipient
         Location = 0,
         [EnumMember]
         Person = 1,
+        Place = Location,
+        People = Person,
     }
 }

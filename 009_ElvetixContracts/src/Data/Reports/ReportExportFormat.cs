@@ -19,7 +19,9 @@ namespace Elvetix.Contracts.Data.Reports
         SSRS = 2,
 
         [EnumMember]
-        InlineSsrs = 3
+        InlineSsrs = 3,
+        FileRdl = 4,
+        SQL = 5,
     } //enum ReportType
 
     /// <summary>
@@ -51,7 +53,11 @@ namespace Elvetix.Contracts.Data.Reports
         Time = 6,
 
         [EnumMember]
-        Float = 7
+        Float = 7,
+        Int = Integer,
+        Double = Float,
+        [EnumMember]
+        File = 8,
     } //enum ReportParameterValueType
 
     //these values map to the crystal report format type enumeration values
@@ -92,7 +98,13 @@ namespace Elvetix.Contracts.Data.Reports
         Text = 17,
 
         [EnumMember]
-        PeopleSoft = 18
+        PeopleSoft = 18,
 
+        None = Default,
+        Word = MsWord,
+        Excel = MsExcel,
+        ExcelCsv = Csv,
+        [EnumMember]
+        Xml = 19,
     } //enum ReportExportFormatType
 } //namespace

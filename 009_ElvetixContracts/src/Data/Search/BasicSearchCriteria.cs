@@ -49,7 +49,12 @@ namespace Elvetix.Contracts.Data.Search
             Destination,
 
             [EnumMember]
-            OwnerOrDestination
+            OwnerOrDestination,
+            Recip = Owner,
+            OwnerOnly = Owner,
+            DestRecip = Destination,
+            DestinationOnly = Destination,
+            OwnerOrDestRecip = OwnerOrDestination,
         }
 
         /// <summary>

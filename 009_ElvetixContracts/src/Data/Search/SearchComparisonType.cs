@@ -67,5 +67,18 @@ namespace Elvetix.Contracts.Data.Search
         NotNull = NotIsEmpty,
 
 
+        Equal = Equals,
+        EqualTo = Equals,
+        NotEqual = NotEquals,
+        NotEqualTo = NotEquals,
+        GreaterThanOrEqual = GreatherThanOrEquals,
+        GreaterThanOrEqualTo = GreatherThanOrEquals,
+        LessThanOrEqual = LessThanOrEquals,
+        LessThanOrEqualTo = LessThanOrEquals,
+        DoesNotContain = NotContains,
+        DoesNotStartWith = NotStartsWith,
+        DoesNotEndWith = NotEndsWith,
+        IsNotEmpty = NotIsEmpty,
+        IsNull = IsEmpty,
     } // enum SearchComparisonType
 } // namespace Intra.Contracts.Data.Search

@@ -1,5 +1,4 @@
 using Elvetix.Contracts.Data.Search;
-using Elvetix.Contracts.Language;
 using System;
 using System.Collections.Generic;
 using System.Data;

@@ -316,7 +316,31 @@ namespace Elvetix.Contracts.Data.Search
 		// when this is used as a criteria field then multiple variable search 
 		// criteria is generated or the asset search query - see buildWhereClause()
 		[EnumMember]
-		QuickSearchItemVars = 150
+		QuickSearchItemVars = 150,
+		// Bounds of the variable ranges that SearchFilterField folds into ItemVar, HistVar and OwnerRecipVar.
+		FIRST_ITEM_VAR_FIELD = ItemVar1,
+		LAST_ITEM_VAR_FIELD = ItemVar20,
+		FIRST_HIST_VAR_FIELD = HistVar1,
+		LAST_HIST_VAR_FIELD = HistVar10,
+		FIRST_ASSET_VAR_FIELD = OwnerRecipVar1,
+		LAST_ASSET_VAR_FIELD = OwnerRecipVar10,
+		// Names the search screens use.
+		ItemId = AssetId,
+		TrackingNumber = AssetId,
+		StatusName = Status,
+		DateCreated = FirstScanDate,
+		ScanDate = CurrentDate,
+		DateSpan = DateSpanSeconds,
+		CarrierName = ExternalCarrier,
+		Username = CurrentInternalCarrier,
+		ClientType = CurrentClientType,
+		ClientName = CurrentClientName,
+		CurrentOwnerId = CurrentId,
+		CurrentOwnerName = CurrentLocationName,
+		OwnerVar = OwnerRecipVar,
+		DestinationVar = DestinationRecipVar,
+		HistoryVar = HistVar,
+		ManifestMasterUid = ManifestID,
 	}
 
     /// <summary>
@@ -634,9 +658,66 @@ namespace Elvetix.Contracts.Data.Search
 		StatusColor = 121,
 
 		[EnumMember]
-		ImageId = 123
+		ImageId = 123,
 
 
+		// Bounds of the variable ranges that SearchOutputField folds into ItemVar, HistVar and OwnerRecipVar.
+		FIRST_ITEM_VAR_FIELD = ItemVar1,
+		LAST_ITEM_VAR_FIELD = ItemVar20,
+		FIRST_HIST_VAR_FIELD = HistVar1,
+		LAST_HIST_VAR_FIELD = HistVar10,
+		FIRST_ASSET_VAR_FIELD = RecipVar1,
+		LAST_ASSET_VAR_FIELD = RecipVar10,
+		// Names the search output screens use.
+		asset_id = AssetId,
+		parent_id = ParentId,
+		HParent = ParentId,
+		status_id = Status,
+		HStatus = Status,
+		status_category_id = StatusCategory,
+		owner_id = OwnerId,
+		AssetOwner = OwnerId,
+		owner_fullname = OwnerName,
+		owner_last_name = OwnerLastName,
+		owner_first_name = OwnerFirstName,
+		owner_mailaddr = OwnerEmailAddress,
+		EmailAddress = OwnerEmailAddress,
+		first_scan_date = FirstScanDate,
+		last_scan_date = CurrentDate,
+		HDate = CurrentDate,
+		extl_carrier_name = ExternalCarrier,
+		Carrier = ExternalCarrier,
+		cur_location_name = CurrentLocation,
+		CurrentLoc = CurrentLocation,
+		last_scanned_by = CurrentInternalCarrier,
+		IntraLoc = CurrentInternalCarrier,
+		last_client_type_name = CurrentClientType,
+		ClientType = CurrentClientType,
+		last_client_name = CurrentClientName,
+		ClientName = CurrentClientName,
+		recip_id = DestinationId,
+		DestID = DestinationId,
+		recip_fullname = DestinationName,
+		DestName = DestinationName,
+		recip_first_name = DestinationFirstName,
+		recip_last_name = DestinationLastName,
+		recip_mailaddr = DestinationEmailAddress,
+		cur_device_id = CurrentId,
+		signature_img_sig = Signature,
+		Sig = Signature,
+		photo_img_photo = Photo,
+		Snapshot = Photo,
+		barcode_font = BarcodeFont,
+		Bar = BarcodeFont,
+		barcode_img = BarcodeImage,
+		BarIMG = BarcodeImage,
+		custitem_set = ItemVar,
+		CustomIVar = ItemVar,
+		custhistnotes_set = HistVar,
+		CustomHVar = HistVar,
+		custrecip_set = DestinationRecipVar,
+		CustomAVar = OwnerRecipVar,
+		custcontact_set = OwnerRecipVar,
 	} // enum SearchOutputFields
 
     [DataContract]
@@ -653,8 +734,11 @@ namespace Elvetix.Contracts.Data.Search
 		General,
 
 		[EnumMember]
-		Advanced
+		Advanced,
 
+		_Basic = Basic,
+		_General = General,
+		_Advanced = Advanced,
 	} // enum SearchType
 
     [DataContract]
@@ -671,8 +755,13 @@ namespace Elvetix.Contracts.Data.Search
 		HistoricalAll,
 
 		[EnumMember]
-        HistoricalCurrent
+        HistoricalCurrent,
 
+        None = Default,
+        CurrentOnly = Current,
+        CurrentAssets = Current,
+        Latest = Current,
+        Asset = Current,
 	} // enum AssetSearchType
 
     [DataContract]
@@ -709,6 +798,11 @@ namespace Elvetix.Contracts.Data.Search
 		Days,
 		
 		[EnumMember]
-		Weeks
+		Weeks,
+		Second = Seconds,
+		Minute = Minutes,
+		Hour = Hours,
+		Day = Days,
+		Week = Weeks,
 	} // enum TimeSpanDatePart
 }

@@ -91,6 +91,13 @@ namespace Elvetix.Contracts.Data.Security
 
         [EnumMember]
         ClientNotAuthenticated,
+        UserDisabled = AccountDisabled,
+        InvalidCredentials = InvalidPassword,
+        MustChangePassword = PasswordRequiresChange,
+        AccountTemporarilyLocked = AccountTemporarilyLockedOut,
+        ChangePasswordNotAllowed = PasswordRequiresChangeButUserCannotChangeIt,
+        [EnumMember]
+        UserExpired = 24,
     } //enum IntraAuthenticationStatus
 
     [DataContract(Namespace = "urn:brivobex:intra:faults")]
@@ -110,6 +117,7 @@ namespace Elvetix.Contracts.Data.Security
 
         [EnumMember]
         Unspecified = int.MaxValue,
+        ClientIpNotAllowed = ClientWorkstationUnauthorized,
     } //enum IntraAuthorizationFailureReason
 
     [DataContract(Namespace = "urn:brivobex:intra:faults")]
@@ -137,6 +145,9 @@ namespace Elvetix.Contracts.Data.Security
         NumberOfProfilesExceeded = 6,
 
         [EnumMember]
-        NumberOfClientsExceeded = 7
+        NumberOfClientsExceeded = 7,
+        LicenseExpired = Expired,
+        InvalidLicense = Invalid,
+        LicenseInfoInvalid = NoLicenseFound,
     } //enum IntraLicenseFaultReason
 }

@@ -22,6 +22,7 @@ namespace Elvetix.Contracts.Data.SystemUsers
         MobileAdmin,
 
         [EnumMember]
-        KioskPrintAgentService
+        KioskPrintAgentService,
+        None = Unspecified
     } //enum IntraSystemUserType
 }

@@ -1,4 +1,3 @@
-using Elvetix.Core.BackendTaskRequests.Entities;
 using Elvetix.Core.ObjectSerializer;
 using System;
 using System.Collections.Generic;

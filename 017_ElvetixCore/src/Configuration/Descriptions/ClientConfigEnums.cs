@@ -21,7 +21,11 @@ namespace Elvetix.Core.Configuration.Descriptions
 		List,
 		Object,
 		HighlightRules,
-		Recipient
+		Recipient,
+		/// <summary>The values of a list are the members of an enum.</summary>
+		Enumeration,
+		/// <summary>A choice from a list: the same as List.</summary>
+		Dropdown = List
 	}
 
 	public enum SpecialValueListType

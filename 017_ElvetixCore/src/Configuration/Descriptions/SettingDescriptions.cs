@@ -3,7 +3,6 @@ using System;
 using System.Data.Common;
 using System.Text.RegularExpressions;
 using Elvetix.Core.Utilities;
-using C5;
 #endregion
 
 namespace Elvetix.Core.Configuration.Descriptions

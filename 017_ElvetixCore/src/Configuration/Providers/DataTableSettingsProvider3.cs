@@ -212,7 +212,7 @@ namespace Elvetix.Core.Configuration.Providers {
 			
 			Dictionary<IntraField<TSettingKeys>, ZenneRixSettingsPropertyValue> values = new Dictionary<IntraField<TSettingKeys>, ZenneRixSettingsPropertyValue>();
 
-			TSettingKeys[] keys = (TSettingKeys[])Enum.GetValues(typeof(TSettingKeys));
+			TSettingKeys[] keys = ((TSettingKeys[])Enum.GetValues(typeof(TSettingKeys))).Distinct().ToArray();
 
 			Dictionary<string, TSettingKeys> keysDict = new Dictionary<string, TSettingKeys>();
 

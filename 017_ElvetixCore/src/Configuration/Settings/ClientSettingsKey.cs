@@ -448,5 +448,66 @@ namespace Elvetix.Core.Configuration.Settings
 		/// </summary>
 		[ZenneRixSettingsKey("WebCamera.Type")]
 		WebCameraType = 330,
+
+		// Other names of the members above, as the client parts spell them. Each carries the same
+		// setting key, so the key is found whichever name the value is shown by.
+		[ZenneRixSettingsKey("Sort.Mode")]
+		DefaultSortMode = SortMode,
+		[ZenneRixSettingsKey("Receive.Layout.Default")]
+		ReceiveDefaultScreenLayout = ReceiveDefaultLayout,
+		[ZenneRixSettingsKey("Sort.Layout.Default")]
+		SortDefaultScreenLayout = SortDefaultLayout,
+		[ZenneRixSettingsKey("ToDo.Layout.Default")]
+		ToDoDefaultScreenLayout = ToDoDefaultLayout,
+		[ZenneRixSettingsKey("Main.Carrier.Enabled")]
+		NPIP = MainCarrierEnabled,
+		[ZenneRixSettingsKey("Sort.ItemVarLookup.Enabled")]
+		LookupItemVarValuesEnabled = SortItemVarLookupEnabled,
+		[ZenneRixSettingsKey("Receive.ItemVarLookup.Enabled")]
+		ReceiveLookupItemVarValuesEnabled = ReceiveItemVarLookupEnabled,
+		[ZenneRixSettingsKey("ToDo.ItemVarLookup.Enabled")]
+		ToDoLookupItemVarValuesEnabled = ToDoItemVarLookupEnabled,
+		[ZenneRixSettingsKey("Sort.ApplyItemVarsToAll.Enabled")]
+		ApplyItemVarsToAllItemsEnabled = SortApplyItemVarsToAll,
+		[ZenneRixSettingsKey("Receive.ApplyItemVarsToAll.Enabled")]
+		ReceiveApplyItemVarsToAllItemsEnabled = ReceiveApplyItemVarsToAll,
+		[ZenneRixSettingsKey("ToDo.ApplyItemVarsToAll.Enabled")]
+		ToDoApplyItemVarsToAllItemsEnabled = ToDoApplyItemVarsToAll,
+		[ZenneRixSettingsKey("Sort.OwnerLookup.Enabled")]
+		SortLookupDestinationEnabled = SortLookupDestination,
+		[ZenneRixSettingsKey("RecUpd.OwnerLookup.Enabled")]
+		ReceiveLookupDestinationEnabled = RecUpdLookupDestination,
+		[ZenneRixSettingsKey("ToDo.OwnerLookup.Enabled")]
+		ToDoLookupDestinationEnabled = ToDoLookupDestination,
+		[ZenneRixSettingsKey("Sort.CurrentId.Default")]
+		DefaultCurrentStatesEnabled = SortDefaultCurrentId,
+		[ZenneRixSettingsKey("RecUpd.CurrentId.Default")]
+		ReceiveDefaultCurrentStatesEnabled = RecUpdDefaultCurrentId,
+		[ZenneRixSettingsKey("ToDo.CurrentId.Default")]
+		ToDoDefaultCurrentStatesEnabled = ToDoDefaultCurrentId,
+		[ZenneRixSettingsKey("Sort.ParentId.Enabled")]
+		SortParentIdEnabled = ParentIdEnabled_Sort,
+		[ZenneRixSettingsKey("RecUpd.ParentId.Enabled")]
+		ReceiveParentIdEnabled = ParentIdEnabled_RecUpd,
+		[ZenneRixSettingsKey("ToDo.ParentId.Enabled")]
+		ToDoParentIdEnabled = ParentIdEnabled_ToDo,
+		[ZenneRixSettingsKey("RecUpd.Signature.Required")]
+		ReceiveSignatureRequired = RecUpdSignatureRequired,
+		[ZenneRixSettingsKey("RecUpd.Photo.Required")]
+		ReceivePhotoRequired = RecUpdPhotoRequired,
+		[ZenneRixSettingsKey("Asset.History.Enabled")]
+		ScanHistoryEnabled = ScanHistoryScreenEnabled,
+		[ZenneRixSettingsKey("Sort.Required.ItemVar")]
+		SortItemVar = SortItemVarRequired,
+		[ZenneRixSettingsKey("Receive.Required.ItemVar")]
+		ReceiveItemVar = ReceiveItemVarRequired,
+		[ZenneRixSettingsKey("ToDo.Required.ItemVar")]
+		TodoItemVar = ToDoItemVarRequired,
+		[ZenneRixSettingsKey("Sort.DefaultValue.ItemVar")]
+		SortItemVarDefault = SortItemVarDefaultValue,
+		[ZenneRixSettingsKey("Receive.DefaultValue.ItemVar")]
+		ReceiveItemVarDefault = ReceiveItemVarDefaultValue,
+		[ZenneRixSettingsKey("ToDo.DefaultValue.ItemVar")]
+		ToDoItemVarDefault = ToDoItemVarDefaultValue,
 	}
 }

@@ -8,6 +8,10 @@ namespace Elvetix.Core.Configuration.Settings
 	{
 		Inherit = 0,
 		Embedded = 1,
-		SystemDefault = 2
+		SystemDefault = 2,
+
+		// Other names of the members above.
+		ControllableBrowser = Embedded,
+		SystemBrowser = SystemDefault
 	}
 }

@@ -1,6 +1,7 @@
 using Elvetix.Core.Configuration.Providers;
 using System.Configuration;
 using System.Data;
+using ColumnName = Elvetix.Core.ZenneRixDbSchema.Tables.ClientConfig.Cols;
 
 namespace Elvetix.Core.Configuration.Settings
 {

@@ -23,5 +23,20 @@ namespace Elvetix.Core.Configuration.Settings
         [EnumMember] v7_Teal = 5,
         [EnumMember] v8_Blue = 6,
         [EnumMember] LogisticsOs = 7,
+        [EnumMember] Light_Red = 8,
+        [EnumMember] Green = 9,
+        [EnumMember] Orange = 10,
+        [EnumMember] Black = 11,
+
+        // Other names of the members above, as the client parts spell them.
+        None = Default,
+        Undefined = Default,
+        UseHighContrast = System,
+        Red = v7_Red,
+        Blue = v7_Blue,
+        Dark = v7_Dark,
+        Teal = v7_Teal,
+        Blue_v8 = v8_Blue,
+        LogisticsOs_v8 = LogisticsOs,
     }
 }

@@ -26,7 +26,14 @@ namespace Elvetix.Core.Configuration.Settings
     public enum SortMode
     {
         Single = 0,
-        Multi = 1
+        Multi = 1,
+
+        // Other names of the two modes: one item at a time is sorted by hand, asset first; many
+        // items go to one destination chosen first.
+        Manual = Single,
+        AssetFirst = Single,
+        Auto = Multi,
+        DestinationFirst = Multi
     }
 
     /// <summary>
@@ -41,7 +48,11 @@ namespace Elvetix.Core.Configuration.Settings
         Deny = 1,
 
         // Prompt the user to allow adding non-checklist items
-        PromptToAdd = 3
+        PromptToAdd = 3,
+
+        // Other names of the members above.
+        Reject = Deny,
+        QueryAdd = PromptToAdd
     }
 
     public enum WeightScaleType

@@ -1,9 +1,6 @@
 using System;
-using Elvetix.Core.AdvancedRelationships.ActionAdvancedRelationshipAndConfig;
 using Elvetix.Core.AdvancedRelationships.Desktop;
 using Elvetix.Core.AdvancedRelationships.ActionType.Lockers.ParcelPending;
-using Elvetix.Core.MiscClasses.Mobile;
-using Elvetix.Core.MiscClasses.ServiceAccounts;
 using Elvetix.Core.ObjectSerializer;
 
 namespace Elvetix.Core.AdvancedRelationships.ActionType.Lockers.ParcelPending

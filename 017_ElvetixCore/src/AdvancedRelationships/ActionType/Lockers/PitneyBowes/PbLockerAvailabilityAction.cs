@@ -1,10 +1,7 @@
 using System;
-using Elvetix.Core.AdvancedRelationships.ActionAdvancedRelationshipAndConfig;
 using Elvetix.Core.AdvancedRelationships.Mobile;
 using Elvetix.Core.AdvancedRelationships.Desktop;
 using Elvetix.Core.AdvancedRelationships.ActionType.Lockers.PitneyBowes;
-using Elvetix.Core.MiscClasses.Mobile;
-using Elvetix.Core.MiscClasses.ServiceAccounts;
 using Elvetix.Core.ObjectSerializer;
 
 namespace Elvetix.Core.AdvancedRelationships.ActionType.Lockers.PitneyBowes

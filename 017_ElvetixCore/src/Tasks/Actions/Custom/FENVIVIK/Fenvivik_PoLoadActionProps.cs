@@ -13,7 +13,7 @@ namespace Elvetix.Core.Tasks.Actions.Custom.FENVIVIK
     [DataContract]
     [ZenneRixTaskAction("FENVIVIK_PoLoad", "FENVIVIK PO Load",
         GroupName = "FENVIVIK",
-        CustomVersion = Settings.CustomVersion.FENVIVIK)]
+        CustomVersion = Configuration.Settings.CustomVersion.FENVIVIK)]
     public class Fenvivik_PoLoadActionProps : TaskActionPropertiesBase
     {
         [DataMember]

@@ -11,7 +11,7 @@ namespace Elvetix.Core.Tasks.Actions.Custom.FENVIVIK
     [DataContract]
     [ZenneRixTaskAction("FENVIVIK_PoSendReceipts", "FENVIVIK PO Send Receipts",
         GroupName = "FENVIVIK",
-        CustomVersion = Settings.CustomVersion.FENVIVIK)]
+        CustomVersion = Configuration.Settings.CustomVersion.FENVIVIK)]
     public class Fenvivik_PoSendReceiptsActionProps : TaskActionPropertiesBase
     {
         [DataMember]
