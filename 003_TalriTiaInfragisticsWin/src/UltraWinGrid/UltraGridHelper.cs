@@ -249,7 +249,7 @@ namespace TalriTia.Infragistics.Win.UltraWinGrid
         /// Searches top-level rows, and under group-by rows only the first child band one level
         /// down. Each list object is cast to DataRowView. Returns null when no row wraps dr.
         /// </summary>
-        public static UltraGridRow GetBoundDataRow(UltraGrid ultraGrid, System.Data.DataRow dr)
+        public static UltraGridRow GetBoundDataRow(this UltraGrid ultraGrid, System.Data.DataRow dr)
         {
             foreach (UltraGridRow row in ultraGrid.DisplayLayout.Rows)
             {
@@ -307,7 +307,7 @@ namespace TalriTia.Infragistics.Win.UltraWinGrid
         /// When true, every selected or active row is expanded into all its descendant data rows.
         /// When false, only the rows that are data rows themselves are kept, with no descendants.
         /// </summary>
-        public static UltraGridRow[] GetActiveAndSelectedDataRows(UltraGrid grid, bool includeGroupByRows = true)
+        public static UltraGridRow[] GetActiveAndSelectedDataRows(this UltraGrid grid, bool includeGroupByRows = true)
         {
             UltraGridRow[] rows = GetActiveAndSelectedRows(grid);
 

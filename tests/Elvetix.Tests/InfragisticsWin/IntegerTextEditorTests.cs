@@ -1,0 +1,24 @@
+using TalriTia.Infragistics.Win.Editors;
+using Xunit;
+
+namespace Elvetix.Tests.InfragisticsWin
+{
+    public class IntegerTextEditorTests
+    {
+        [Fact]
+        public void KeepsOnlyAnIntegerWithinItsRange()
+        {
+            using (var editor = new IntegerTextEditor())
+            {
+                editor.Text = " 42 ";
+                editor.Text = "4.5";
+                editor.Text = "x1";
+                Assert.Equal("42", editor.Text);
+                Assert.Equal(42, editor.Value);
+
+                editor.MaxValue = 10;
+                Assert.Equal(10, editor.Value);
+            }
+        }
+    }
+}
