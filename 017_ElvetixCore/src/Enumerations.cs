@@ -150,7 +150,67 @@ namespace Elvetix.Core
 
 			#endregion ValriNex Last Mile
 
-			#endregion Custom Action Types
+			#endregion Custom Action Types,
+
+			#region Server-side Action Types
+			/// <summary>
+			/// Carried out by the server (ProcessServerSideAdvRelAction); numbered from 500.
+			/// </summary>
+			CalculateVariable = 500,
+			CheckDigitMod10Add04t09 = 501,
+			CheckDigitMod10Add0t9 = 502,
+			CheckDigitMod10Add1t9 = 503,
+			CheckDigitMod10Add123 = 504,
+			CheckDigitMod10Add4321 = 505,
+			CheckDigitMod10Mult01 = 506,
+			CheckDigitModGsi = 507,
+			CheckDigitModMats = 508,
+			Error = 509,
+			LoadDestinationFromDb = 510,
+			LoadUserFromDb = 511,
+			LoadWorkstationFromDb = 512,
+			ScheduledTaskLogging = 513,
+			TranslateVariables = 514,
+			RepackAsset = 515,
+			ClassifyAsset = 516,
+			SetCustomCarrierBc = 517,
+			EmailDispatchNotification = 518,
+			UpsertIssueAction = 519,
+			IssueNotificationAction = 520,
+			MdsNotificationPrinterAction = 521,
+			MdsConfigValueLookupAction = 522,
+			MdsCrossDockSplitAction = 523,
+			MdsUnDoAction = 524,
+			MdsAddItemVarAction = 525,
+			MdsApplyOptionForWorkstation = 526,
+			MdsAssetCustomerManifestProcessing = 527,
+			MdsAssetScheduleAction = 528,
+			MdsFuzzyRecipientNameLookupFromClientSideVariables = 529,
+			MdsCustomerNameMatchFromShipToNameLookupAction = 530,
+			CustomCrossDockStealthLookup = 531,
+			CustomCrossDockMatchIDs = 532,
+			CustomCrossDockFuzzyLookup = 533,
+			MDS_ActiveAssetCustomerManifestProcessing = 534,
+			#endregion
+
+			#region Other names of the members above, as the client parts spell them
+			GetClientSideField = GetDesktopField,
+			SetClientSideField = SetDesktopField,
+			FocusClientSideField = FocusDesktopField,
+			AddIntraAssets = AddItemToManifest,
+			SubmitAssets = SubmitManifest,
+			GetDbValue = GetValuesFromDb,
+			MessageBoxAction = MessageBox,
+			ParseRegularExpressionAction = RegexParse,
+			PlaySoundAction = PlayWindowsSystemSound,
+			SendKeysAction = SendKey,
+			SetDesktopClientConfig = SetDesktopClientConfigSetting,
+			SetGlobal_Variable = SetGlobalVariable,
+			SetGridColumnFilterAction = SetGridFilter,
+			SetValueListAction = SetValuelist,
+			ToDoLookupQueryAction = ToDoLookupQuery,
+			MdsFuzzyRecipientNameLookupAction = FuzzyRecipientNameLookupAction
+			#endregion
 		}
 
 		/// <summary>
@@ -303,9 +363,13 @@ namespace Elvetix.Core
 		TrackMy_Web = 200,
 
 		// Other names of the members above, as the client parts spell them.
+		[System.ComponentModel.Description("Unspecified")]
 		Undefined = Unspecified,
+		[System.ComponentModel.Description("Desktop Client")]
 		Speed = Desktop,
+		[System.ComponentModel.Description("Desktop Client")]
 		SpeedConsole = Desktop,
+		[System.ComponentModel.Description("Desktop Client")]
 		DesktopClient = Desktop
 	}
 }

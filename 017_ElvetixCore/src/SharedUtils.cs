@@ -62,7 +62,7 @@ namespace Elvetix.Core
 				{
 					foreach (Type typeEval in assembly.GetTypes())
 					{
-						if (type.IsAssignableFrom(typeEval) && typeEval.GUID != type.GUID)
+						if (type.IsAssignableFrom(typeEval) && typeEval != type)
 						{
 							types.Add(typeEval);
 						}

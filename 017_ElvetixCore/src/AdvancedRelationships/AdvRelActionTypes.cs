@@ -67,7 +67,11 @@ namespace Elvetix.Core.AdvancedRelationships
 		{
 			None,
 			Selected,
-			All
+			All,
+
+			// Other names of the members above: the asset itself, or all assets of the source.
+			Asset = Selected,
+			AssetsOfSourceAsset = All
 		}
 
 		/// <summary>
@@ -235,7 +239,24 @@ namespace Elvetix.Core.AdvancedRelationships
 			HVar = 120,
 			ItemVar,
 			RecipFilter_RecipVar,
-			ItemVar_LockState
+			ItemVar_LockState,
+			RecipFilter_SpeedCode = 130,
+
+			// Other names of the members above, as the client parts spell them.
+			AssetId = AssetID,
+			CurrentId = CurrentID,
+			ParentId = ParentID,
+			OwnerId = OwnerID,
+			Destination = DestinationID,
+			CustomCarrier = ExtCarrier,
+			ToDosLookupValue = ToDoLookup,
+			HistoryVariable = HVar,
+			ItemVariable = ItemVar,
+			ItemVariableIsLocked = ItemVar_LockState,
+			RecipName = RecipFilter_Fullname,
+			RecipEmail = RecipFilter_EmailAddress,
+			RecipVar = RecipFilter_RecipVar,
+			RecipSpeedCode = RecipFilter_SpeedCode
 		}
 
 		public enum AdvRelTriggerType
@@ -316,7 +337,39 @@ namespace Elvetix.Core.AdvancedRelationships
 			/// Declared after the 400 members, but its value is 300. The order of the listing does
 			/// not reflect the numbers.
 			/// </summary>
-			PurchaseOrder_Comment = 300
+			PurchaseOrder_Comment = 300,
+
+			// Values the desktop reads from its own state rather than from a field.
+			StaticText = 500,
+			ReturnValue,
+			CurrentDateTime,
+			IntraUserId,
+			IntraUserName,
+			IntraSettingValue,
+			SystemGlobalValue,
+			UserGlobalValue,
+			IntraErrorId,
+			IntraErrorDescription,
+
+			// Other names of the members above, as the client parts spell them.
+			AssetId = AssetID,
+			CurrentId = CurrentID,
+			ParentId = ParentID,
+			Destination = DestinationID,
+			CustomCarrier = ExtCarrier,
+			IsCustomCarrierLocked = CustomCarrier_LockState,
+			PendingTransactionLookupValue = ToDoLookup,
+			ScaleGrossWeight = ScaleWeight,
+			ScaleGrossWeightWithUnits = ScaleWeightWithUnits,
+			HistoryVariable = HVar,
+			ItemVariable = ItemVar,
+			ItemVariableIsLocked = ItemVar_LockState,
+			ActiveAssetStatus = ActiveAsset_Status,
+			ActiveAssetExternalCarrier = ActiveAsset_ExtCarrier,
+			ActiveAssetID = ActiveAsset_AssetId,
+			ActiveAssetOriginalAssetID = ActiveAsset_OriginalAssetId,
+			AssetCount = ManifestCount,
+			PurchaseOrderComments = PurchaseOrder_Comment
 		}
 	}
 

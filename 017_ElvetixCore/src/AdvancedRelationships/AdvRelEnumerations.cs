@@ -101,7 +101,26 @@ namespace Elvetix.Core.AdvancedRelationships
 			[Obsolete]HVar9,
 			[Obsolete]HVar10,
 			HVar = 211,
-			Unknown = int.MaxValue
+			Unknown = int.MaxValue,
+
+			// Other names of the members above, as the client parts spell them.
+			None = Unknown,
+			Asset = AssetID,
+			AssetId = AssetID,
+			Asset_ID = AssetID,
+			Current_ID = CurrentID,
+			InheritedAsset = CurrentID,
+			Parent_ID = ParentID,
+			ParentId = ParentID,
+			Destination = DestinationID,
+			AssetStatusId = Status,
+			ClientSideLookupValue = ToDoLookup,
+			MultipleQuantity = Multiples,
+			CarrierId = ExternalCarrier,
+			Owner_ID = OwnerID,
+			ItemVariable = ItemVar,
+			HistoryVariable = HVar,
+			Complication = HVar
 		}
 	}
 

@@ -27,9 +27,12 @@ namespace Elvetix.Core.AdvancedRelationships.ActionType
         public ActionCondition Condition { get; set; }
         public AdvRelActionList ActionList { get; internal set; }
 
+        private AdvRelsActionType? _actionType;
+
+        /// <summary>The type the action was created as, else the one its class is marked with.</summary>
         public AdvRelsActionType ActionType
         {
-            get { return AdvRelHelper.GetActionAttribute(GetType()).ActionType; }
+            get { return _actionType ?? AdvRelHelper.GetActionAttribute(GetType()).ActionType; }
         }
 
         /// <summary>Names of the tokens this action sets.</summary>
@@ -108,16 +111,20 @@ namespace Elvetix.Core.AdvancedRelationships.ActionType
         }
 
         /// <summary>
-        /// Builds the action class whose AdvRelActionAttribute names the action type; null when no
-        /// class does.
+        /// Builds the action class whose AdvRelActionAttribute names the action type. A defined type
+        /// with no class of its own is one the server carries out: it becomes a ServerSideAction.
+        /// Null for a number that is no action type.
         /// </summary>
         public static AdvRelAction CreateAction(int priority, AdvRelsActionType actionType, string misc1, string misc2, string misc3, string misc4, string misc5, string condition)
         {
             Type type = AdvRelHelper.GetAllAdvRelActions().FirstOrDefault(t => !t.IsAbstract && AdvRelHelper.GetActionAttribute(t) != null && AdvRelHelper.GetActionAttribute(t).ActionType == actionType);
+            if (type == null && Enum.IsDefined(typeof(AdvRelsActionType), actionType))
+                type = typeof(ServerSideAction);
             if (type == null)
                 return null;
 
             var action = (AdvRelAction)Activator.CreateInstance(type);
+            action._actionType = actionType;
             action.Priority = priority;
             action.Misc1 = misc1;
             action.Misc2 = misc2;
@@ -129,6 +136,14 @@ namespace Elvetix.Core.AdvancedRelationships.ActionType
                 action.Condition.Owner = action;
             return action;
         }
+    }
+
+    /// <summary>
+    /// An action the server carries out (ProcessServerSideAdvRelAction with the tokens in scope);
+    /// the desktop only holds its settings and takes the tokens of the result.
+    /// </summary>
+    public class ServerSideAction : AdvRelAction
+    {
     }
 
     /// <summary>

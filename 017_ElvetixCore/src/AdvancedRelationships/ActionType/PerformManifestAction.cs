@@ -42,7 +42,26 @@ namespace Elvetix.Core.AdvancedRelationships.ActionType
             SubmitManifest,
 
             [Description("Clear All")]
-            ClearAll
+            ClearAll,
+
+            [Description("Show Asset Manifest")]
+            AssetManifestView,
+
+            [Description("Show To-Do List")]
+            ToDosListView,
+
+            [Description("Show Dashboard")]
+            DashboardView,
+
+            [Description("Show Dock")]
+            DockView,
+
+            // Other names of the members above, as the client parts spell them.
+            ClearAllSelectedByUser = ClearAssetSelection,
+            DeleteSelectedAssets = DeleteAsset,
+            SelectAll = SelectAllAssets,
+            SetSelectedFirstAssetInManifest = SelectFirstAsset,
+            SetSelectedLastAssetInManifest = SelectLastAsset
         }
 
         [SerializableProperty]

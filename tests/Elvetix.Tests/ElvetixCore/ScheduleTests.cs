@@ -1,0 +1,24 @@
+using System;
+using Elvetix.Core.Scheduler;
+using Xunit;
+
+namespace Elvetix.Tests.ElvetixCore
+{
+    public class ScheduleTests
+    {
+        [Fact]
+        public void SchedulesGiveTheirNextOccurrence()
+        {
+            var saturday = new DateTimeOffset(2024, 1, 6, 10, 0, 0, TimeSpan.Zero);
+
+            ISchedule mlkDay = HolidayHelper.GetHolidaySchedule(Holiday.MartinLutherKingJrDay);
+            mlkDay.TimeZone = TimeZoneInfo.Utc;
+            Assert.Equal(new DateTime(2024, 1, 15), mlkDay.GetNextOccurrence(saturday).Value.Date);
+
+            Assert.True(ScheduleUtils.TryParse("30 9 * * 1-5", out ISchedule cron));
+            Assert.Equal(ScheduleType.Cron, cron.ScheduleType);
+            cron.TimeZone = TimeZoneInfo.Utc;
+            Assert.Equal(new DateTimeOffset(2024, 1, 8, 9, 30, 0, TimeSpan.Zero), cron.GetNextOccurrence(saturday));
+        }
+    }
+}

@@ -1,0 +1,24 @@
+using System.Collections.Generic;
+using Elvetix.Core.Templates;
+using Xunit;
+
+namespace Elvetix.Tests.ElvetixCore
+{
+    public class TemplateEngineTests
+    {
+        [Fact]
+        public void TemplateRendersValuesLoopsAndConditions()
+        {
+            var engine = new TemplateEngine("Hello {{name}}:{{#each items}} {{label}}{{/each}}{{#if vip}} (VIP){{/if}}");
+            engine.Settings.TemplateDocumentFormat = "plaintext";
+            var data = new Dictionary<string, object>
+            {
+                { "name", "Ann" },
+                { "items", new List<object> { new { label = "box" }, new { label = "letter" } } },
+                { "vip", true }
+            };
+
+            Assert.Equal("Hello Ann: box letter (VIP)", engine.Execute(data));
+        }
+    }
+}
