@@ -16,7 +16,7 @@ namespace Elvetix.Desktop.WebClient.Legacy
         /// Overwrites the process-wide Default, which every client or request created without its
         /// own properties picks up.
         /// </summary>
-        public static void SetDefaultIntraWebRequestProperties(this IntraServiceProxyProperties serviceProxyProperties)
+        public static void SetDefaultElvetixWebRequestProperties(this IntraServiceProxyProperties serviceProxyProperties)
         {
             SetIntraWebRequestProperties(serviceProxyProperties, IntraRequestProperties.Default);
         }

@@ -273,7 +273,6 @@ namespace Elvetix.Desktop.WebClient.Legacy
                 {
                     var httpResponse = (HttpWebResponse)ex.Response;
                     LastResponseCode = httpResponse.StatusCode;
-                    ReadResponse(httpResponse);
                 }
 
                 if (response != null)

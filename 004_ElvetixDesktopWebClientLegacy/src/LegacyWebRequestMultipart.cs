@@ -45,7 +45,7 @@ namespace Elvetix.Desktop.WebClient.Legacy
 			LegacyWebRequestMultipart req = new LegacyWebRequestMultipart();
 			req.Properties = properties;
 
-			string combinedUrl = LegacyWebRequestExtensions.CombineUrl(properties.ServerUrl, path, queryParameters);
+			Uri combinedUrl = LegacyWebRequestExtensions.CombineUrl(properties.ServerUrl, path, queryParameters);
 			req._request = (HttpWebRequest)WebRequest.Create(combinedUrl);
 
 			// A null Timeout leaves the HttpWebRequest default timeout in place.

@@ -19,7 +19,9 @@ namespace Elvetix.Wcf.Client
         /// <summary>
         /// Use http requests
         /// </summary>
-        Http
+        Http,
+
+        Https = Http
     }
 
     /// <summary>

@@ -18,6 +18,7 @@ using System.Security.Principal;
 
 namespace Elvetix.Wcf.Client
 {
+#if false // built once, in ZenneRixEnums.cs ({Tcp, Http}: the stored setting values 0 and 1)
     /// <summary>
     /// Unassigned is the default value. The client builders throw ArgumentException for it, except
     /// in the Windows authentication branches, where no client is created at all.
@@ -28,6 +29,8 @@ namespace Elvetix.Wcf.Client
         Tcp,
         Http
     } ;
+#endif
+
 
     /// <summary>
     /// Static facade over one shared clients manager. Connection settings live in static properties

@@ -312,7 +312,7 @@ namespace Elvetix.Desktop.WebClient.Legacy.Clients
             return MiscRequests.GetDesktopClientData(Client, getData);
         }
 
-        public ElvetixValueListItem[] GetElvetixListValues(ElvetixValueListType listType, object paramValue)
+        public ElvetixValueListItem[] GetIntraListValues(ElvetixValueListType listType, object paramValue)
         {
             return MiscRequests.GetElvetixListValues(Client, listType, paramValue);
         }

@@ -860,6 +860,21 @@ namespace Elvetix.Desktop.WebClient.Legacy.Clients
             return ItemVarRequests.UpdateItemVars(Client, dsItemVars, dsValueLists, dsValueListValues);
         }
 
+        public DataSet GetPickUpVars(int profileID)
+        {
+            return PickUpVarRequests.GetPickUpVars(Client, profileID);
+        }
+
+        public DataSet GetPickUpVarValues(int profileID)
+        {
+            return PickUpVarRequests.GetPickUpVarValues(Client, profileID);
+        }
+
+        public bool UpdatePickUpVars(DataSet dsPickupVars, DataSet dsPickupVarValues)
+        {
+            return PickUpVarRequests.UpdatePickUpVars(Client, dsPickupVars, dsPickupVarValues);
+        }
+
         #endregion
 
         #region IIntraMiscManagementService Members
@@ -1015,6 +1030,21 @@ namespace Elvetix.Desktop.WebClient.Legacy.Clients
             return MiscRequests.GetEarliestAssetDate(Client, profileId);
         }
 
+        public DataSet GetBusinessCalendar(int profileId, int year)
+        {
+            return BusinessCalendarRequests.GetBusinessCalendar(Client, profileId, year);
+        }
+
+        public bool BuildBusinessCalendar(int profileID, CalendarBuilderHolidayParameters holidayParams, CalendarBuilderBusinessDayParameters businessDayParams)
+        {
+            return BusinessCalendarRequests.BuildBusinessCalendar(Client, profileID, holidayParams, businessDayParams);
+        }
+
+        public bool UpdateBusinessCalendar(int profileId, DataSet dsHolidayCalendar)
+        {
+            return BusinessCalendarRequests.UpdateBusinessCalendar(Client, profileId, dsHolidayCalendar);
+        }
+
         public IntraImageDataCollection GetImageData(int profileId, IntraImageDataCollection imagesToReturn)
         {
             return ManagementClientRequests.GetImageData(Client, profileId, imagesToReturn);
@@ -1022,7 +1052,7 @@ namespace Elvetix.Desktop.WebClient.Legacy.Clients
 
         public IntraValueListItem[] GetIntraListValues(int profileId, IntraValueListType listType, object paramValue)
         {
-            return MiscRequests.GetIntraListValues(Client, profileId, listType, paramValue);
+            return MiscRequests.GetElvetixListValues(Client, profileId, listType, paramValue);
         }
 
         public DataSet GetMobileDeliveryDataPreview(DeliveryConfigurationSet properties,

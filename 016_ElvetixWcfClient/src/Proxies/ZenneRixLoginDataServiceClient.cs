@@ -104,6 +104,23 @@ namespace Elvetix.Wcf.Client.Proxies {
                 RetryCount = 0;
             }
         }
+
+        public Desktop.Core.Dtos.ServiceInformationDto GetServiceInformation() {
+            try {
+                return this.Channel.GetServiceInformation();
+            }
+            catch (Exception ex) {
+                if (ZenneRixServiceClientExceptionHandler.HandleLoginException(_owner, ex)) {
+                    return _owner.LoginDataClient.GetServiceInformation();
+                }
+                else {
+                    throw;
+                }
+            }
+            finally {
+                RetryCount = 0;
+            }
+        }
     }
 
 

@@ -21,6 +21,7 @@ using Elvetix.Core.ServiceAccounts;
 using Elvetix.Desktop.Core.Dtos;
 using Newtonsoft.Json;
 using Elvetix.Desktop.WebClient.Legacy.Requests;
+using Carrier = Elvetix.Contracts.Data.Carrier;
 
 namespace Elvetix.Desktop.WebClient.Legacy.Requests.DesktopClient
 {

@@ -6,6 +6,7 @@ namespace Elvetix.Desktop.WebClient
     public enum AuthenticationType
     {
         ElvetixAuth,
-        Windows
+        Windows,
+        IntraAuth = ElvetixAuth
     }
 }
