@@ -45,6 +45,8 @@ namespace Infragistics.Win.Misc
         public bool UseAppStyling { get; set; } = true;
         public DefaultableBoolean UseFlatMode { get; set; }
         public DefaultableBoolean UseOsThemes { get; set; }
+        public UIElementBorderStyle BorderStyleOuter { get; set; }
+        public UIElementBorderStyle BorderStyleInner { get; set; }
 
         internal static void ApplyTo(Control c, Appearance a)
         {
@@ -453,8 +455,9 @@ namespace Infragistics.Win.UltraWinToolTip
 
 namespace Infragistics.Win.UltraMessageBox
 {
-    public class UltraMessageBoxInfo
+    public class UltraMessageBoxInfo : IDisposable
     {
+        public void Dispose() { }
         public IWin32Window Owner { get; set; }
         public string Caption { get; set; }
         public string Header { get; set; }

@@ -528,7 +528,7 @@ namespace Infragistics.Win.UltraWinToolbars
         public DefaultableBoolean UseLargeImagesOnMenu { get; set; }
         public DefaultableBoolean UseLargeImagesOnToolbar { get; set; }
         public DefaultableBoolean UseFlatMode { get; set; }
-        public bool UseOsThemes { get; set; }
+        public DefaultableBoolean UseOsThemes { get; set; }
         public bool UseAppStyling { get; set; } = true;
         public ToolbarStyle Style { get; set; }
         public string SettingsKey { get; set; }
