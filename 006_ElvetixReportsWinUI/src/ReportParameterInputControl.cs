@@ -18,6 +18,8 @@ using Infragistics.Win.UltraWinGrid;
 using System.Linq;
 using TalriTia.Core;
 using TalriTia.Reports.Sql;
+using Appearance = Infragistics.Win.Appearance;
+using ColumnStyle = Infragistics.Win.UltraWinGrid.ColumnStyle;
 
 namespace Elvetix.Reports.Win.UI
 {
@@ -822,7 +824,7 @@ namespace Elvetix.Reports.Win.UI
                         var list = new ValueList();
                         foreach (var value in def.ValidValues)
                         {
-                            var v = value.Value;
+                            object v = value.Value;
                             // A null valid value is stored as DBNull. It is left out when nulls
                             // are not allowed, and an empty string is left out when blanks are not
                             // allowed.

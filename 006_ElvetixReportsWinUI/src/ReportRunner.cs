@@ -15,6 +15,7 @@ using Elvetix.Desktop.WebClient.Legacy.Proxies;
 using Elvetix.Reports.Win.UI.SSRS;
 using Microsoft.Reporting.WinForms;
 using System.Configuration;
+using Report = TalriTia.Reports.Sql.Report;
 
 namespace Elvetix.Reports.Win.UI
 {

@@ -12,7 +12,7 @@ using Elvetix.Contracts.Data.Security;
 
 namespace Elvetix.Core.Win.UI {
     public partial class CreateUsernameControl : UserControl {
-        private Appearance _errorAppearance;
+        private Infragistics.Win.Appearance _errorAppearance;
         private PasswordRequirements _passwordRequirements;
         private bool _bValidationEnabled = true;
         private bool _bIsValid;
@@ -121,7 +121,7 @@ namespace Elvetix.Core.Win.UI {
                 this._duplicatUsernameCheckHandler = value;
             }
         }
-        public Appearance ErrorAppearance {
+        public Infragistics.Win.Appearance ErrorAppearance {
             get {
                 return this._errorAppearance;
             }

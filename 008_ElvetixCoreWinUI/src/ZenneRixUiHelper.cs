@@ -402,7 +402,7 @@ namespace Elvetix.Core.Win.UI
         /// </summary>
         public static void LoadDefaultStyleLibrary()
         {
-            LoadStyleLibrary(Resources.ZenneRixStyleLibrary);
+            LoadStyleLibrary(Properties.Resources.ZenneRixStyleLibrary);
         }
 
         /// <summary>
@@ -473,7 +473,7 @@ namespace Elvetix.Core.Win.UI
         /// </summary>
         public static void LoadOldDesktopClientStyleLibrary()
         {
-            LoadStyleLibrary(Resources.ZenneRixDesktopStyleLibrary);
+            LoadStyleLibrary(Properties.Resources.ZenneRixDesktopStyleLibrary);
         }
 
         /// <summary>
@@ -529,7 +529,7 @@ namespace Elvetix.Core.Win.UI
         /// </summary>
         public static void LoadScreenDesignerModeStyleLibrary()
         {
-            LoadStyleLibrary(Resources.ZenneRixDesktopClient_ScreenDesignerStyle);
+            LoadStyleLibrary(Properties.Resources.ZenneRixDesktopClient_ScreenDesignerStyle);
         }
 
         /// <summary>
@@ -641,7 +641,7 @@ namespace Elvetix.Core.Win.UI
             return highContrastImage ?? themeImage;
         }
 
-        public static void ApplyControlTheme(ToolBase tool)
+        public static void ApplyControlTheme(this ToolBase tool)
         {
             LabelTool label = tool as LabelTool;
             // Only high contrast overrides label tools. Themed modes leave the style library in
@@ -661,7 +661,7 @@ namespace Elvetix.Core.Win.UI
             }
         }
 
-        public static void ApplyControlTheme(Control ctl)
+        public static void ApplyControlTheme(this Control ctl)
         {
             // Every control gets the container background, whichever theme is active. Extra
             // system-colour overrides follow only in high contrast.

@@ -224,7 +224,7 @@ namespace TalriTia.Reports.Sql
 			PermissionSet permissions = new PermissionSet(null); // NULL means PermissionState.None
 			var fileIoPermission = new FileIOPermission(PermissionState.None);
 			// Windows assembly folder
-			fileIoPermission.AddPathList(FileIOPermissionAccess.Read | FileIOPermissionAccess.PathDiscovery, Path.Combine(Environment.GetEnvironmentVariable("windir"), "assembly"));
+			fileIoPermission.AddPathList(FileIOPermissionAccess.Read | FileIOPermissionAccess.PathDiscovery, Path.Combine(Environment.GetEnvironmentVariable("windir") ?? System.Runtime.InteropServices.RuntimeEnvironment.GetRuntimeDirectory(), "assembly"));
 			// Assemblies
 			foreach (var assemblyPath in GetPrivateAssemblies())
 			{

@@ -4,7 +4,7 @@ using System.Drawing;
 using System.Windows.Forms;
 using Infragistics.Win;
 using Infragistics.Win.UltraWinToolbars;
-using ZenneRixUiHelper;
+using static Elvetix.Core.Win.UI.ZenneRixUiHelper;
 
 namespace Elvetix.Core.Win.UI.Controls {
 	[DefaultEvent("PageChanged")]

@@ -8,6 +8,10 @@ namespace Elvetix.Core.Win.UI.ElvetixLayoutManager
         None,
         Main,
         ItemVars,
-        HistoryVars
+        HistoryVars,
+
+        // Names the VB screens use (IntraControlContainerID).
+        MainData = Main,
+        ItemVariables = ItemVars
     }
 }

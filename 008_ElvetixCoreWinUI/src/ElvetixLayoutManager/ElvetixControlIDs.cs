@@ -67,5 +67,20 @@ namespace Elvetix.Core.Win.UI.ElvetixLayoutManager
         [Obsolete] HistoryVar8,
         [Obsolete] HistoryVar9,
         [Obsolete] HistoryVar10,
+
+        // Names the VB screens use (IntraControlIDs).
+        ItemVars = ItemVar,
+        isctAsset = AssetID,
+        isctMultiples = Multiples,
+        isctCCControl = CustomCarrier,
+        isctParent = ParentID,
+        IsctSubmitButton = SubmitButton,
+        IsctClearAllButton = ClearAllButton,
+        IsctReceiveSortControl = ManifestControl,
+        isctModeLabel = ManifestModeLabel,
+        isctStatus = Status,
+        isctCurrentLocation = CurrentID,
+        isctManifestCount = ManifestCountLabel,
+        isctFenvivikPoLineItemControl = Fenvivik_PoLineItemControl,
     }
 }

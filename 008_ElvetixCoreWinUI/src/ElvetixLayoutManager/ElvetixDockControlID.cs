@@ -15,6 +15,14 @@ namespace Elvetix.Core.Win.UI.ElvetixLayoutManager
         Attachments,
         ScanHistory,
         CarrierCount,
-        ToDo
+        ToDo,
+
+        // Names the VB screens use (IntraDockControlID).
+        Snapshot = Photo,
+        Carriers = CarrierCount,
+        AssetFiles = Attachments,
+        AssetFileAttachment = Attachments,
+        FlagsAlert = Flags,
+        ToDoList = ToDo
     }
 }

@@ -11,5 +11,16 @@ namespace Elvetix.Core.Win.UI.ElvetixLayoutManager
         RecientLocation,
         AssetScanHistory,
         PurchaseOrderLineItems,
+        MainGridTop,
+        ReceiveVerify,
+        DisposalGrid,
+        Toolbar,
+
+        // Names the VB screens use (IntraLayoutManager.GridID).
+        ManifestItems = Manifest,
+        RecipientLocations = RecientLocation,
+        Recipient = RecientLocation,
+        ScanHistory = AssetScanHistory,
+        Order = PurchaseOrderLineItems,
     }
 }

@@ -8,6 +8,12 @@ namespace Elvetix.Core.Win.UI.ElvetixLayoutManager
         None,
         ReceiveUpdateScreen,
         SortScreen,
-        ToDoScreen
+        ToDoScreen,
+        Base,
+
+        // Names the VB screens use (IntraLayoutManager.LayoutType).
+        Receive = ReceiveUpdateScreen,
+        Sort = SortScreen,
+        ToDo = ToDoScreen
     }
 }

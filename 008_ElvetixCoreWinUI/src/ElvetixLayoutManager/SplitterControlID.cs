@@ -7,6 +7,12 @@ namespace Elvetix.Core.Win.UI.ElvetixLayoutManager
     {
         None,
 
-        RecipientManifest
+        RecipientManifest,
+        SignatureLocationSplitter,
+        MainPanel,
+
+        // Names the VB screens use (IntraLayoutManager.SplitterControlID).
+        ManifestRecipSelectionSplitter = RecipientManifest,
+        Splitter1 = RecipientManifest
     }
 }

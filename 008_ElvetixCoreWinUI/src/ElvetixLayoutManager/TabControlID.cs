@@ -7,6 +7,10 @@ namespace Elvetix.Core.Win.UI.ElvetixLayoutManager
     {
         None,
 
-        RecipientLocation
+        RecipientLocation,
+        MainPanel,
+
+        // Name the VB screens use (IntraLayoutManager.TabControlID).
+        RecipLocTypeTabs = RecipientLocation
     }
 }

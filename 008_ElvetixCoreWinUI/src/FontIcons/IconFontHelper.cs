@@ -154,6 +154,16 @@ namespace Elvetix.Core.Win.UI.FontIcons {
 			return null;
 		}
 
+		/// <summary>
+		/// The icon of the given font named by the enum member (FaChartLine in FontAwesomeRegular is
+		/// "far-chart-line"), drawn size pixels square in the control text colour.
+		/// </summary>
+		public static Image GetIcon(IconFont font, FontAwesomeRegularIcon icon, int size) {
+			string[] prefixes = { "far", "fas", "fal", "fab" };
+			string name = System.Text.RegularExpressions.Regex.Replace(icon.ToString().Substring(2), "(?<=.)([A-Z])", "-$1").ToLowerInvariant();
+			return CreateImage(prefixes[(int)font] + "-" + name, size, SystemColors.ControlText, Color.Transparent);
+		}
+
 		public static Image CreateImage(string iconKey, int size, Color foreColor, Color backColor) {
 			FontIconDescription d = GetIconDescription(iconKey);
 			if(d == null)

@@ -134,6 +134,13 @@ namespace Elvetix.Contracts.Data.Asset
             }
         }
 
+        /// <summary>Old name of ElvetixUsername (not a data member of its own).</summary>
+        public string IntraUsername
+        {
+            get { return ElvetixUsername; }
+            set { ElvetixUsername = value; }
+        }
+
         /// <summary>
         /// Gets and sets the ClientName field in the AssetHistory table.
         /// </summary>

@@ -103,7 +103,7 @@ namespace Elvetix.Contracts.Data.Reports
         None = Default,
         Word = MsWord,
         Excel = MsExcel,
-        ExcelCsv = Csv,
+        ExcelCsv = MsExcelRecord,
         [EnumMember]
         Xml = 19,
     } //enum ReportExportFormatType

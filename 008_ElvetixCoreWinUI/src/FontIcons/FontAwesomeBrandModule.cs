@@ -1,0 +1,25 @@
+using System.IO;
+using System.Linq;
+using System.Reflection;
+
+namespace Elvetix.Core.Win.UI.FontIcons {
+	/// <summary>
+	/// Same pattern as the regular and solid modules, reading the brands font from its own embedded
+	/// resource and its names from FontAwesomeBrandIcons.
+	/// </summary>
+	public class FontAwesomeBrandModule : IconFontDescriptor {
+		public override byte[] TtfFont {
+			get {
+				using(Stream rs = Assembly.GetExecutingAssembly().GetManifestResourceStream("Elvetix.Core.Win.UI.IconFontResources.fa-brands.ttf")) {
+					byte[] buffer = new byte[rs.Length];
+					rs.Read(buffer, 0, buffer.Length);
+					return buffer;
+				}
+			}
+		}
+
+		public override IconValue[] Icons {
+			get { return IconFontDescriptor.GetIconsFromType(typeof(FontAwesomeBrandIcons)).ToArray(); }
+		}
+	}
+}
