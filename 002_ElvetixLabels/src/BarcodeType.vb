@@ -22,4 +22,15 @@ Public Enum BarcodeType As Integer
     ''' The Aztec barcode type (4)
     ''' </summary>
     Aztec = 4
+    ''' <summary>
+    ''' The names the designer and the converters use. Code 128 is printed for the default type
+    ''' (Codabar, Code39Checksum) and for Code128 (Code39); CODE_39 is drawn and printed as Aztec.
+    ''' </summary>
+    Codabar = [Default]
+    Code39Checksum = [Default]
+    Code_128 = Code128
+    Code39 = Code128
+    PDF_417 = PDF417
+    QR_Code = QrCode
+    CODE_39 = Aztec
 End Enum

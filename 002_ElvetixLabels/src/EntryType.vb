@@ -30,4 +30,21 @@ Public Enum EntryType As Short
     ''' Circle entry is selected (6)
     ''' </summary>
     CircleShape = 6
+    ''' <summary>
+    ''' The names the designer (GalnoRel) and the label controls use for the same entries.
+    ''' </summary>
+    None = Unspecified
+    BitMap = Image
+    EXDraw_IMAGE = Image
+    Label = Text
+    TextField = Text
+    EXDraw_TEXT = Text
+    pdf417 = Barcode
+    EXDraw_BARCODE = Barcode
+    Line = LineShape
+    EXDraw_LINE = LineShape
+    Rectangle = SquareShape
+    EXDraw_RECTANGLE = SquareShape
+    Ellipse = CircleShape
+    EXDraw_ELLIPSE = CircleShape
 End Enum

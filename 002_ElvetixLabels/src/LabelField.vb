@@ -92,10 +92,10 @@ Public Class LabelField
             ' each range being contiguous in the enum. ItemVar00..ItemVar19 give VarId 1..20,
             ' so ItemVar05 becomes ItemVar with VarId 6. The Hist ranges start at 01, so
             ' HistVar01 gives VarId 1.
-            If (LabelTemplateKey.ItemVar00 <= Value AndAlso Value <= LabelTemplateKey.ItemVar19) Then
+            If (LabelTemplateKey.ItemVar00 <= Value AndAlso Value <= LabelTemplateKey.ItemVar20) Then
                 MyBase.Field = LabelTemplateKey.ItemVar
                 MyBase.VarId = Value - LabelTemplateKey.ItemVar00 + 1
-            ElseIf (LabelTemplateKey.ItemVarName00 <= Value AndAlso Value <= LabelTemplateKey.ItemVarName19) Then
+            ElseIf (LabelTemplateKey.ItemVarName00 <= Value AndAlso Value <= LabelTemplateKey.ItemVarName20) Then
                 MyBase.Field = LabelTemplateKey.ItemVarName
                 MyBase.VarId = Value - LabelTemplateKey.ItemVarName00 + 1
             ElseIf (LabelTemplateKey.HistVar01 <= Value AndAlso Value <= LabelTemplateKey.HistVar10) Then

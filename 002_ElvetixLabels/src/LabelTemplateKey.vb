@@ -207,4 +207,59 @@ Public Enum LabelTemplateKey
 
     'Kiosk Related
     <LabelTemplateKeyAttribute("KioskPrintQueueId", "KioskPrintQueueId")> KioskPrintQueueId = 1000
+
+    ''' <summary>
+    ''' Other names for the members above: the numbered ranges LabelField reads (ItemVar00 is
+    ''' ItemVar1, HistVar01 is HistVar1, DestinationRecipVar00 is RecipVar1), and the names the
+    ''' designer (GalnoRel) groups its field menu by, each taking a key of the same role. Each
+    ''' repeats its member's attribute, since a shared value may be named by either.
+    ''' </summary>
+    <LabelTemplateKeyAttribute("(ItemVarValue1)")> ItemVar00 = ItemVar1
+    <LabelTemplateKeyAttribute("(ItemVarName1)")> ItemVarName00 = ItemVarName1
+    <LabelTemplateKeyAttribute("(HistVarValue1)")> HistVar01 = HistVar1
+    <LabelTemplateKeyAttribute("(HistVarName1)")> HistVarName01 = HistVarName1
+    <LabelTemplateKeyAttribute("(RecipVarValue1)")> DestinationRecipVar00 = RecipVar1
+    <LabelTemplateKeyAttribute("(RecipVarValue10)")> DestinationRecipVar09 = RecipVar10
+    <LabelTemplateKeyAttribute("(RecipVarName1)")> DestinationRecipVarName00 = RecipVarName1
+    <LabelTemplateKeyAttribute("(RecipVarName10)")> DestinationRecipVarName09 = RecipVarName10
+
+    <LabelTemplateKeyAttribute("(ItemImageValue) Snapshot", "Asset.Snapshot")> CustomerSnapshot = Image_Snapshot
+    <LabelTemplateKeyAttribute("(ItemImageValue) Signature", "Asset.Signature")> CustomerSignature = Image_Signature
+    <LabelTemplateKeyAttribute("(ItemVarValue", "Asset.ItemVar{0}.Value")> ItemVariables = ItemVar
+    <LabelTemplateKeyAttribute("(ItemVarName", "Elvetix.ItemVar{0}.Name")> ItemVariableNames = ItemVarName
+    <LabelTemplateKeyAttribute("(HistVarValue", "Asset.HistoryVar{0}.Value")> HistVariables = HistVar
+    <LabelTemplateKeyAttribute("(HistVarName", "Elvetix.HistoryVar{0}.Name")> HistVariableNames = HistVarName
+    <LabelTemplateKeyAttribute("(RecipVarValue", "Asset.Destination.RecipVar{0}")> DestRecipVars = DestinationRecipVar
+    <LabelTemplateKeyAttribute("(RecipVarName", "Elvetix.RecipVar{0}.Name")> RecipVariableNames = RecipVarName
+    <LabelTemplateKeyAttribute("(OwnerRecipVarValue", "Asset.Owner.RecipVar{0}")> OwnerRecipVars = OwnerRecipVar
+    <LabelTemplateKeyAttribute("(CurrentRecipVarValue", "Asset.Current.RecipVar{0}")> CurrentRecipVars = CurrentRecipVar
+
+    ' A new barcode's field.
+    <LabelTemplateKeyAttribute("(ItemValue) ItemID", "Asset.Id")> Address = AssetId
+    ' The recipient's name and title.
+    <LabelTemplateKeyAttribute("(RecipientValue) Name", "Asset.Destination.Fullname")> FullName = RecipientName
+    <LabelTemplateKeyAttribute("(RecipientValue) Name", "Asset.Destination.Fullname")> FirstName = RecipientName
+    <LabelTemplateKeyAttribute("(RecipientValue) Name", "Asset.Destination.Fullname")> MiddleName = RecipientName
+    <LabelTemplateKeyAttribute("(RecipientValue) Name", "Asset.Destination.Fullname")> LastName = RecipientName
+    <LabelTemplateKeyAttribute("(RecipientValue) Name", "Asset.Destination.Fullname")> Suffix = RecipientName
+    <LabelTemplateKeyAttribute("(RecipientValue) EmpID", "Asset.Destination.Id")> TitleAbbrv = RecipientEmpId
+    <LabelTemplateKeyAttribute("(RecipientValue) EmpID", "Asset.Destination.Id")> TitleDesc = RecipientEmpId
+    ' The current holder.
+    <LabelTemplateKeyAttribute("(ItemValue) CurrentID", "Asset.Current.Id")> Company_Code = CurrentId
+    <LabelTemplateKeyAttribute("(ItemValue) CurrentFullName", "Asset.Current.Fullname")> Company_Name = CurrentFullName
+    <LabelTemplateKeyAttribute("(ItemValue) CurrentFirstName", "Asset.Current.FirstName")> Department_Code = CurrentFirstName
+    <LabelTemplateKeyAttribute("(ItemValue) CurrentLastName", "Asset.Current.LastName")> Department_Name = CurrentLastName
+    <LabelTemplateKeyAttribute("(ItemValue) CurrentEmailAddress", "Asset.Current.EmailAddress")> Location = CurrentEmailAddress
+    ' The destination.
+    <LabelTemplateKeyAttribute("(ItemValue) DestinationID", "Asset.Destination.Id")> Dest_Address1 = DestinationId
+    <LabelTemplateKeyAttribute("(ItemValue) DestinationEmailAddress", "Asset.Destination.EmailAddress")> Dest_Address2 = DestinationEmailAddress
+    <LabelTemplateKeyAttribute("(ItemValue) DestinationLastName", "Asset.Destination.LastName")> DestDepartmentName = DestinationLastName
+    <LabelTemplateKeyAttribute("(ItemValue) DestinationFirstName", "Asset.Destination.FirstName")> DestCompanyName = DestinationFirstName
+    <LabelTemplateKeyAttribute("(ItemValue) DestinationName", "Asset.Destination.Fullname")> Dest_Location = DestinationName
+    ' The owner.
+    <LabelTemplateKeyAttribute("(ItemValue) OwnerID", "Asset.Owner.Id")> Owner_Address1 = OwnerId
+    <LabelTemplateKeyAttribute("(ItemValue) OwnerEmailAddress", "Asset.Owner.EmailAddress")> Owner_Address2 = OwnerEmailAddress
+    <LabelTemplateKeyAttribute("(ItemValue) OwnerLastName", "Asset.Owner.LastName")> OwnerDepartmentName = OwnerLastName
+    <LabelTemplateKeyAttribute("(ItemValue) OwnerFirstName", "Asset.Owner.FirstName")> OwnerCompanyName = OwnerFirstName
+    <LabelTemplateKeyAttribute("(ItemValue) OwnerName", "Asset.Owner.Fullname")> OwnerLocation = OwnerName
 End Enum

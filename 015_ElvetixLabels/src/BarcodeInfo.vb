@@ -20,8 +20,8 @@ Public Class BarcodeInfo
     ''' </summary>
     Private _bIsDirty As Boolean = True
     Private _barcodeType As BarcodeType
-    Private _barcodeData As String
-    Private _alternateText As String
+    Private _barcodeData As String = String.Empty
+    Private _alternateText As String = String.Empty
     Private _bShowText As Boolean
     Private _rotateAngle As Short
     Private _barcodeTextFont As Font

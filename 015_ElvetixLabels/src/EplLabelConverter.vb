@@ -73,24 +73,24 @@ Public Module EplLabelConverter
                 ' Codabar is sent with the same symbology code as Code 128. A type not listed
                 ' here matches no case below and produces no command.
                 Select Case bc.BarcodeType
-                    Case BarcodeType.Codabar, BarcodeType.Code128
+                    Case Elvetix.Labels.BarcodeType.Codabar, Elvetix.Labels.BarcodeType.Code128
                         barcodeType = "1"
                         multiplier = "2"
 
-                    Case BarcodeType.PDF417
+                    Case Elvetix.Labels.BarcodeType.PDF417
                         barcodeType = "P"
 
-                    Case BarcodeType.QR_Code
+                    Case Elvetix.Labels.BarcodeType.QR_Code
                         barcodeType = "Q"
 
-                    Case BarcodeType.CODE_39
+                    Case Elvetix.Labels.BarcodeType.CODE_39
                         barcodeType = "A"
 
                 End Select
 
 
                 Select Case bc.BarcodeType
-                    Case BarcodeType.Codabar, BarcodeType.Code128
+                    Case Elvetix.Labels.BarcodeType.Codabar, Elvetix.Labels.BarcodeType.Code128
                         Dim humanReadable As String = "N"
                         If bc.BarcodeShowText Then
                             humanReadable = "B"
@@ -113,7 +113,7 @@ Public Module EplLabelConverter
                         sb.Append("""") : sb.Append(bcText) : sb.Append("""") 'data to print
                         sb.AppendLine()
 
-                    Case BarcodeType.PDF417
+                    Case Elvetix.Labels.BarcodeType.PDF417
                         'Create PDF417 barcode
                         sb.Append("b") 'bar code
                         sb.Append(ptdots.X) : sb.Append(",")
@@ -125,7 +125,7 @@ Public Module EplLabelConverter
                         sb.Append("""") : sb.Append(bcText) : sb.Append("""") 'data to print
                         sb.AppendLine()
 
-                    Case BarcodeType.QR_Code, BarcodeType.CODE_39
+                    Case Elvetix.Labels.BarcodeType.QR_Code, Elvetix.Labels.BarcodeType.CODE_39
                         sb.Append("b") 'bar code
                         sb.Append(ptdots.X) : sb.Append(",")
                         sb.Append(ptdots.Y) : sb.Append(",")
@@ -322,7 +322,7 @@ Public Module EplLabelConverter
                 'Copy the bits in this line to the master byte array.
                 Array.Copy(line, 0, bits, index, line.Length)
                 ' Increment the Scan0 index to the beginning of the next line of pixels.
-                Scan0 = New IntPtr(Scan0.ToInt32() + bmpData.Stride)
+                Scan0 = New IntPtr(Scan0.ToInt64() + bmpData.Stride)
                 index += line.Length
             Next
             bytesPerLine = numBytesInLine

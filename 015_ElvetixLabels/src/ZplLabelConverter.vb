@@ -428,7 +428,7 @@ DrawRectangle:
 				' Every bit is flipped, and ^GF prints a dot for each set bit.
 				InvertByteArrayInPlace(tempHexArray)
 				Array.Copy(tempHexArray, 0, tempArray, index, tempHexArray.Length)
-				scan0 = New IntPtr(scan0.ToInt32() + data.Stride)
+				scan0 = New IntPtr(scan0.ToInt64() + data.Stride)
 				index += tempHexArray.Length
 			Next
 

@@ -35,7 +35,7 @@ Namespace Data
 						barcodeComponent.Text = entry.Text
 					End If
 					' A non-numeric barcode type falls back to Code128.
-					If TalriTia.Core.StringEx.IsNumeric(entry.bcType) Then
+					If StringEx.IsNumeric(entry.bcType) Then
 						barcodeComponent.BarcodeType = CType(Convert.ToInt32(entry.bcType), BarcodeType)
 					Else
 						barcodeComponent.BarcodeType = BarcodeType.Code128
