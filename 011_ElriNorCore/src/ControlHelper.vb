@@ -26,4 +26,18 @@ Public Module ControlHelper
             SetAllControlFonts(ctrl.Controls, f)
         Next
     End Sub
+
+    ''' <summary>
+    ''' The child controls of parent that are of type T, and with recursive their children too.
+    ''' </summary>
+    Public Function GetControlsOfType(Of T As Control)(ByVal parent As Control, ByVal recursive As Boolean) As List(Of T)
+        Return TalriTia.Windows.Forms.ControlUtils.FindControlsOfType(Of T)(parent, recursive)
+    End Function
+
+    ''' <summary>
+    ''' The form that holds ctl, or Nothing when it is on none.
+    ''' </summary>
+    Public Function GetParentForm(ByVal ctl As Control) As Form
+        Return ctl.FindForm()
+    End Function
 End Module

@@ -796,6 +796,11 @@ Public Module ZenneRixData
 
 #Region "Get Flags"
 
+    ''' <summary>
+    ''' The access function a user needs to add, edit or delete alerts.
+    ''' </summary>
+    Public Const AddElementEvent As ZenneRixAccessFunctions = ZenneRixAccessFunctions.Flags
+
     Private Function GetFlags(flagType As Flags.FlagType, refId As String) As DataSet
         Return IntraDesktopServiceProxy.Instance.Service.GetFlags(flagType, refId)
     End Function
@@ -977,6 +982,13 @@ Public Module ZenneRixData
 
     Public Function ProcessServerSideAdvRelAction(actionId As Integer, hshVarValues As Dictionary(Of String, String)) As DataSet
         Return IntraDesktopServiceProxy.Instance.Service.ProcessServerSideAdvRelAction(actionId, hshVarValues)
+    End Function
+
+    ''' <summary>
+    ''' The same server-side action, always sent over the web API whichever transport the proxy prefers.
+    ''' </summary>
+    Public Function ProcessServerSideAdvRelActionViaWebApi(actionId As Integer, hshVarValues As Dictionary(Of String, String)) As DataSet
+        Return IntraDesktopServiceProxy.Instance.Services(IntraServiceClientType.Web).Invoke().ProcessServerSideAdvRelAction(actionId, hshVarValues)
     End Function
 
 #End Region
@@ -1323,13 +1335,13 @@ Public Module ZenneRixData
         Return rows(0)
     End Function
 
-    Public Function GetScreenLayout(layoutId As Integer) As IntraLayoutManager.IntraLayout
+    Public Function GetScreenLayout(layoutId As Integer) As ElvetixLayoutManager.ElvetixLayout
         'Read the datarow containing the record from the datatable.
         Dim row As DataRow = GetScreenLayoutDataRow(layoutId)
-        Dim layout As IntraLayoutManager.IntraLayout = Nothing
+        Dim layout As ElvetixLayoutManager.ElvetixLayout = Nothing
 
         If row IsNot Nothing Then
-            Dim reader As New IntraLayoutManager.IntraLayoutXmlReader()
+            Dim reader As New ElvetixLayoutManager.ElvetixLayoutXmlReader()
             Dim slr As New Elvetix.Contracts.Data.ScreenLayouts.ScreenLayoutRecord(row)
             ' Only the first layout in the XML is used. Name and Description come from the row,
             ' overriding whatever the XML holds.
@@ -1349,7 +1361,7 @@ Public Module ZenneRixData
         Return _dsScreenLayouts
     End Function
 
-    Public Function GetScreenLayoutNames(screen As IntraLayoutManager.LayoutType) As Dictionary(Of Integer, String)
+    Public Function GetScreenLayoutNames(screen As ElvetixLayoutManager.LayoutType) As Dictionary(Of Integer, String)
         ' A screen value of Nothing is the enum's zero value and yields Nothing. No matching rows
         ' also yields Nothing rather than an empty dictionary. A Layout_ID repeated among the
         ' matches makes Add throw.
@@ -1383,7 +1395,7 @@ Public Module ZenneRixData
         Return Nothing
     End Function
 
-    Public Function AddScreenLayout(layoutId As Integer?, layout As IntraLayoutManager.IntraLayout, screenType As IntraLayoutManager.LayoutType) As Integer
+    Public Function AddScreenLayout(layoutId As Integer?, layout As ElvetixLayoutManager.ElvetixLayout, screenType As ElvetixLayoutManager.LayoutType) As Integer
         ' Returns -1 when no layouts are loaded; nothing is sent to the server in that case.
         If _dsScreenLayouts Is Nothing Then Return -1
 
@@ -1399,7 +1411,7 @@ Public Module ZenneRixData
 
         Dim bytes As Byte() = Nothing
 
-        Dim writer As New IntraLayoutManager.IntraLayoutXmlWriter(sw)
+        Dim writer As New ElvetixLayoutManager.ElvetixLayoutXmlWriter(sw)
         writer.WriteLayout(layout, screenType, Nothing)
 
         sw.Flush()

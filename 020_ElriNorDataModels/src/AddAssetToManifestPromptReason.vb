@@ -4,4 +4,5 @@ Public Enum AddAssetToManifestPromptReason
     ''' Same name as an InvalidManifestAddAssetReason member, but the enums are separate types.
     ''' </summary>
     ExternalCarrierRequiredPrompt
+    ExternalCarrierUnspecified = ExternalCarrierRequiredPrompt
 End Enum

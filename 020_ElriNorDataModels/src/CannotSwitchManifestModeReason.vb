@@ -4,4 +4,5 @@ Public Enum CannotSwitchManifestModeReason
     ''' </summary>
     None
     AssetsAlreadyInManifest
+    ManifestNotEmpty = AssetsAlreadyInManifest
 End Enum

@@ -37,7 +37,7 @@ Public MustInherit Class ElvetixVar
         Get
             ' Emptiness is judged on the overridable Value, so derived classes are tested on
             ' their own value source.
-            Return TalriTia.Core.Convert2.IsEmpty(Me.Value) = False
+            Return Elvetix.Core.Utilities.Convert2.IsEmpty(Me.Value) = False
         End Get
     End Property
     ''' <summary>

@@ -43,4 +43,17 @@ Public Enum InvalidManifestAddAssetReason
 
     SingleItemModeViolated
 
+    ' The advanced relationship that must run first belongs to another screen or lacks its
+    ' prefix; a label that had to print on add failed.
+    RequiredAdvarAtWrongScreen
+    RequiredAdvarPrefix
+    ZebraLabelPrintFailed
+    ' A BeforeAddAssetToManifest handler cancelled the add.
+    Cancelled
+
+    ' Other names the screens use for the members above.
+    NoStatusSpecified = StatusRequired
+    NewItemsNotAllowed = NewItemsProbibited
+    ExistingItemsNotAllowed = ExistingItemsProhibitied
+
 End Enum

@@ -26,6 +26,13 @@ Public Enum InvalidManifestSubmitReason
     '    "Signature required" Stat: BadArgument))
 
     PhotoRequired
+
+    ' Other names the screens use for the members above.
+    NoAssets = NoAssetsToSubmit
+    NoRecipientOrLocation = NoRecipientSelected
+    MissingRequiredItemVar = ItemVarRequired
+    MissingRequiredSignature = SignatureRequired
+    MissingRequiredPhoto = PhotoRequired
     '    "Photo Required in settings but not found in manifest", Stat: BadArgument))
 
 End Enum

@@ -18,7 +18,7 @@ Public Class ItemVar
 End Class
 
 Partial Public Class ItemVarCollection
-    Inherits IntraVarCollection(Of ItemVar)
+    Inherits ElvetixVarCollection(Of ItemVar)
 
     Public Sub New(owner As Asset, itemVarProperties As Dictionary(Of Integer, IntraVarShared))
         MyBase.New(20)

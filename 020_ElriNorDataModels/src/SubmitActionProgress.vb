@@ -11,4 +11,11 @@ Public Enum SubmitActionProgress
     RunningReceiveManifestReport
     OpeningManifestReport
     Completed
+
+    ' Other names the screens use for the steps above.
+    SubmittingParentManifest = Started
+    SubmittingSubAsset = SubmittingAsset
+    PrintingSubAssetLabel = PrintingLabel
+    RenderingManifestReport = RunningReceiveManifestReport
+    RenderingManifestReportFromService = OpeningManifestReport
 End Enum

@@ -8,4 +8,10 @@ Public Enum SubmitErrorReason
     FileUploadCommError
     Cancelled
     PurchaseOrderSubmitError
+
+    ' Other names the screens use for the members above.
+    FailedSubmit = AssetSubmitError
+    Exception = FileUploadError
+    ServiceException = FileUploadCommError
+    NoError = None
 End Enum

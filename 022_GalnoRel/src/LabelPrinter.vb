@@ -153,7 +153,7 @@ Public Module LabelPrinter
         Implements ILabelDataLoader
 
         Public Function GetAssetPhoto(photoId As String) As Drawing.Image Implements ILabelDataLoader.GetAssetPhoto
-            Dim ftResult = Elvetix.Desktop.WebClient.Legacy.Clients.IntraDesktopServiceWebClient.Instance.DownloadFile(photoId, Nothing)
+            Dim ftResult = Elvetix.Desktop.WebClient.Legacy.Clients.ElvetixDesktopServiceWebClient.Instance.DownloadFile(photoId, Nothing)
 
             If ftResult IsNot Nothing Then
                 ' The cast requires the downloaded content to be a MemoryStream.

@@ -93,7 +93,7 @@ Public Class LabelSelectionControl
         e.Layout.Override.CellClickAction = CellClickAction.RowSelect
         ' Without delete, rows get no selectors and cannot be selected, only activated.
         If Not _bAllowDelete Then
-            e.Layout.Override.RowSelectors = DefaultableBoolean.False
+            e.Layout.Override.RowSelectors = Infragistics.Win.DefaultableBoolean.False
             e.Layout.Override.SelectTypeRow = SelectType.None
         End If
 
