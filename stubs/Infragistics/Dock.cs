@@ -45,6 +45,7 @@ namespace Infragistics.Win.UltraWinDock
         internal DockablePanesCollection(DockableGroupPane owner) { this.owner = owner; }
         public override DockablePaneBase Add(DockablePaneBase pane) { pane.Parent = owner; base.Add(pane); owner.Manager?.Arrange(); return pane; }
         public override void Insert(int index, DockablePaneBase pane) { pane.Parent = owner; base.Insert(index, pane); owner.Manager?.Arrange(); }
+        public void Insert(DockablePaneBase pane, int index) { Insert(index, pane); }
         public override void Remove(DockablePaneBase pane) { base.Remove(pane); owner.Manager?.Arrange(); }
     }
 
@@ -66,7 +67,7 @@ namespace Infragistics.Win.UltraWinDock
         public DockAreaPane(DockedLocation location, Guid id) : this(location) { Key = id.ToString(); }
         public override UltraDockManager Manager => OwnerManager;
         public DockedLocation DockedLocation { get; set; }
-        public DockAreaPane DockedBefore { get; set; }
+        public Guid DockedBefore { get; set; }
     }
 
     /// <summary>A pane showing one control; it can be closed, shown, unpinned (then shown only while flown out) and pinned.</summary>

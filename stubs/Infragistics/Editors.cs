@@ -271,6 +271,7 @@ namespace Infragistics.Win.UltraWinEditors
         ValueList valueList;
         bool syncing;
         object dataSource;
+        object freeValue; // a set value that is in no item: kept while the text still shows it
 
         public UltraComboEditor() : this(new ComboBox { DropDownStyle = ComboBoxStyle.DropDown }) { }
         UltraComboEditor(ComboBox combo) : base(combo)
@@ -352,6 +353,7 @@ namespace Infragistics.Win.UltraWinEditors
                 if (CheckedMode) { var l = valueList.ValueListItems.Where(i => i.CheckState == CheckState.Checked).Select(i => i.DataValue).ToList(); return l.Count == 0 ? null : l; }
                 var item = combo.SelectedItem as ValueListItem;
                 if (item != null) return item.DataValue;
+                if (freeValue != null && combo.Text == Convert.ToString(freeValue)) return freeValue;
                 return combo.Text == "" ? null : combo.Text;
             }
             set
@@ -370,6 +372,7 @@ namespace Infragistics.Win.UltraWinEditors
                 if (found != null) combo.SelectedItem = found;
                 else
                 {
+                    freeValue = value is DBNull ? null : value;
                     combo.SelectedIndex = -1;
                     if (combo.DropDownStyle != ComboBoxStyle.DropDownList) combo.Text = value == null || value is DBNull ? "" : Convert.ToString(value);
                 }

@@ -9,7 +9,14 @@ namespace Infragistics.Win.UltraWinGrid
     public enum CellClickAction { Default, Edit, RowSelect, CellSelect, EditAndSelectText }
     public enum SelectType { Default, None, Single, Extended, SingleAutoDrag, ExtendedAutoDrag }
     public enum PerformAutoSizeType { None, VisibleRows, AllRowsInBand, AllRowsInColumn }
-    public enum ColumnStyle { Default, Edit, EditButton, CheckBox, TriStateCheckBox, DropDown, DropDownList, DropDownValidate, Button, DropDownCalendar, Date, DateTime, Time, URL, Integer, Double, Currency, Image, FormattedText }
+    public enum ColumnStyle { Default, Edit, EditButton, CheckBox, TriStateCheckBox, DropDown, DropDownList, DropDownValidate, Button, DropDownCalendar, Date, DateTime, Time, URL, Integer, Double, Currency, Image, FormattedText, ImageWithShadow, DoubleWithSpin, DoublePositive, DateTimeWithoutDropDown }
+    /// <summary>
+    /// The grid's ButtonDisplayStyle, as a VB module member: VB files that import both Infragistics.Win and
+    /// Infragistics.Win.UltraWinGrid still find Infragistics.Win.ButtonDisplayStyle (the type of the columns'
+    /// property) without ambiguity; the values convert by number (Always, OnMouseEnter are the same).
+    /// </summary>
+    [Microsoft.VisualBasic.CompilerServices.StandardModule]
+    public static class GridButtonDisplayStyle { public enum ButtonDisplayStyle { Always, OnMouseEnter, OnCellActivate, OnRowActivate } }
     public enum HeaderClickAction { Default, Select, SortSingle, SortMulti, ExternalSortSingle, ExternalSortMulti }
     public enum RowSizing { Default, Fixed, Free, AutoFixed, AutoFree, Synchronized }
     public enum UltraGridAction { EnterEditMode, ExitEditMode, BelowCell, AboveCell, NextRow, PrevRow, NextCell, PrevCell, FirstRowInGrid, LastRowInGrid, ToggleCheckbox, CommitRow, DeleteRows, ActivateCell, EnterEditModeAndDropdown, ToggleDropdown, UndoCell }

@@ -307,6 +307,7 @@ namespace Infragistics.Win.UltraWinGrid
         public int SelStart { get; set; }
         public int SelLength { get; set; }
         public bool IsDataCell => Row.IsDataRow;
+        public bool IsFilterRowCell => Row.IsFilterRow;
         public bool DroppedDown { get; set; }
         public bool CanEnterEditMode => Activation == Activation.AllowEdit && IsDataCell;
         public bool IsInEditMode => (Grid as UltraGrid)?.IsInEditMode(this) ?? false;

@@ -46,6 +46,22 @@ namespace Infragistics.Win.UltraWinTree
         IEnumerator IEnumerable.GetEnumerator() { return list.GetEnumerator(); }
     }
 
+    /// <summary>The tree's root nodes; a key finds the node anywhere in the tree (keys are unique in a tree), else null.</summary>
+    public class TreeNodesCollection : IEnumerable<UltraTreeNode>
+    {
+        readonly TreeNodeCollection nodes;
+        internal TreeNodesCollection(TreeNodeCollection nodes) { this.nodes = nodes; }
+        public int Count => nodes.Count;
+        public UltraTreeNode this[int index] => nodes[index] as UltraTreeNode;
+        public UltraTreeNode this[string key] => nodes.Find(key, true).OfType<UltraTreeNode>().FirstOrDefault();
+        public void AddRange(UltraTreeNode[] range) { nodes.AddRange(range); }
+        public UltraTreeNode Add(UltraTreeNode node) { nodes.Add(node); return node; }
+        public void Clear() { nodes.Clear(); }
+        public static implicit operator TreeNodeCollection(TreeNodesCollection c) { return c.nodes; }
+        public IEnumerator<UltraTreeNode> GetEnumerator() { return nodes.OfType<UltraTreeNode>().GetEnumerator(); }
+        IEnumerator IEnumerable.GetEnumerator() { return GetEnumerator(); }
+    }
+
     public class SelectEventArgs : EventArgs
     {
         public SelectEventArgs(SelectedNodesCollection newSelections) { NewSelections = newSelections; }
@@ -62,7 +78,8 @@ namespace Infragistics.Win.UltraWinTree
         public new event SelectEventHandler AfterSelect;
         public SelectedNodesCollection SelectedNodes => new SelectedNodesCollection(SelectedNode is UltraTreeNode ? new[] { (UltraTreeNode)SelectedNode } : new UltraTreeNode[0]);
         public UltraTreeNode ActiveNode { get => SelectedNode as UltraTreeNode; set => SelectedNode = value; }
-        public UltraTreeNode GetNodeByKey(string key) { return Nodes.Find(key, true).OfType<UltraTreeNode>().FirstOrDefault(); }
+        public UltraTreeNode GetNodeByKey(string key) { return Nodes[key]; }
+        public new TreeNodesCollection Nodes => new TreeNodesCollection(base.Nodes);
         protected override void OnAfterSelect(TreeViewEventArgs e) { base.OnAfterSelect(e); AfterSelect?.Invoke(this, new SelectEventArgs(SelectedNodes)); }
         UIElement HitTestElement(Point p)
         {
