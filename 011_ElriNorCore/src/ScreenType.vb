@@ -5,4 +5,5 @@ Public Enum ScreenType As Integer
     Receive = 0
     Sort = 1
     ToDo = 2
+    ToDos = ToDo
 End Enum

@@ -477,8 +477,9 @@ namespace Infragistics.Win.UltraWinEditors
             }
         }
         protected override object EditorValue { get => Value; set => Value = value; }
-        public object MinValue { get => Boxed(box.Minimum); set => box.Minimum = Convert.ToDecimal(value); }
-        public object MaxValue { get => Boxed(box.Maximum); set => box.Maximum = Convert.ToDecimal(value); }
+        // Setting a bound raises no ValueChanged (the value is checked when the user leaves the editor).
+        public object MinValue { get => Boxed(box.Minimum); set { syncing = true; try { box.Minimum = Convert.ToDecimal(value); } finally { syncing = false; } } }
+        public object MaxValue { get => Boxed(box.Maximum); set { syncing = true; try { box.Maximum = Convert.ToDecimal(value); } finally { syncing = false; } } }
         public object SpinIncrement { get => box.Increment; set => box.Increment = Convert.ToDecimal(value); }
         public ButtonDisplayStyle SpinButtonDisplayStyle { get; set; }
         public string FormatString { get; set; }

@@ -105,7 +105,7 @@ namespace Infragistics.Win.UltraWinGrid
                 try
                 {
                     var key = ListName(boundList);
-                    var band0 = FindBand(old, key) ?? FindBand(layout.BandsSerializer.ToList(), key) ?? old.FirstOrDefault() ?? layout.BandsSerializer.FirstOrDefault() ?? new UltraGridBand(key, -1);
+                    var band0 = FindBand(old, key) ?? FindBand(layout.BandsSerializer.ToList(), key) ?? old.FirstOrDefault(b => b != layout.Placeholder) ?? layout.BandsSerializer.FirstOrDefault() ?? old.FirstOrDefault() ?? new UltraGridBand(key, -1);
                     band0.Key = key;
                     AddBand(band0, null, null, new PropertyDescriptor[0], old, 0);
                     notifier = boundList as IBindingList;
@@ -114,6 +114,7 @@ namespace Infragistics.Win.UltraWinGrid
                 }
                 finally { binding = false; }
             }
+            if (layout.Bands.Count == 0) layout.Bands.Add(old.FirstOrDefault() ?? new UltraGridBand("", -1));
             Rows.List.Clear();
             ActiveRow = null;
             RebuildRows(false);
@@ -354,7 +355,7 @@ namespace Infragistics.Win.UltraWinGrid
                 active = value;
                 if (activeCell != null && activeCell.Row != value) activeCell = null;
                 if (value != null) { for (var p = value.ParentRow; p != null; p = p.ParentRow) if (!p.Expanded) { p.Expanded = true; if (p is UltraGridGroupByRow) RememberExpanded((UltraGridGroupByRow)p); } }
-                AfterRowActivate?.Invoke(this, EventArgs.Empty);
+                if (value != null) AfterRowActivate?.Invoke(this, EventArgs.Empty); // only when a row becomes active
                 ToViewCurrent();
             }
         }

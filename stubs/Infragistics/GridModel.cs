@@ -70,7 +70,9 @@ namespace Infragistics.Win.UltraWinGrid
             Grid = grid;
             Bands = new BandsCollection(this);
             BandsSerializer = new BandsCollection(this);
+            Bands.Add(Placeholder = new UltraGridBand("", -1)); // band 0 exists before any data is bound
         }
+        internal readonly UltraGridBand Placeholder;
         public UltraGridBase Grid { get; }
         public BandsCollection Bands { get; }
         public BandsCollection BandsSerializer { get; }
@@ -100,7 +102,8 @@ namespace Infragistics.Win.UltraWinGrid
         public int InterBandSpacing { get; set; } = 10;
 
         public void PerformAutoResizeColumns(bool sizeHiddenColumns, PerformAutoSizeType type) { foreach (var b in Bands) b.PerformAutoResizeColumns(sizeHiddenColumns, type); }
-        public void Reset() { Bands.Clear(); BandsSerializer.Clear(); Override.Reset(); }
+        /// <summary>Puts the layout's settings back to defaults; the bands of the bound data stay.</summary>
+        public void Reset() { BandsSerializer.Clear(); Override.Reset(); foreach (var b in Bands) b.Override.Reset(); }
 
         /// <summary>Writes the column settings of every band (keys, captions, hidden, widths, positions, sorting, filters) as XML.</summary>
         public void Save(Stream stream, PropertyCategories categories)

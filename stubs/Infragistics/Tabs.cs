@@ -148,7 +148,9 @@ namespace Infragistics.Win.UltraWinTabControl
             {
                 header.TabPages.Clear();
                 foreach (var t in Tabs.Where(t => t.Visible)) header.TabPages.Add(new TabPage(t.Text ?? t.Key) { Tag = t, ToolTipText = t.ToolTipText });
-                if (selected == null || !selected.Visible) { var first = Tabs.FirstOrDefault(t => t.Visible); if (first != null && first != selected) { syncing = false; SelectedTab = first; syncing = true; } }
+                // The first selection (none yet) is quiet: no SelectedTabChanging/Changed events.
+                if (selected == null) { selected = Tabs.FirstOrDefault(t => t.Visible); if (selected != null) ShowSelected(); }
+                else if (!selected.Visible) { var first = Tabs.FirstOrDefault(t => t.Visible); if (first != null && first != selected) { syncing = false; SelectedTab = first; syncing = true; } }
                 foreach (TabPage p in header.TabPages) if (p.Tag == selected) header.SelectedTab = p;
             }
             finally { syncing = false; }

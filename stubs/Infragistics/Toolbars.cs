@@ -60,7 +60,7 @@ namespace Infragistics.Win.UltraWinToolbars
     public class AppearancesLarge : AppearancesSmall { }
 
     /// <summary>What all instances of a tool share; a change shows at once on every menu or toolbar item of the tool.</summary>
-    public class SharedProps
+    public class SharedProps : Infragistics.Shared.SubObjectBase
     {
         string caption, toolTip; bool enabled = true, visible = true; Shortcut shortcut;
         internal ToolBase Tool;
@@ -71,7 +71,6 @@ namespace Infragistics.Win.UltraWinToolbars
         public bool Visible { get => visible; set { visible = value; Changed(); } }
         public string ToolTipText { get => toolTip; set { toolTip = value; Changed(); } }
         public Shortcut Shortcut { get => shortcut; set { shortcut = value; Changed(); } }
-        public object Tag { get; set; }
         public string Category { get; set; }
         public string DescriptionOnMenu { get; set; }
         public string CustomizerCaption { get; set; }
@@ -525,8 +524,8 @@ namespace Infragistics.Win.UltraWinToolbars
         public bool LockToolbars { get; set; }
         public int ShowFullMenusDelay { get; set; }
         public bool ShowQuickCustomizeButton { get; set; }
-        public DefaultableBoolean UseLargeImagesOnMenu { get; set; }
-        public DefaultableBoolean UseLargeImagesOnToolbar { get; set; }
+        public bool UseLargeImagesOnMenu { get; set; }
+        public bool UseLargeImagesOnToolbar { get; set; }
         public DefaultableBoolean UseFlatMode { get; set; }
         public DefaultableBoolean UseOsThemes { get; set; }
         public bool UseAppStyling { get; set; } = true;
@@ -570,13 +569,14 @@ namespace Infragistics.Win.UltraWinToolbars
         public void SetContextMenuUltra(Control control, string key)
         {
             if (string.IsNullOrEmpty(key)) { control.ContextMenuStrip = null; return; }
-            var popup = (PopupMenuTool)Tools[key];
             var cms = new ContextMenuStrip();
             cms.Items.Add("...");
             cms.Opening += (s, e) =>
             {
                 cms.Items.Clear();
-                if (!OnBeforeToolDropdown(popup)) { e.Cancel = true; return; }
+                // The tool is looked up when the menu opens: no menu while the manager has none of that key.
+                var popup = Tools.Exists(key) ? Tools[key] as PopupMenuTool : null;
+                if (popup == null || !OnBeforeToolDropdown(popup)) { e.Cancel = true; return; }
                 FillItems(cms.Items, popup.Tools, true);
                 e.Cancel = cms.Items.Count == 0;
             };

@@ -241,11 +241,13 @@ namespace ElriNor.StandinServer
             return col;
         }
 
-        /// <summary>Recipients as the client's table: the RecipientRecord columns plus RecipVar1..n.</summary>
+        /// <summary>Recipients as the client's table: the RecipientRecord columns plus RecipVar1..10 (and any seeded var above).</summary>
         public DataTable RecipientTable(IEnumerable<RecipientRecord> recipients)
         {
             var t = Table("Recipients", "EmpID", "FullName", "FirstName", "LastName", "EmailAddress", "Dynamic:int", "TimeZone", "Download:int", "Status:int");
-            foreach (var v in Seed.RecipVars) t.Columns.Add("RecipVar" + v.Id, typeof(string));
+            // The client reads RecipVar1..RecipVar10 always (empty where no such var is seeded).
+            for (int i = 1; i <= 10; i++) t.Columns.Add("RecipVar" + i, typeof(string));
+            foreach (var v in Seed.RecipVars) if (!t.Columns.Contains("RecipVar" + v.Id)) t.Columns.Add("RecipVar" + v.Id, typeof(string));
             foreach (var r in recipients)
             {
                 var row = t.NewRow();

@@ -32,7 +32,16 @@ namespace Elvetix.Desktop.WebClient.Legacy.Clients
         /// </summary>
         public ZenneRixUserPrincipal AuthenticateUser(ZenneRixClientInfo clientInfo)
         {
-            return DesktopClientRequests.AuthenticateUser(Client, clientInfo);
+            try
+            {
+                return DesktopClientRequests.AuthenticateUser(Client, clientInfo);
+            }
+            catch (System.Net.WebException webEx)
+            {
+                // A 401 with a Code becomes an IntraAuthenticationException, as for the management console.
+                IntraManagementServiceWebClient.ThrowIntraAuthenticationException(webEx);
+                throw;
+            }
         }
 
         /// <summary>

@@ -68,7 +68,7 @@ namespace Elvetix.Desktop.WebClient.Legacy.Clients
         /// the parse failure in a plain Exception whose inner exception is webEx. For anything else
         /// it returns, and the caller must rethrow.
         /// </summary>
-        private static void ThrowIntraAuthenticationException(WebException webEx)
+        internal static void ThrowIntraAuthenticationException(WebException webEx)
         {
             try
             {

@@ -30,10 +30,14 @@ namespace Elvetix.Core.Vars
         [EnumMember] Id,
         [EnumMember] Fd,
         [EnumMember] Cy,
+        [EnumMember] Link,
         Str = String,
         Num = Int32,
         Ck = Boolean,
-        Ref = Recipient
+        Ref = Recipient,
+        BitFlag = Boolean,
+        AlphaString = String,
+        Numeric = Int32
     }
 
     /// <summary>Whether a value list is a fixed list or filled from the values used.</summary>

@@ -16,6 +16,8 @@ namespace Elvetix.Contracts.Data.Asset
         public byte[] ImageData { get; set; }
         [DataMember]
         public string ID { get; set; }
+        /// <summary>Other name of IntraImageType (not a data member of its own).</summary>
+        public IntraImageType ElvetixImageType { get { return IntraImageType; } set { IntraImageType = value; } }
     }
 
     /// <summary>

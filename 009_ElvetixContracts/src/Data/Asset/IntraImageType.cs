@@ -18,6 +18,7 @@ namespace Elvetix.Contracts.Data.Asset
         [EnumMember]
         Signature = 2,
         [EnumMember]
-        ScreenLayout = 3
+        ScreenLayout = 3,
+        LayoutData = ScreenLayout
     }
 }

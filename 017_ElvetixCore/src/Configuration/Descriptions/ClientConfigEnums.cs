@@ -68,7 +68,9 @@ namespace Elvetix.Core.Configuration.Settings
 	{
 		None = 0,
 		Audio = 1,
-		MessageBox = 2
+		MessageBox = 2,
+		Sound = Audio,
+		Popup = MessageBox
 	}
 
 	public enum CarrierRelRequirementType
