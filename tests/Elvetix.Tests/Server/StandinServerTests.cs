@@ -52,9 +52,9 @@ namespace Elvetix.Tests.Server
             Assert.True(principal.Identity.IsAuthenticated);
             Assert.False(string.IsNullOrEmpty(principal.ZenneRixUserIdentity.SessionId));
 
-            var ex = Assert.Throws<WebException>(() => Client("clerk", "wrong").AuthenticateUser(new ZenneRixClientInfo()));
-            Assert.Equal(HttpStatusCode.Unauthorized, ((HttpWebResponse)ex.Response).StatusCode);
-            Assert.Equal("Invalid Username or password", ex.GetProtocolErrorResponseMessage());
+            var ex = Assert.Throws<IntraAuthenticationException>(() => Client("clerk", "wrong").AuthenticateUser(new ZenneRixClientInfo()));
+            Assert.Equal(Elvetix.Contracts.Data.Security.IntraAuthenticationStatus.InvalidCredentials, ex.AuthenticationFailureReason);
+            Assert.Equal("Invalid Username or password", ex.Message);
         }
 
         [Fact]
