@@ -1,4 +1,4 @@
-Imports System.Configuration 'ApplicationSettingsBase class
+Imports ApplicationSettingsBase = System.Configuration.ApplicationSettingsBase 'ApplicationSettingsBase class
 Imports TalriTia.Core
 Imports Elvetix.Core
 Imports Elvetix.Core.Configuration
@@ -92,6 +92,7 @@ Public Class Main
         ' screen are set up first, so they stay active either way.
         Try
             AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf AssemblyResolver
+            AddHandler AppDomain.CurrentDomain.UnhandledException, AddressOf CurrentDomain_UnhandledException
 
             If ZenneRixUiHelper.UseNewTheme = True Then
                 AppStartupSplashScreen.ShowSplashScreen(ZenneRixUiHelper.ThemeColors.Blueish_v8, New Size(334, 394))
@@ -230,9 +231,9 @@ Public Class Main
         End If
 
         'keep track of the profile selected (if user successfully logged in)
-        Main.ProfileName = _MainLoginForm.ProfileName
-        Main.Profile = _MainLoginForm.Profile
-        ZenneRixData.ProfileName = Main.ProfileName
+        ProfileName = _MainLoginForm.ProfileName
+        Profile = _MainLoginForm.Profile
+        ZenneRixData.ProfileName = ProfileName
 
         _MainLoginForm.Dispose()
 
@@ -241,7 +242,7 @@ Public Class Main
         Else
             ' On cancel the profile name is cleared in both places, so no stale profile stays
             ' active.
-            Main.ProfileName = ""
+            ProfileName = ""
             ZenneRixData.ProfileName = ""
             Return False
         End If
@@ -294,7 +295,7 @@ Public Class Main
 
             'Instantiate main form instance and begin processing
             frm_Main = New MainForm()
-            Win.UI.IntraLayoutManager.IntraLayoutManager.MainForm = frm_Main
+            Win.UI.ElvetixLayoutManager.ElvetixLayoutManager.MainForm = frm_Main
             Cursor.Current = Cursors.Default
             ' Blocks until the main form closes.
             Application.Run(frm_Main)

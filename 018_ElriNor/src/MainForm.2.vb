@@ -13,7 +13,7 @@ Partial Public Class MainForm
 	Private intraScreensToolbar As UltraToolbar = Nothing
 	Private _ignoreToolClickCount As Integer = 0
 
-	Friend WithEvents IntraToolbarManager As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager = New Infragistics.Win.UltraWinToolbars.UltraToolbarsManager
+	Friend WithEvents IntraToolbarManager As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager
 	Friend WithEvents IntraStatusBar As Infragistics.Win.UltraWinStatusBar.UltraStatusBar
 
 	''' <summary>
@@ -25,6 +25,8 @@ Partial Public Class MainForm
 
 		'This call is required by the Windows Form Designer.
 		InitializeComponent()
+		IntraToolbarManager = ElvetixToolbarManager
+		IntraStatusBar = ElvetixStatusBar
 
 		ZenneRixUiHelper.ApplyControlTheme(Me)
 		Font = Core.GlobalLibrary.UserFont

@@ -79,7 +79,7 @@ Partial Public Class MainForm
     Private Sub UpdateToolbarEnabledState()
         ' While the layout is unlocked, every tool is disabled and the method returns early. The
         ' role and mode checks only run once the layout is locked again.
-        If Elvetix.Core.Win.UI.IntraLayoutManager.IntraLayoutManager.IsLayoutUnlocked Then
+        If Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixLayoutManager.IsLayoutUnlocked Then
             Me.receiveButtonTool.SharedProps.Enabled = False
             Me.sortButtonTool.SharedProps.Enabled = False
             Me.toDoButtonTool.SharedProps.Enabled = False

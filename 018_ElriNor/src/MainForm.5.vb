@@ -417,14 +417,14 @@ Partial Public Class MainForm
         toDosWindowTool = New StateButtonTool("ToDosWindow")
         ' Each window toggle carries its SpeedConsoleWindows value in Tag rather than in its key
         ' or caption.
-        toDosWindowTool.SharedProps.Tag = SpeedConsoleWindows.ToDosWindow
+        toDosWindowTool.SharedProps.Tag = SpeedConsoleWindows.ToDos
         toDosWindowTool.SharedProps.Caption = ResourceValuesContext.Instance.GetString("todos")
         toDosWindowTool.SharedProps.AppearancesLarge.Appearance.Image = ZenneRixUiHelper.SelectImage(SharedResourceHelper.ToDo_Dark_20x20, SharedResourceHelper.ToDo_Dark_HighContrast_20x20)
         ' Hidden from the start, even though it is still placed in the Window menu below.
         toDosWindowTool.SharedProps.Visible = False
 
         itemVarsWindowTool = New StateButtonTool("ItemVarsWindow")
-        itemVarsWindowTool.SharedProps.Tag = SpeedConsoleWindows.ItemVarsWindow
+        itemVarsWindowTool.SharedProps.Tag = SpeedConsoleWindows.ItemVars
         itemVarsWindowTool.SharedProps.Caption = ResourceValuesContext.Instance.GetString("item_variables")
         itemVarsWindowTool.SharedProps.AppearancesLarge.Appearance.Image = UI.ThemeIconHelper.MainMenuDropDown_Icon("{mao-inventory-2}", 0)
         itemVarsWindowTool.SharedProps.AppearancesLarge.HotTrackAppearance.Image = UI.ThemeIconHelper.MainMenuDropDown_HotTracked_Icon("{mao-inventory-2}", 0)
@@ -434,19 +434,19 @@ Partial Public Class MainForm
 
         Dim historyVarsWindowTool = New StateButtonTool("HistoryVarsWindow")
         historyVarsWindowTool.SharedProps.Caption = ResourceValuesContext.Instance.GetString("history_variables")
-        historyVarsWindowTool.SharedProps.Tag = SpeedConsoleWindows.HistoryVarsWindow
+        historyVarsWindowTool.SharedProps.Tag = SpeedConsoleWindows.HistoryVars
         historyVarsWindowTool.CustomizedDisplayStyle = ToolDisplayStyle.ImageAndText
         historyVarsWindowTool.SharedProps.AppearancesLarge.Appearance.Image = UI.ThemeIconHelper.MainMenuDropDown_Icon("{mao-event-note}", 0)
         historyVarsWindowTool.SharedProps.AppearancesLarge.HotTrackAppearance.Image = UI.ThemeIconHelper.MainMenuDropDown_HotTracked_Icon("{mao-event-note}", 0)
 
         Dim flagsWindowTool = New StateButtonTool("FlagsWindow")
-        flagsWindowTool.SharedProps.Tag = SpeedConsoleWindows.FlagsWindow
+        flagsWindowTool.SharedProps.Tag = SpeedConsoleWindows.Flags
         flagsWindowTool.SharedProps.Caption = ResourceValuesContext.Instance.GetString("alerts")
         flagsWindowTool.SharedProps.AppearancesLarge.Appearance.Image = UI.ThemeIconHelper.MainMenuDropDown_Icon("{mar-flag}", 0)
         flagsWindowTool.SharedProps.AppearancesLarge.HotTrackAppearanceOnMenu.Image = UI.ThemeIconHelper.MainMenuDropDown_HotTracked_Icon("{mar-flag}", 0)
 
         Dim SignatureWindowTool = New StateButtonTool("SignatureWindow")
-        SignatureWindowTool.SharedProps.Tag = SpeedConsoleWindows.SignatureWindow
+        SignatureWindowTool.SharedProps.Tag = SpeedConsoleWindows.Signature
         SignatureWindowTool.SharedProps.Caption = ResourceValuesContext.Instance.GetString("signature")
         ' The size argument here is -1, unlike the 0 passed for the other window toggles. Keep
         ' whatever value the icon helper expects rather than copying it from a neighbouring tool.
@@ -454,22 +454,20 @@ Partial Public Class MainForm
         SignatureWindowTool.SharedProps.AppearancesLarge.HotTrackAppearanceOnMenu.Image = UI.ThemeIconHelper.MainMenuDropDown_HotTracked_Icon("{far-signature}", -1)
 
         Dim PhotoWindowTool = New StateButtonTool("PhotoWindow")
-        PhotoWindowTool.SharedProps.Tag = SpeedConsoleWindows.PhotoWindow
+        PhotoWindowTool.SharedProps.Tag = SpeedConsoleWindows.Snapshot
         PhotoWindowTool.SharedProps.Caption = ResourceValuesContext.Instance.GetString("snapshot")
         PhotoWindowTool.SharedProps.AppearancesLarge.Appearance.Image = UI.ThemeIconHelper.MainMenuDropDown_Icon("{fas-camera}", -1)
         PhotoWindowTool.SharedProps.AppearancesLarge.HotTrackAppearanceOnMenu.Image = UI.ThemeIconHelper.MainMenuDropDown_HotTracked_Icon("{fas-camera}", -1)
 
         Dim attachmentsWindowTool = New StateButtonTool("AttachmentsWindow")
-        ' The Tag holds the window this toggle stands for. Here the key and caption say
-        ' attachments but the Tag is RelatedItemsWindow, so any code that reads the Tag sees this
-        ' tool as that window.
-        attachmentsWindowTool.SharedProps.Tag = SpeedConsoleWindows.RelatedItemsWindow
+        ' The Tag holds the window this toggle stands for.
+        attachmentsWindowTool.SharedProps.Tag = SpeedConsoleWindows.Attachments
         attachmentsWindowTool.SharedProps.Caption = ResourceValuesContext.Instance.GetString("attachments")
         attachmentsWindowTool.SharedProps.AppearancesLarge.Appearance.Image = UI.ThemeIconHelper.MainMenuDropDown_Icon("{far-paperclip}", -1)
         attachmentsWindowTool.SharedProps.AppearancesLarge.HotTrackAppearanceOnMenu.Image = UI.ThemeIconHelper.MainMenuDropDown_HotTracked_Icon("{far-paperclip}", -1)
 
         Dim CarriersWindowTool = New StateButtonTool("CarriersWindow")
-        CarriersWindowTool.SharedProps.Tag = SpeedConsoleWindows.CarriersWindow
+        CarriersWindowTool.SharedProps.Tag = SpeedConsoleWindows.Carrier
         CarriersWindowTool.SharedProps.Caption = ResourceValuesContext.Instance.GetString("carriers")
         CarriersWindowTool.SharedProps.AppearancesLarge.Appearance.Image = UI.ThemeIconHelper.MainMenuDropDown_Icon("{fas-truck}", -1)
         CarriersWindowTool.SharedProps.AppearancesLarge.HotTrackAppearanceOnMenu.Image = UI.ThemeIconHelper.MainMenuDropDown_HotTracked_Icon("{fas-truck}", -1)

@@ -24,6 +24,7 @@ Partial Public Class MainForm
         ' then done once when both resume.
         Me.MainForm_Fill_Panel.SuspendLayout()
         Me.IntraMainPanel = New MainPanel()
+        Me.ElvetixMainPanel = Me.IntraMainPanel
         Me.IntraMainPanel.Location = New System.Drawing.Point(0, 0)
         Me.IntraMainPanel.Dock = System.Windows.Forms.DockStyle.Fill
         Me.MainForm_Fill_Panel.Controls.Add(IntraMainPanel)

@@ -297,11 +297,11 @@ Partial Public Class MainForm
         ' The wait cursor is reset in Finally, even when toggling fails.
         Cursor.Current = Cursors.WaitCursor
         Try
-            If Not Elvetix.Core.Win.UI.IntraLayoutManager.IntraLayoutManager.IsLayoutUnlocked Then
+            If Not Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixLayoutManager.IsLayoutUnlocked Then
                 ' The designer style library is loaded before the layout is unlocked.
                 ZenneRixUiHelper.LoadScreenDesignerModeStyleLibrary()
 
-                Elvetix.Core.Win.UI.IntraLayoutManager.IntraLayoutManager.UnlockLayout()
+                Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixLayoutManager.UnlockLayout()
 
                 Dim instanceCaption As Infragistics.Win.UltraWinToolbars.ToolBase = Me.IntraToolbarManager.Tools("ToggleScreenDesigner")
 
@@ -322,7 +322,7 @@ Partial Public Class MainForm
                 ' The designer toolbar is hidden before the layout is locked.
                 Me.intraScreensToolbar.Tools.Item(Me.screenDesignerTool.Key).InstanceProps.Visible = Infragistics.Win.DefaultableBoolean.False
 
-                Elvetix.Core.Win.UI.IntraLayoutManager.IntraLayoutManager.LockLayout(keepChanges)
+                Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixLayoutManager.LockLayout(keepChanges)
 
                 Dim instanceCaption As Infragistics.Win.UltraWinToolbars.ToolBase = Me.IntraToolbarManager.Tools("ToggleScreenDesigner")
                 instanceCaption.SharedProps.Caption = Intra.Resources.Core.ResourceValuesContext.Instance.GetString("start_screen_designer")

@@ -412,7 +412,7 @@ Partial Public Class MainForm
             End If
 
             'cleanup
-            Elvetix.Core.Win.UI.IntraLayoutManager.IntraLayoutManager.LockLayout(False)
+            Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixLayoutManager.LockLayout(False)
             e.Cancel = False
         End If
 

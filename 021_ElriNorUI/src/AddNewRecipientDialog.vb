@@ -24,10 +24,10 @@ Public Partial Class AddNewRecipientDialog
       Me.txtEmailAddress.AccessibleName = "Email Address"
       ' start adding all recipient vars
       '    initialize the recip vars textbox list
-      Dim recipVars As Vars.IntraVarDescriptionCollection = ZenneRixData.GetRecipVars()
+      Dim recipVars As Vars.ElvetixVarDescriptionCollection = ZenneRixData.GetRecipVars()
       ' Counts only enabled vars, so their rows stay contiguous in layoutRecipVars.
       Dim intPositionCounter As Integer = 0
-      For Each Var As Vars.IntraVarDescription In recipVars
+      For Each Var As Vars.ElvetixVarDescription In recipVars
          If Var.Enabled Then
             Dim txt As New Infragistics.Win.UltraWinEditors.UltraTextEditor
             txt.Name = "txtRecipVar" & Var.Id.ToString

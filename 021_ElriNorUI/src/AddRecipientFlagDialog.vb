@@ -22,7 +22,7 @@ Partial Public Class AddRecipientFlagDialog
         Me.cboRecipient.DisplayLayout.NewColumnLoadStyle = Infragistics.Win.UltraWinGrid.NewColumnLoadStyle.Hide
         Me.cboRecipient.DisplayLayout.ScrollStyle = Infragistics.Win.UltraWinGrid.ScrollStyle.Immediate
 
-        Me.Icon = Drawing.Icon.FromHandle(SharedResourceHelper.Flag_Recipient_Small.GetHicon())
+        Me.Icon = Drawing.Icon.FromHandle(DirectCast(SharedResourceHelper.Flag_Recipient_Small, Bitmap).GetHicon())
 
         Dim table = ElriNor.Core.ZenneRixData.GetRecipients()
         Me.cboRecipient.DataSource = table

@@ -327,9 +327,9 @@ Public Module AdvRelProcessor
           Dim varId As Integer = var.Id
 
           Select Case var.VarType
-            Case Elvetix.Core.Vars.IntraVarType.ItemVar
+            Case Elvetix.Core.Vars.ElvetixVarType.ItemVar
               input = New AdvRelSourceField(AdvRelSourceFields.ItemVariable, varId)
-            Case Elvetix.Core.Vars.IntraVarType.HistVar
+            Case Elvetix.Core.Vars.ElvetixVarType.HistoryVar
               input = New AdvRelSourceField(AdvRelSourceFields.HistoryVariable, varId)
           End Select
       End Select
@@ -941,7 +941,7 @@ Public Module AdvRelProcessor
 
     Dim poNumber As String = action.ProcessAction()
 
-    Dim po As Elvetix.Contracts.Data.PurchaseOrders.PurchaseOrderRecord = Elvetix.Desktop.WebClient.Legacy.Proxies.IntraDesktopServiceProxy.Instance.Service.GetPurchaseOrder(poNumber)
+    Dim po As Elvetix.Contracts.Data.PurchaseOrders.PurchaseOrderRecord = Elvetix.Desktop.WebClient.Legacy.Proxies.ElvetixDesktopServiceProxy.Instance.Service.GetPurchaseOrder(poNumber)
 
     ' If no purchase order is found for the number, the current purchase order is cleared.
     If po IsNot Nothing Then
@@ -1250,13 +1250,13 @@ Public Module AdvRelProcessor
     Dim machineName As String = System.Net.Dns.GetHostName()
 
     Dim hshItemVars As New Dictionary(Of Integer, String)
-    Dim itemVars As Elvetix.Core.Vars.IntraVarDescriptionCollection = ZenneRixData.GetItemVars()
+    Dim itemVars As Elvetix.Core.Vars.ElvetixVarDescriptionCollection = ZenneRixData.GetItemVars()
     For Each var In itemVars
       hshItemVars.Add(var.Id, var.Name)
     Next
 
     Dim hshHistVars As New Dictionary(Of Integer, String)
-    Dim histVars As Elvetix.Core.Vars.IntraVarDescriptionCollection = ZenneRixData.GetHistoryVars()
+    Dim histVars As Elvetix.Core.Vars.ElvetixVarDescriptionCollection = ZenneRixData.GetHistoryVars()
     For Each var In histVars
       hshHistVars.Add(var.Id, var.Name)
     Next

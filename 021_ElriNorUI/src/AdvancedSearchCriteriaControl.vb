@@ -386,11 +386,11 @@ Public Class AdvancedSearchCriteriaControl
                 ' to the full operator list.
                 If lsItemVars.Contains([field].VarId.Value) Then
                     Select Case lsItemVars.Item([field].VarId.Value).ValueType
-                        Case Vars.IntraVarValueType.BitFlag
+                        Case Vars.ElvetixVarValueType.BitFlag
                             Return vlBinaryComparison
-                        Case Vars.IntraVarValueType.AlphaString
+                        Case Vars.ElvetixVarValueType.AlphaString
                             Return vlStringComparison
-                        Case Vars.IntraVarValueType.Date, Vars.IntraVarValueType.DateTime, Vars.IntraVarValueType.Time
+                        Case Vars.ElvetixVarValueType.Date, Vars.ElvetixVarValueType.DateTime, Vars.ElvetixVarValueType.Time
                             Return vlDateComparison
                     End Select
                 End If
@@ -446,10 +446,10 @@ Public Class AdvancedSearchCriteriaControl
                     ' type, including Time, reads DataValue. The display text always comes from
                     ' DisplayText.
                     Select Case thisIntraVar.ValueType
-                        Case Vars.IntraVarValueType.Int32
+                        Case Vars.ElvetixVarValueType.Int32
                             value = rowItemVarValue.Row("DataValue_INT")
-                        Case Vars.IntraVarValueType.Date,
-                        Vars.IntraVarValueType.DateTime
+                        Case Vars.ElvetixVarValueType.Date,
+                        Vars.ElvetixVarValueType.DateTime
                             value = rowItemVarValue.Row("DataValue_DATETIME")
                         Case Else
                             value = rowItemVarValue.Row("DataValue")
@@ -540,7 +540,7 @@ Public Class AdvancedSearchCriteriaControl
         End Get
     End Property
 
-    Public Property Criteria As SearchCriteria
+    Public Property Criteria As SearchCriteria Implements ISearchCriteriaControl.Criteria
         Get
             Return AdvancedSearchCriteria
         End Get

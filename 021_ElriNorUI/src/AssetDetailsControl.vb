@@ -1084,12 +1084,12 @@ Partial Public Class AssetDetailsControl
         If (imageLinks IsNot Nothing) AndAlso (imageLinks.Count > 0) Then
             ' Only the first link whose type is "signature" (any case) is downloaded as the
             ' signature. Every other link is treated as a snapshot.
-            Dim signatureLink = imageLinks.Where(Function(link) String.Equals(link.IntraFileType, "signature", StringComparison.OrdinalIgnoreCase)).FirstOrDefault()
+            Dim signatureLink = imageLinks.Where(Function(link) String.Equals(link.ElvetixFileType, "signature", StringComparison.OrdinalIgnoreCase)).FirstOrDefault()
             If signatureLink IsNot Nothing Then
                 _imageDownloader.Add(signatureLink.Link, signatureLink)
             End If
 
-            Dim snapshots = imageLinks.Where(Function(link) Not String.Equals(link.IntraFileType, "signature", StringComparison.OrdinalIgnoreCase))
+            Dim snapshots = imageLinks.Where(Function(link) Not String.Equals(link.ElvetixFileType, "signature", StringComparison.OrdinalIgnoreCase))
             For Each link In snapshots
                 _imageDownloader.Add(link.Link, link)
             Next
@@ -1389,16 +1389,16 @@ Partial Public Class AssetDetailsControl
                 ' Indexes the item var list by var id, so each row's ID must be a key there.
                 Dim valueType = ZenneRixData.GetItemVars()(id).ValueType
                 Select Case valueType
-                    Case Elvetix.Core.Vars.IntraVarValueType.Boolean
+                    Case Elvetix.Core.Vars.ElvetixVarValueType.Boolean
                         cellValue.Style = ColumnStyle.DropDownList
                         cellValue.ValueList = _vlBoolean
-                    Case Elvetix.Core.Vars.IntraVarValueType.DateTime
+                    Case Elvetix.Core.Vars.ElvetixVarValueType.DateTime
                         Dim editor = New UltraDateTimeEditor()
                         editor.FormatString = System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern
                         cellValue.EditorComponent = editor
-                    Case Elvetix.Core.Vars.IntraVarValueType.Numeric
+                    Case Elvetix.Core.Vars.ElvetixVarValueType.Numeric
                         cellValue.Style = ColumnStyle.DateTime
-                    Case Elvetix.Core.Vars.IntraVarValueType.Link
+                    Case Elvetix.Core.Vars.ElvetixVarValueType.Link
                         cellValue.Style = ColumnStyle.ImageWithShadow
                     Case Else 'case string
                         ' With predefined values the style is DropDown, not DropDownList, so text
@@ -1627,7 +1627,7 @@ Partial Public Class AssetDetailsControl
             Return DirectCast(ItemDetailTabStrip.SelectedTab.Tag, DetailTab)
         End Get
         Set(value As DetailTab)
-            For Each tab In ItemDetailTabStrip.Tabs
+            For Each tab As Infragistics.Win.UltraWinTabControl.UltraTab In ItemDetailTabStrip.Tabs
                 If DirectCast(tab.Tag, DetailTab) = value Then
                     tab.Selected = True
                     Exit For

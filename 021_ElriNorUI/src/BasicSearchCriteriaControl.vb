@@ -72,7 +72,7 @@ Public Class BasicSearchCriteriaControl
 
     End Property
 
-    Public Property Criteria As SearchCriteria
+    Public Property Criteria As SearchCriteria Implements ISearchCriteriaControl.Criteria
         Get
             Return BasicSearchCriteria
         End Get

@@ -35,7 +35,7 @@ Public Class FenvivikPoLineItemControl
         ' InitializeLayout use the same id.
         Dim iGridControl As New IntraGridControl(GridID.Order, Me.gridLineItems)
         iGridControl.FriendlyName = ResourceValuesContext.Instance.GetString("po_line_item_grid")
-        Elvetix.Core.Win.UI.IntraLayoutManager.IntraLayoutManager.Grids.Add(iGridControl)
+        Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixLayoutManager.Grids.Add(iGridControl)
     End Sub
 
     Private Sub CleanupResources()
@@ -394,7 +394,7 @@ Public Class FenvivikPoLineItemControl
         If Not _gridLayoutProperties Is Nothing Then
             ' Applied last so the saved widths and positions win over the hard-coded defaults
             ' above. After ClearGridLayout this is skipped and only the defaults apply.
-            Elvetix.Core.Win.UI.IntraLayoutManager.IntraLayoutManager.Grids(GridID.Order).ApplyProperties(_gridLayoutProperties)
+            Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixLayoutManager.Grids(GridID.Order).ApplyProperties(_gridLayoutProperties)
         End If
 
     End Sub

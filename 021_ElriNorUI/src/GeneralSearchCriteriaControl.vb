@@ -390,7 +390,7 @@ Public Class GeneralSearchCriteriaControl
 
     End Function
 
-    Public Property Criteria() As SearchCriteria
+    Public Property Criteria() As SearchCriteria Implements ISearchCriteriaControl.Criteria
         Get
             Return GeneralSearchCriteria
         End Get

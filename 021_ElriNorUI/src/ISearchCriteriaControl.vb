@@ -9,5 +9,6 @@ Public Interface ISearchCriteriaControl
     ReadOnly Property SearchType() As SearchType
     Function IsValidSearch(bShowMessage As Boolean) As Boolean
     Sub OnShow()
+    Property Criteria As SearchCriteria
 #End Region
 End Interface

@@ -6,8 +6,9 @@ Public Class IntraOptionDialog
     Public Enum NodeSelectType
         System
         Intra
+        None
     End Enum
-    Dim oIntra As UI.IntraOptions
+    Dim oIntra As UI.ElvetixOptions
     Dim oLabel As UI.LabelOptions
     Dim oPostSort As PostSortOptions
     Dim oSignature As SignatureOptions
@@ -73,7 +74,7 @@ Public Class IntraOptionDialog
         'Setup The option panels
         Me.SuspendLayout()
         Me.HolderPanel.SuspendLayout()
-        oIntra = New UI.IntraOptions
+        oIntra = New UI.ElvetixOptions
         oIntra.Dock = DockStyle.Fill
         oIntra.Hide()
         oLabel = New UI.LabelOptions

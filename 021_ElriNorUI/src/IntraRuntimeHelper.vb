@@ -265,7 +265,7 @@ Public Module IntraRuntimeHelper
         Dim retVal As RecipientRecord = Nothing
 
         'Get the recipient variables.
-        Dim vars As Elvetix.Core.Vars.IntraVarDescriptionCollection = ZenneRixData.GetRecipVars()
+        Dim vars As Elvetix.Core.Vars.ElvetixVarDescriptionCollection = ZenneRixData.GetRecipVars()
         Dim duplicateRecipientCondition As New DuplicateRecipientCondition()
         duplicateRecipientCondition.ProfileId = ZenneRixUserPrincipal.Current.ZenneRixUserIdentity.ProfileID
 
@@ -361,7 +361,7 @@ Public Module IntraRuntimeHelper
         If reportId.HasValue Then
             internalReportId = reportId.Value
 
-            Dim report As ReportDefinitionView = ZenneRixData.GetReportDetails(internalReportId)
+            Dim report As DataRow = ZenneRixData.GetReportDetails(internalReportId)
             'Check to see if the report was found.
             If report Is Nothing Then
                 ' A report id that GetReportDetails cannot find falls back to the built-in

@@ -158,13 +158,13 @@ Public Class LabelOptions
         ' default value is blank
         ' give the first entry the highlighted (underline) appearance
         Dim defaultItem As ValueListItem = cboPrinterSort.ValueList.ValueListItems.Add("", ResourceValuesContext.Instance.GetString("default", New Object() {}) & " (" & displayDefaultPrinterName & ")")
-        defaultItem.Appearance.FontData.Underline = DefaultableBoolean.True
+        defaultItem.Appearance.FontData.Underline = Infragistics.Win.DefaultableBoolean.True
 
         defaultItem = cboPrinterRecUpd.ValueList.ValueListItems.Add("", ResourceValuesContext.Instance.GetString("default", New Object() {}) & " (" & displayDefaultPrinterName & ")")
-        defaultItem.Appearance.FontData.Underline = DefaultableBoolean.True
+        defaultItem.Appearance.FontData.Underline = Infragistics.Win.DefaultableBoolean.True
 
         defaultItem = cboPrinterRecipient.ValueList.ValueListItems.Add("", ResourceValuesContext.Instance.GetString("default", New Object() {}) & " (" & displayDefaultPrinterName & ")")
-        defaultItem.Appearance.FontData.Underline = DefaultableBoolean.True
+        defaultItem.Appearance.FontData.Underline = Infragistics.Win.DefaultableBoolean.True
 
         ' All three combos list the default entry first, then the installed printers in the same
         ' order.

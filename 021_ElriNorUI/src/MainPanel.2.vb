@@ -98,6 +98,7 @@ Partial Public Class MainPanel
         lblMode.Appearance.ForeColor = ZenneRixUiHelper.ThemeColors.DarkishBlue_v8
 
         AddHandler ReceiveSortControlPanel.RecipLocSelectionControl1.FocusNextControl, AddressOf RecipLocSelectionControl1_SelectNextControl
+        AddHandler ReceiveSortControlPanel.ReceiveSortToolbarsManager.ToolClick, AddressOf ReceiveSortToolbarsManager_ToolClick
         AddHandler AdvRelProcessor.SetValueListAction, AddressOf AdvRelProcess_SetValueListAction
         AddHandler AdvRelProcessor.PerformManifestAction, AddressOf AdvRelProcess_PerformManifestAction
         AddHandler MainPanelDockManager.PaneDisplayed, AddressOf MainPanelDockManager_PaneDisplayed
@@ -120,14 +121,14 @@ Partial Public Class MainPanel
         If ZenneRixUiHelper.UseNewTheme Then
             nullTextAppearance.BackColor = Color.FromArgb(247, 211, 209)
             nullTextAppearance.ForeColor = ZenneRixUiHelper.ThemeColors.Dark_Gray
-            nullTextAppearance.FontData.Italic = DefaultableBoolean.True
+            nullTextAppearance.FontData.Italic = Infragistics.Win.DefaultableBoolean.True
             nullTextAppearance.TextHAlign = HAlign.Center
             nullTextAppearance.BorderColor = ZenneRixUiHelper.ThemeColors.Black
         Else
             nullTextAppearance.BackColor = Color.OrangeRed
             nullTextAppearance.BackColor2 = Color.Orange
             nullTextAppearance.BackGradientStyle = GradientStyle.Vertical
-            nullTextAppearance.FontData.Bold = DefaultableBoolean.True
+            nullTextAppearance.FontData.Bold = Infragistics.Win.DefaultableBoolean.True
             nullTextAppearance.ForeColor = Color.Black
             nullTextAppearance.TextHAlign = HAlign.Center
         End If

@@ -415,7 +415,7 @@ Partial Public Class MainPanel
 
     End Sub
 
-    Private Sub MainPanel_Click(sender As Object, e As EventArgs) Handles Me.Click
+    Private Sub MainPanel_Click(sender As Object, e As EventArgs) Handles Me.Click, lblMode.Click
         ' Clicking empty panel area takes focus, so the child editor that had it loses it.
         Me.Select()
     End Sub

@@ -193,42 +193,42 @@ Partial Public Class MainPanel
     Dim hasDefaultLayout As Boolean = False
     Dim loadError As Boolean = False
 
-    Dim layout As IntraLayoutManager.IntraLayout = Nothing
+    Dim layout As Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixLayout = Nothing
 
     Select Case mode
       Case Contracts.Data.Asset.DesktopClientProcessType.Receive
-        If IntraLayoutManager.IntraLayoutManager.ReceiveLayout IsNot Nothing Then
+        If Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixLayoutManager.ReceiveLayout IsNot Nothing Then
           hasDefaultLayout = False
-          layout = IntraLayoutManager.IntraLayoutManager.ReceiveLayout
+          layout = Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixLayoutManager.ReceiveLayout
         Else
           hasDefaultLayout = True
           ' loadError is passed by reference and may be set by the helper.
-          layout = ScreenLayoutHelper.GetBaseLayoutWithDefault(IntraLayoutManager.LayoutType.Receive, loadError)
+          layout = ScreenLayoutHelper.GetBaseLayoutWithDefault(Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.LayoutType.Receive, loadError)
         End If
 
       Case Contracts.Data.Asset.DesktopClientProcessType.Sort
-        If IntraLayoutManager.IntraLayoutManager.SortLayout IsNot Nothing Then
+        If Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixLayoutManager.SortLayout IsNot Nothing Then
           hasDefaultLayout = False
-          layout = IntraLayoutManager.IntraLayoutManager.SortLayout
+          layout = Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixLayoutManager.SortLayout
         Else
           hasDefaultLayout = True
-          layout = ScreenLayoutHelper.GetBaseLayoutWithDefault(IntraLayoutManager.LayoutType.Sort, loadError)
+          layout = ScreenLayoutHelper.GetBaseLayoutWithDefault(Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.LayoutType.Sort, loadError)
         End If
 
       Case Contracts.Data.Asset.DesktopClientProcessType.ToDo
-        If IntraLayoutManager.IntraLayoutManager.ToDoLayout IsNot Nothing Then
+        If Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixLayoutManager.ToDoLayout IsNot Nothing Then
           hasDefaultLayout = False
-          layout = IntraLayoutManager.IntraLayoutManager.ToDoLayout
+          layout = Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixLayoutManager.ToDoLayout
         Else
           hasDefaultLayout = True
-          layout = ScreenLayoutHelper.GetBaseLayoutWithDefault(IntraLayoutManager.LayoutType.ToDo, loadError)
+          layout = ScreenLayoutHelper.GetBaseLayoutWithDefault(Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.LayoutType.ToDo, loadError)
         End If
 
     End Select
 
     If layout IsNot Nothing Then
       Try
-        IntraLayoutManager.IntraLayoutManager.ApplyLayout(layout)
+        Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixLayoutManager.ApplyLayout(layout)
 
       Catch ex As Exception
         LoggingHandler.DisplayAndHandleError(ex, "An error occurred while trying to load your layout.  We will now revert to the default layout for this screen.")
@@ -237,16 +237,16 @@ Partial Public Class MainPanel
 
         Select Case mode
           Case Contracts.Data.Asset.DesktopClientProcessType.Receive
-            layout = IntraLayoutManager.IntraLayoutManager.DefaultReceiveLayout
+            layout = Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixLayoutManager.DefaultReceiveLayout
 
           Case Contracts.Data.Asset.DesktopClientProcessType.Sort
-            layout = IntraLayoutManager.IntraLayoutManager.DefaultSortLayout
+            layout = Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixLayoutManager.DefaultSortLayout
 
           Case Contracts.Data.Asset.DesktopClientProcessType.ToDo
-            layout = IntraLayoutManager.IntraLayoutManager.DefaultToDoLayout
+            layout = Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixLayoutManager.DefaultToDoLayout
         End Select
 
-        IntraLayoutManager.IntraLayoutManager.ApplyLayout(layout)
+        Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixLayoutManager.ApplyLayout(layout)
 
         Me.ResumeLayout(True)
       End Try
@@ -551,9 +551,9 @@ Partial Public Class MainPanel
     ' The pane is added to the dock manager before it is registered as a layout dock control.
     Me.MainPanelDockManager.ControlPanes.Add(Me.sigCapDockableControlPane)
 
-    Dim dockControl As New IntraLayoutManager.IntraDockControl(IntraLayoutManager.IntraDockControlID.Signature, Me.sigCapDockableControlPane)
+    Dim dockControl As New Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixDockControl(Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixDockControlID.Signature, Me.sigCapDockableControlPane)
     dockControl.FriendlyName = ResourceValuesContext.Instance.GetString("signature")
-    IntraLayoutManager.IntraLayoutManager.DockControls.Add(dockControl)
+    Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixLayoutManager.DockControls.Add(dockControl)
 
     Return Me.sigCapDockableControlPane
   End Function

@@ -292,19 +292,19 @@ Public Class ManageScreenLayoutsDialog
 			' The group value is the integer Layout_Screen value. Receive maps to the
 			' ReceiveUpdate screen settings. Any other layout type gets only the "Screen: "
 			' prefix, with no name or image.
-			Dim layoutType As IntraLayoutManager.LayoutType = CType(Convert.ToInt32(e.Row.Value), IntraLayoutManager.LayoutType)
+			Dim layoutType As Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.LayoutType = CType(Convert.ToInt32(e.Row.Value), Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.LayoutType)
 
 			Dim sDescription As String = ResourceValuesContext.Instance.GetString("screen") & ": "
 
 			Select Case layoutType
-				Case IntraLayoutManager.LayoutType.Receive
+				Case Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.LayoutType.Receive
 					' Display name of this row
 					sDescription &= ZenneRixData.GetClientSettingsPerScreen(DesktopClientProcessType.ReceiveUpdate).ScreenName
 					DirectCast(e.Row, UltraWinGrid.UltraGridRow).Appearance.Image = Elvetix.Core.Win.UI.SharedResourceHelper.ReceiveButton_Small
-				Case IntraLayoutManager.LayoutType.Sort
+				Case Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.LayoutType.Sort
 					sDescription &= ZenneRixData.GetClientSettingsPerScreen(DesktopClientProcessType.Sort).ScreenName
 					DirectCast(e.Row, UltraWinGrid.UltraGridRow).Appearance.Image = Elvetix.Core.Win.UI.SharedResourceHelper.SortButton_Small
-				Case IntraLayoutManager.LayoutType.ToDo
+				Case Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.LayoutType.ToDo
 					sDescription &= ZenneRixData.GetClientSettingsPerScreen(DesktopClientProcessType.ToDo).ScreenName
 					DirectCast(e.Row, UltraWinGrid.UltraGridRow).Appearance.Image = Elvetix.Core.Win.UI.SharedResourceHelper.ToDoButton_Small
 			End Select
@@ -385,15 +385,15 @@ Public Class ManageScreenLayoutsDialog
 	Private Function IsRowDefaultLayout(row As Infragistics.Win.UltraWinGrid.UltraGridRow) As Boolean
 		If row.IsDataRow Then
 			' Get default layout ID for this screen type
-			Dim layoutScreen = CType(Convert.ToInt32(row.Cells("Layout_Screen").Value), IntraLayoutManager.LayoutType)
+			Dim layoutScreen = CType(Convert.ToInt32(row.Cells("Layout_Screen").Value), Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.LayoutType)
 			Dim nDefaultLayout As Nullable(Of Integer) = Nothing
 
 			Select Case layoutScreen
-				Case IntraLayoutManager.LayoutType.Receive
+				Case Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.LayoutType.Receive
 					nDefaultLayout = ZenneRixData.GetClientSettings.Receive.DefaultScreenLayout
-				Case IntraLayoutManager.LayoutType.Sort
+				Case Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.LayoutType.Sort
 					nDefaultLayout = ZenneRixData.GetClientSettings.Sort.DefaultScreenLayout
-				Case IntraLayoutManager.LayoutType.ToDo
+				Case Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.LayoutType.ToDo
 					nDefaultLayout = ZenneRixData.GetClientSettings.ToDo.DefaultScreenLayout
 			End Select
 
@@ -467,11 +467,11 @@ Public Class ManageScreenLayoutsDialog
 			Dim layoutType = ManageScreenLayoutsHelper.GetLayoutType(layoutsGrid.ActiveRow)
 			ManageScreenLayoutsHelper.CopyLayoutTo(layoutsGrid.ActiveRow, layoutType)
 		ElseIf sToolKey = _copyToReceiveUpdate.Key Then
-			ManageScreenLayoutsHelper.CopyLayoutTo(layoutsGrid.ActiveRow, IntraLayoutManager.LayoutType.Receive)
+			ManageScreenLayoutsHelper.CopyLayoutTo(layoutsGrid.ActiveRow, Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.LayoutType.Receive)
 		ElseIf sToolKey = _copyToSortTool.Key Then
-			ManageScreenLayoutsHelper.CopyLayoutTo(layoutsGrid.ActiveRow, IntraLayoutManager.LayoutType.Sort)
+			ManageScreenLayoutsHelper.CopyLayoutTo(layoutsGrid.ActiveRow, Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.LayoutType.Sort)
 		ElseIf sToolKey = _copyToToDoTool.Key Then
-			ManageScreenLayoutsHelper.CopyLayoutTo(layoutsGrid.ActiveRow, IntraLayoutManager.LayoutType.ToDo)
+			ManageScreenLayoutsHelper.CopyLayoutTo(layoutsGrid.ActiveRow, Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.LayoutType.ToDo)
 		ElseIf sToolKey = _exportLayouts.Key Then
 			' Export
 			If AssertNoErrors("Export this layout") Then
@@ -568,7 +568,7 @@ Public Class ManageScreenLayoutsDialog
 			Dim newDefault As New Nullable(Of Integer)
 			newDefault = Nothing
 
-			Dim layoutType As IntraLayoutManager.LayoutType = ManageScreenLayoutsHelper.GetLayoutType(row)
+			Dim layoutType As Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.LayoutType = ManageScreenLayoutsHelper.GetLayoutType(row)
 
 			Dim bIsRowDefaultLayout As Boolean = IsRowDefaultLayout(row)
 			If bIsRowDefaultLayout Then
@@ -580,11 +580,11 @@ Public Class ManageScreenLayoutsDialog
 			End If
 
 			Select Case layoutType
-				Case IntraLayoutManager.LayoutType.Receive
+				Case Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.LayoutType.Receive
 					ZenneRixData.GetClientSettings().Receive.DefaultScreenLayout = newDefault
-				Case IntraLayoutManager.LayoutType.Sort
+				Case Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.LayoutType.Sort
 					ZenneRixData.GetClientSettings().Sort.DefaultScreenLayout = newDefault
-				Case IntraLayoutManager.LayoutType.ToDo
+				Case Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.LayoutType.ToDo
 					ZenneRixData.GetClientSettings().ToDo.DefaultScreenLayout = newDefault
 			End Select
 

@@ -238,15 +238,15 @@ Public Module ManageScreenLayoutsHelper
 	''' <returns>The bitmap.</returns>
 	Private Function GetImageFromServer(ByVal layoutId As Integer) As Image
 		' Pull the image for this layout directly from the server.
-		Dim nImageDataColl As New Elvetix.Contracts.Data.Asset.ElvetixImageDataCollection()
+		Dim nImageDataColl As New Elvetix.Contracts.Data.Asset.IntraImageDataCollection()
 		' The server is asked for one LayoutData image, keyed by the layout id as a string.
-		nImageDataColl.Add(New Elvetix.Contracts.Data.Asset.ElvetixImageData() With {.ID = layoutId.ToString(), .ElvetixImageType = Elvetix.Contracts.Data.Asset.ElvetixImageType.LayoutData})
-		Dim bmpDataColl As Elvetix.Contracts.Data.Asset.ElvetixImageDataCollection = ZenneRixData.GetImageData(nImageDataColl)
+		nImageDataColl.Add(New Elvetix.Contracts.Data.Asset.IntraImageData() With {.ID = layoutId.ToString(), .ElvetixImageType = Elvetix.Contracts.Data.Asset.IntraImageType.LayoutData})
+		Dim bmpDataColl As Elvetix.Contracts.Data.Asset.IntraImageDataCollection = ZenneRixData.GetImageData(nImageDataColl)
 
 		' The result is looked up by image type. If it is missing or empty, the method returns
 		' Nothing.
-		If bmpDataColl.Contains(Elvetix.Contracts.Data.Asset.ElvetixImageType.LayoutData) Then
-			Dim layoutImageBin As Byte() = bmpDataColl(Elvetix.Contracts.Data.Asset.ElvetixImageType.LayoutData).ImageData
+		If bmpDataColl.Contains(Elvetix.Contracts.Data.Asset.IntraImageType.LayoutData) Then
+			Dim layoutImageBin As Byte() = bmpDataColl(Elvetix.Contracts.Data.Asset.IntraImageType.LayoutData).ImageData
 			If (layoutImageBin IsNot Nothing) AndAlso (layoutImageBin.Length > 0) Then
 				Using ms As New System.IO.MemoryStream(layoutImageBin)
 					Return Image.FromStream(ms)

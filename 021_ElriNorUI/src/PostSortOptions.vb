@@ -38,7 +38,7 @@ Public Class PostSortOptions
         CType(Me.ParentForm, IntraOptionDialog).OptionTree.Nodes("LabelDes").Selected = True
     End Sub
 
-    Private Sub ReportOptionsButton_Click(sender As Object, e As EventArgs)
+    Private Sub ReportOptionsButton_Click(sender As Object, e As EventArgs) Handles ReportLabelOptionsButton.Click
         CType(Me.ParentForm, IntraOptionDialog).OptionTree.Nodes("Reports").Selected = True
     End Sub
 

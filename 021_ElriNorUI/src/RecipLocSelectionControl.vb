@@ -48,7 +48,7 @@ Partial Public Class RecipLocSelectionControl
 
 
   Private _bShowLazyLoadRecipMessage As Boolean = False
-  Private _gridLayoutProperties As IntraLayoutManager.IntraGridProperties
+  Private _gridLayoutProperties As Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixGridProperties
 
   ''' <summary>
   ''' These must match the tab keys set in the designer. They also serve as resource string keys.
@@ -207,7 +207,7 @@ Partial Public Class RecipLocSelectionControl
 
       ' -1 means the current operator is kept. Other values are cast by number, so they apply only
       ' when FilterComparisionOperator defines that number.
-      If (Not act.FilterComparisonType = CType(-1, ActionType.GridFilterComparisonType)) AndAlso (System.Enum.IsDefined(GetType(FilterComparisionOperator), Convert.ToInt32(CType(act.FilterComparisonType, Integer)))) Then
+      If (Not act.FilterComparisonType = CType(-1, ActionType.GridFilterType)) AndAlso (System.Enum.IsDefined(GetType(FilterComparisionOperator), Convert.ToInt32(CType(act.FilterComparisonType, Integer)))) Then
         Dim cfgFilterComparisonType As Infragistics.Win.UltraWinGrid.FilterComparisionOperator = CType(Convert.ToInt32(act.FilterComparisonType), Infragistics.Win.UltraWinGrid.FilterComparisionOperator)
         CType(RecipLocGrid.Rows.FilterRow.Cells(gridColumnName), UltraGridFilterCell).FilterOperator = cfgFilterComparisonType
       End If
@@ -477,7 +477,7 @@ Partial Public Class RecipLocSelectionControl
   Private Sub CaptureGridLayout()
     ' This is called from SelectedTabChanging, before the new data source rebuilds the layout, so
     ' the user's column arrangement can be reapplied. Only the standard views reapply it.
-    _gridLayoutProperties = (New IntraLayoutManager.IntraGridControl(IntraLayoutManager.GridID.Recipient, RecipLocGrid)).CaptureProperties()
+    _gridLayoutProperties = (New Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixGridControl(Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.GridID.Recipient, RecipLocGrid)).CaptureProperties()
   End Sub
 
   Private Sub UpdateFilterOperatorAppearnce(grid As UltraWinGrid.UltraGrid, textColor As Color)
@@ -629,7 +629,7 @@ Partial Public Class RecipLocSelectionControl
     ' and positions set above. The type-column rule below runs last, so it wins over the captured
     ' layout.
     If (_gridLayoutProperties IsNot Nothing) Then
-      IntraLayoutManager.IntraLayoutManager.Grids(IntraLayoutManager.GridID.Recipient).ApplyProperties(_gridLayoutProperties)
+      Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixLayoutManager.Grids(Global.Elvetix.Core.Win.UI.ElvetixLayoutManager.GridID.Recipient).ApplyProperties(_gridLayoutProperties)
     End If
 
     ' The type column shows only on the ALL tab. The people and places tabs each hold a single

@@ -93,7 +93,7 @@ Public Class RecipientInputControl
             Case SearchButtonMode.Search
                 Using selectorForm As RecipientLocationSelectorForm = New RecipientLocationSelectorForm()
                     selectorForm.StartPosition = FormStartPosition.CenterParent
-                    ApplyControlTheme(selectorForm)
+                    Elvetix.Core.Win.UI.ZenneRixUiHelper.ApplyControlTheme(selectorForm)
                     selectorForm.Text = "Select " & txtBox.NullText
                     ' A cancelled dialog leaves EmpId unchanged.
                     If selectorForm.ShowDialog(Me) = DialogResult.OK Then

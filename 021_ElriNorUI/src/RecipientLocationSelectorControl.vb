@@ -296,8 +296,8 @@ Public Class RecipientLocationSelectorControl
         columnPos += 1
         column.Header.VisiblePosition = columnPos
 
-        Dim recipVars As Vars.IntraVarDescriptionCollection = ZenneRixData.GetRecipVars()
-        For Each Var As Vars.IntraVarDescription In recipVars
+        Dim recipVars As Vars.ElvetixVarDescriptionCollection = ZenneRixData.GetRecipVars()
+        For Each Var As Vars.ElvetixVarDescription In recipVars
             ' Each var needs a column named "RecipVar" plus its Id, for example Id 7 gives
             ' "RecipVar7". Disabled vars stay in the layout but hidden.
             column = band.Columns(dt.Columns("RecipVar" & Var.Id.ToString()).ColumnName)

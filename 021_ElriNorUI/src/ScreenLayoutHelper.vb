@@ -16,7 +16,7 @@ Public Module ScreenLayoutHelper
     Public Function GetActiveScreenLayoutId() As Integer?
         Dim iScreenLayoutID As Integer?
 
-        Dim proc As ClientSettings = ZenneRixData.GetClientSettingsPerScreen(AssetManifest.Current.Mode)
+        Dim proc As Elvetix.Core.Configuration.Settings.IClientPerScreenSettings = ZenneRixData.GetClientSettingsPerScreen(AssetManifest.Current.Mode)
         iScreenLayoutID = proc.DefaultScreenLayout
 
         Return iScreenLayoutID
@@ -87,7 +87,7 @@ Public Module ScreenLayoutHelper
     ''' longer exists. The default then comes from the current mode, and ConvertToLayoutType throws
     ''' for any other mode.
     ''' </summary>
-    Public Function GetActiveBaseLayout(ByRef bIsDefault As Boolean) As Win.UI.IntraLayoutManager.IntraLayout
+    Public Function GetActiveBaseLayout(ByRef bIsDefault As Boolean) As Win.UI.ElvetixLayoutManager.ElvetixLayout
         bIsDefault = False
 
         Dim iScreenLayoutID = GetActiveScreenLayoutId()
@@ -108,7 +108,7 @@ Public Module ScreenLayoutHelper
     ''' The layout always comes from the current mode; type only selects the default merged in. A
     ''' saved layout is merged with that default. A default layout is returned without merging.
     ''' </summary>
-    Public Function GetBaseLayoutWithDefault(ByVal type As LayoutType, Optional ByRef bIsDefaultLayout As Boolean = False) As Win.UI.IntraLayoutManager.IntraLayout
+    Public Function GetBaseLayoutWithDefault(ByVal type As LayoutType, Optional ByRef bIsDefaultLayout As Boolean = False) As Win.UI.ElvetixLayoutManager.ElvetixLayout
         bIsDefaultLayout = False
 
         Dim layout As IntraLayout = GetActiveBaseLayout(bIsDefaultLayout)
@@ -124,7 +124,7 @@ Public Module ScreenLayoutHelper
     End Function
 
 
-    Public Function GetActiveBaseLayoutWithDefault(Optional ByRef bIsInitialDefaultLayoutLoaded As Boolean = False) As Win.UI.IntraLayoutManager.IntraLayout
+    Public Function GetActiveBaseLayoutWithDefault(Optional ByRef bIsInitialDefaultLayoutLoaded As Boolean = False) As Win.UI.ElvetixLayoutManager.ElvetixLayout
         Return GetBaseLayoutWithDefault(ConvertToLayoutType(AssetManifest.Current.Mode), bIsInitialDefaultLayoutLoaded)
     End Function
 
@@ -145,7 +145,7 @@ Public Module ScreenLayoutHelper
     ''' <summary>
     ''' Gets the current base layout as specified in the global client settings, defaulting to the pre-set default layout for the given screen ID.
     ''' </summary>
-    Public Function GetBaseLayout(ByVal type As LayoutType) As Win.UI.IntraLayoutManager.IntraLayout
+    Public Function GetBaseLayout(ByVal type As LayoutType) As Win.UI.ElvetixLayoutManager.ElvetixLayout
         ' The default flag is discarded.
         Return GetBaseLayout(type, Nothing)
     End Function
@@ -153,7 +153,7 @@ Public Module ScreenLayoutHelper
     ''' <summary>
     ''' Gets the current base layout as specified in the global client settings, defaulting to the pre-set default layout for the given screen ID.
     ''' </summary>
-    Public Function GetBaseLayout(ByVal type As LayoutType, ByRef bIsDefaultLayout As Boolean) As Win.UI.IntraLayoutManager.IntraLayout
+    Public Function GetBaseLayout(ByVal type As LayoutType, ByRef bIsDefaultLayout As Boolean) As Win.UI.ElvetixLayoutManager.ElvetixLayout
         bIsDefaultLayout = False
 
         Dim layout As IntraLayout = Nothing

@@ -153,7 +153,7 @@ Public Class SearchOutputControl
                     Dim outputField As SearchOutputFields
                     ' A non-numeric part throws and the whole list falls back to the built-in
                     ' defaults. An undefined enum value only skips that entry.
-                    If TalriTia.Core.EnumEx.TryParse(Of SearchOutputFields)(Convert.ToInt32(sParts(0)), True, outputField) Then
+                    If Elvetix.Core.Utilities.EnumEx.TryParse(Of SearchOutputFields)(Convert.ToInt32(sParts(0)), True, outputField) Then
                         Dim soField As New SearchOutputField(outputField)
                         If sParts.Length = 2 Then
                             soField.VarId = Convert.ToInt32(sParts(1))

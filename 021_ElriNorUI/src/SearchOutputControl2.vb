@@ -156,7 +156,7 @@ Public Class SearchOutputControl2
             End Select
         Next 'Standard Search Fields
         'Asset Information
-        Dim varsDescrItem As Elvetix.Core.Vars.IntraVarDescriptionCollection = ZenneRixData.GetItemVars
+        Dim varsDescrItem As Elvetix.Core.Vars.ElvetixVarDescriptionCollection = ZenneRixData.GetItemVars
         If varsDescrItem.EnabledCount > 0 Then
             ' A heading row carries no tag. The stored DBNull is what IsLabelRow uses to tell
             ' headings from fields.
@@ -169,7 +169,7 @@ Public Class SearchOutputControl2
         End If
 
         'Notes Information
-        Dim varsDescrNotes As Elvetix.Core.Vars.IntraVarDescriptionCollection = ZenneRixData.GetHistoryVars
+        Dim varsDescrNotes As Elvetix.Core.Vars.ElvetixVarDescriptionCollection = ZenneRixData.GetHistoryVars
         If varsDescrNotes.EnabledCount > 0 Then
             dt.Rows.Add(New Object() {Intra.Resources.Core.ResourceValuesContext.Instance.GetString("notes_information"), Nothing})
             For Each varDescrNotes In varsDescrNotes
@@ -180,7 +180,7 @@ Public Class SearchOutputControl2
         End If
 
         'Source Information
-        Dim varsDescrUser As Elvetix.Core.Vars.IntraVarDescriptionCollection = ZenneRixData.GetRecipVars
+        Dim varsDescrUser As Elvetix.Core.Vars.ElvetixVarDescriptionCollection = ZenneRixData.GetRecipVars
 
         ' The owner heading and its standard fields are always added, even when no custom user
         ' fields are enabled.

@@ -109,7 +109,7 @@ Partial Public Class TopazSignatureCapPadControl
         End Get
     End Property
 
-	Public Sub SetTabletState(bEnable As Boolean) Implements Signature.ISigCapControl.SetTabletState
+	Public Sub SetTabletState(bEnable As Boolean)
         If bEnable Then
             m_bEnabled = True
             SetConfigurationOptions()

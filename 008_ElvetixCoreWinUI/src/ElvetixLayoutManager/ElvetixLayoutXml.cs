@@ -14,7 +14,7 @@ namespace Elvetix.Core.Win.UI.ElvetixLayoutManager
     /// Writes layouts as XML: one Layouts element holding a Layout element per layout. Enum values
     /// are written as numbers, which stay valid when members are added at the end.
     /// </summary>
-    public class ElvetixLayoutXmlWriter
+    public class ElvetixLayoutXmlWriter : IDisposable
     {
         private readonly XmlWriter _writer;
 
@@ -116,6 +116,11 @@ namespace Elvetix.Core.Win.UI.ElvetixLayoutManager
             _writer.WriteEndElement();
             _writer.WriteEndDocument();
             _writer.Close();
+        }
+
+        public void Dispose()
+        {
+            Close();
         }
     }
 

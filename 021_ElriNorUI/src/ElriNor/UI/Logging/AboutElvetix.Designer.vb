@@ -1,4 +1,4 @@
-Namespace ElriNor.UI.Logging
+Namespace Global.ElriNor.UI.Logging
     
     '''<summary>
     '''  A strongly-typed resource class, for looking up localized strings, etc.

@@ -1,0 +1,102 @@
+Imports Infragistics.Win.UltraWinToolbars
+Imports ElriNor.Core
+Imports ElriNor.DataModels
+
+''' <summary>
+''' The middle of the scan screen: the manifest grid (the items scanned so far) above the
+''' recipient/location selector, with a splitter between them. In the sort screens (SortActivated)
+''' the selector picks the destination of the items.
+''' </summary>
+Public Class ReceiveSortControl
+    Inherits UserControl
+
+    Friend WithEvents CurrentAssetGrid As New Infragistics.Win.UltraWinGrid.UltraGrid()
+    Friend WithEvents UltraSplitter1 As New Infragistics.Win.Misc.UltraSplitter()
+    Friend WithEvents RecipLocSelectionControl1 As New RecipLocSelectionControl()
+    Friend WithEvents ReceiveSortToolbarsManager As New UltraToolbarsManager()
+
+    Private _sortActivated As Boolean
+    Private _splitterLocation As Integer = -1
+
+    Public Sub New()
+        SuspendLayout()
+        RecipLocSelectionControl1.Dock = DockStyle.Fill
+        RecipLocSelectionControl1.Name = "RecipLocSelectionControl1"
+        UltraSplitter1.Dock = DockStyle.Top
+        CurrentAssetGrid.Dock = DockStyle.Top
+        CurrentAssetGrid.Height = 160
+        CurrentAssetGrid.Name = "CurrentAssetGrid"
+        ' Fill first, so the top-docked grid and splitter take their room before it.
+        Controls.AddRange(New Control() {RecipLocSelectionControl1, UltraSplitter1, CurrentAssetGrid})
+        Size = New Size(832, 333)
+        ResumeLayout(False)
+
+        If TalriTia.Core.Utils.VSHelper.IsInDesignMode Then Return
+        Font = GlobalLibrary.UserFont
+        CurrentAssetGrid.DataSource = AssetManifest.Current
+        InitGridContextMenu()
+    End Sub
+
+    ''' <summary>The grid's context menu; MainPanel handles its tool clicks.</summary>
+    Private Sub InitGridContextMenu()
+        ReceiveSortToolbarsManager.DockWithinContainer = Me
+        Dim menu As New PopupMenuTool("ManifestGridContextMenu")
+        Dim addFlag As New ButtonTool("AddItemFlag")
+        addFlag.SharedProps.Caption = ResourceValuesContext.Instance.GetString("add_alert")
+        Dim deleteSelected As New ButtonTool("DeleteSelected")
+        deleteSelected.SharedProps.Caption = ResourceValuesContext.Instance.GetString("delete_selected")
+        ReceiveSortToolbarsManager.Tools.AddRange(New ToolBase() {menu, addFlag, deleteSelected})
+        menu.Tools.AddTool(addFlag.Key)
+        menu.Tools.AddTool(deleteSelected.Key)
+        ReceiveSortToolbarsManager.SetContextMenuUltra(CurrentAssetGrid, menu.Key)
+    End Sub
+
+    Public Property SortActivated As Boolean
+        Get
+            Return _sortActivated
+        End Get
+        Set(value As Boolean)
+            _sortActivated = value
+        End Set
+    End Property
+
+    ''' <summary>Shows the manifest as it is now and puts the selected recipient in view.</summary>
+    Public Sub RefreshView()
+        CurrentAssetGrid.DataSource = AssetManifest.Current
+        CurrentAssetGrid.DataBind()
+        If _splitterLocation > 0 Then CurrentAssetGrid.Height = _splitterLocation
+        RecipLocSelectionControl1.ScrollSelectedRecipientIntoView()
+    End Sub
+
+    ''' <summary>Remembers where the splitter stands, so RefreshView puts it back there.</summary>
+    Public Sub SaveSplitterLocation()
+        _splitterLocation = CurrentAssetGrid.Height
+    End Sub
+
+    ''' <summary>Empties the destination choice; the manifest items themselves stay.</summary>
+    Public Sub ClearAllData()
+        If Not AssetManifest.Current.IsDestinationLocked Then
+            RecipLocSelectionControl1.Clear()
+        End If
+    End Sub
+
+    ''' <summary>The asset id of the active manifest item, else of the asset box.</summary>
+    Public Function GetCurrentAssetID() As String
+        If AssetManifest.Current.ActiveAsset IsNot Nothing Then
+            Return AssetManifest.Current.ActiveAsset.AssetId
+        End If
+        Return AssetManifest.Current.AssetId
+    End Function
+
+    ''' <summary>Offers the carrier list, which may have grown by a custom carrier, in the grid's carrier column.</summary>
+    Public Sub InitExternalCarrierList()
+        Dim band = CurrentAssetGrid.DisplayLayout.Bands(0)
+        If Not band.Columns.Exists("ExternalCarrier") Then Return
+        Dim list As New Infragistics.Win.ValueList()
+        For Each row As DataRowView In ZenneRixData.GetSortedCarrierList()
+            Dim name As String = Convert.ToString(row("CarrierName"))
+            list.ValueListItems.Add(name, name)
+        Next
+        band.Columns("ExternalCarrier").ValueList = list
+    End Sub
+End Class

@@ -1,0 +1,48 @@
+Imports System.Net
+Imports System.Net.Sockets
+Imports Elvetix.Desktop.Core.Legacy
+Imports Elvetix.Desktop.WebClient.Legacy.Proxies
+Imports ElriNor.StandinServer
+
+Namespace UI
+    ''' <summary>
+    ''' The stand-in server on a free local port, and the client set up for it the way 018's command-line
+    ''' login does (LoginForm2.SetupProxies with the build's transport, then LoginHelper.TryLogin).
+    ''' </summary>
+    Public NotInheritable Class StandinSession
+        Implements IDisposable
+
+        Public ReadOnly Server As Global.ElriNor.StandinServer.StandinServer
+        Public ReadOnly Props As IntraServiceProxyProperties
+
+        Shared Sub New()
+            ' The test host gives the tests an AppDomain without an entry assembly, and
+            ' IntraServiceProxyProperties reads the client's version from it (ElriNor.exe in the program).
+            ' Running an exe's Main in this domain makes it the entry assembly; the stand-in server's Main
+            ' stops at once on a port that is no number.
+            If Reflection.Assembly.GetEntryAssembly() Is Nothing Then
+                Try
+                    AppDomain.CurrentDomain.ExecuteAssembly(GetType(Global.ElriNor.StandinServer.StandinServer).Assembly.Location, {"-"})
+                Catch ex As FormatException
+                End Try
+            End If
+        End Sub
+
+        Public Sub New()
+            Dim probe As New TcpListener(IPAddress.Loopback, 0)
+            probe.Start()
+            Dim port = DirectCast(probe.LocalEndpoint, IPEndPoint).Port
+            probe.Stop()
+            Server = Global.ElriNor.StandinServer.StandinServer.Start(port)
+            Props = New IntraServiceProxyProperties With {
+                .ServerName = "localhost", .ServerPort = port, .ProfileID = 1,
+                .ClientType = Elvetix.Core.ZenneRixClientType.SpeedConsole,
+                .Username = "clerk", .Password = "clerk1"}
+            Global.ElriNor.UI.LoginForm2.SetupProxies(Global.ElriNor.Core.BuildConfig.DefaultServerCommType, Props)
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            Server.Stop()
+        End Sub
+    End Class
+End Namespace
