@@ -79,7 +79,19 @@ Public Class AssetManifest
     Public ReadOnly Property SelectedFiles As New AssetFileCollection()
     Public ReadOnly Property SubmittedAssetHistory As New SubmittedAssetHistoryCollection()
     Public ReadOnly Property SubmitContext As New ManifestSubmitContext()
+    Private _signature As Image
+    ''' <summary>SignatureTouchViewControl shows the signature when this raises "Signature".</summary>
     Public Property Signature As Image
+        Get
+            Return _signature
+        End Get
+        Set(value As Image)
+            If Not Object.ReferenceEquals(value, _signature) Then
+                _signature = value
+                OnPropertyChanged("Signature")
+            End If
+        End Set
+    End Property
     Public Property IsCustomCarrierLocked As Boolean
     Public Property CustomRecipient As Elvetix.Contracts.Data.Recipient.RecipientRecord
     Public Property IsAssetSelectionChanging As Boolean
@@ -178,7 +190,7 @@ Public Class AssetManifest
         Set(value As Boolean)
             If value <> _bDestinationLocked Then
                 _bDestinationLocked = value
-                OnPropertyChanged("IsDestinationLocked")
+                OnPropertyChanged("IsOwnerLocked") ' the name RecipLocSelectionControl listens for
             End If
         End Set
     End Property
@@ -268,10 +280,36 @@ Public Class AssetManifest
                 Next
             End If
             _activeAsset = asset
+            ShowSelectedItemVars()
             OnPropertyChanged("ActiveAsset")
         Finally
             IsAssetSelectionChanging = False
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' The item variables show the common value of the selected items (blank where they differ).
+    ''' </summary>
+    Private Sub ShowSelectedItemVars()
+        Dim selected = Me.Where(Function(a) a.Selected).ToList()
+        For Each prop In Asset.ItemVarProperties.Values
+            prop.UpdateCanEditValueState()
+            If selected.Count = 0 Then Continue For
+            Dim first = selected(0).ItemVars.GetValue(prop.Id)
+            prop.AreAllEqual = selected.All(Function(a) Object.Equals(a.ItemVars.GetValue(prop.Id), first))
+            prop.CombinedValue = If(prop.AreAllEqual, first, String.Empty)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' A value entered for an item variable goes to the selected items, or to all with
+    ''' ApplyItemVarsToAllItems; new items take it when they join (AddAsset).
+    ''' </summary>
+    Friend Sub ApplyItemVarValue(id As Integer, value As Object)
+        If IsAssetSelectionChanging Then Return
+        For Each a In GetTargetAssets(If(Settings.ApplyItemVarsToAllItems, ValueAssignmentOptions.All, ValueAssignmentOptions.Selected))
+            a.ItemVars.SetValue(id, value)
+        Next
     End Sub
 
     Public Function CreateNewTempAsset() As Asset
@@ -366,6 +404,8 @@ Public Class AssetManifest
                 If reason <> InvalidManifestAddAssetReason.None Then Return RefuseAsset(reason)
             Next
 
+            ' The checks are done: the screen may take the next id while the items join.
+            _state = ManifestState.Waiting
             Dim added As Asset = Nothing
             For Each rec In records
                 added = New Asset(rec)
@@ -390,6 +430,8 @@ Public Class AssetManifest
         Finally
             _state = ManifestState.Waiting
         End Try
+        ClearAssetId()
+        MultiplesCount = Nothing
         Return InvalidManifestAddAssetReason.None
     End Function
 
@@ -577,6 +619,7 @@ Public Class AssetManifest
                 For Each rec In submitted
                     SubmittedAssetHistory.Add(rec)
                 Next
+                PrintLabels(submitted)
             End If
 
             If submitError = SubmitErrorReason.None AndAlso Settings.ModeSettings.ManifestReportEnabled Then
@@ -595,6 +638,35 @@ Public Class AssetManifest
         RaiseEvent ManifestSubmitted(Me, New ManifestSubmittedEventArgs(submitError))
         Return submitError
     End Function
+
+    ''' <summary>
+    ''' Prints the screen's labels for the submitted records when label printing is on: the header
+    ''' label, each item's label (numbered i of n) and the footer label, on the screen's printer.
+    ''' </summary>
+    Private Sub PrintLabels(records As List(Of AssetRecord))
+        Dim ls = Settings.ModeSettings.PrintLabelSettings
+        If Not ls.Enabled Then Return
+        Try
+            GalnoRel.LabelPrinter.PrinterName = ls.PrinterName
+            GalnoRel.LabelPrinter.NumCopies = Math.Max(1, ls.Copies)
+            If ls.HeaderLabelId.HasValue AndAlso GalnoRel.LabelPrinter.LoadLabel(ls.HeaderLabelId.Value) Then
+                GalnoRel.LabelPrinter.PrintLabel(GalnoRel.LabelPrinter.GetAssetLabelValues(records(0), 1, records.Count))
+            End If
+            If GalnoRel.LabelPrinter.LoadLabel(ls.LabelId) Then
+                For i As Integer = 0 To records.Count - 1
+                    ReportProgress(SubmitActionProgress.PrintingSubAssetLabel, i + 1)
+                    GalnoRel.LabelPrinter.PrintLabel(GalnoRel.LabelPrinter.GetAssetLabelValues(records(i), i + 1, records.Count))
+                Next
+            End If
+            If ls.FooterLabelId.HasValue AndAlso GalnoRel.LabelPrinter.LoadLabel(ls.FooterLabelId.Value) Then
+                GalnoRel.LabelPrinter.PrintLabel(GalnoRel.LabelPrinter.GetAssetLabelValues(records(records.Count - 1), records.Count, records.Count))
+            End If
+        Catch ex As Exception
+            LoggingHandler.HandleError(ex)
+        Finally
+            GalnoRel.LabelPrinter.Close()
+        End Try
+    End Sub
 
     Private Sub ReportProgress(action As SubmitActionProgress, index As Integer)
         SubmitContext.Action = action
@@ -674,17 +746,21 @@ Public Class AssetManifest
 
     ''' <summary>
     ''' Has the server render the manifest report for manifestId and saves it in the report folder;
-    ''' with bOpen the file is opened. Returns the file's path (Nothing without a report id).
+    ''' with bOpen the file is opened. Without a report id the built-in manifest report runs. Returns the file's path.
     ''' </summary>
     Public Shared Function RunManifestReport(reportId As Integer?, title As String, format As ReportExportFormatType, manifestId As String, bOpen As Boolean) As String
-        If Not reportId.HasValue Then Return Nothing
         Dim stdParams As New IntraStandardReportParameters(ZenneRixData.ProfileId)
         Dim values = {New ReportParameterInputValue() With {.Name = "ManifestId", .Value = manifestId}}
-        Dim file = ZenneRixData.GenerateReport(reportId.Value, stdParams, values, format, True)
+        Dim file = ZenneRixData.GenerateReport(If(reportId, CInt(BuiltInReportId.Manifest)), stdParams, values, format, True)
         If file Is Nothing OrElse file.Data Is Nothing Then Return Nothing
         Dim path = IO.Path.Combine(ZenneRixData.GetReportTempPath(), title & " " & manifestId & Elvetix.Contracts.Data.Reports.ReportHelper.GetReportFileExtension(format))
         IO.File.WriteAllBytes(path, file.Data)
-        If bOpen Then Process.Start(path)
+        ' A file that no program opens (none registered for it) leaves the submitted manifest as it is.
+        Try
+            If bOpen Then Process.Start(path)
+        Catch ex As System.ComponentModel.Win32Exception
+            LoggingHandler.DisplayAndHandleError(ex, "The report was saved as " & path & " but could not be opened.")
+        End Try
         Return path
     End Function
 

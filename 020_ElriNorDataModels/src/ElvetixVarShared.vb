@@ -71,6 +71,7 @@ Public Class ElvetixVarShared
         Set(value As Object)
             If Not Object.Equals(value, _combinedValue) Then
                 _combinedValue = value
+                If VarType = ElvetixVarType.ItemVar Then AssetManifest.Current.ApplyItemVarValue(Id, value)
                 OnPropertyChanged("CombinedValue")
             End If
         End Set

@@ -220,14 +220,14 @@ Public Class LabelOptions
         Else
             currentSettings.Sort.LabelId = DirectCast(cboLabelSort.Tag, Integer)
         End If
-        ' The printer is taken from the combo's displayed Text, not its Value.
-        currentSettings.Sort.LabelPrinter = cboPrinterSort.Text
+        ' The printer is the combo's Value: "" for the default entry, else the printer name.
+        currentSettings.Sort.LabelPrinter = CStr(cboPrinterSort.Value)
         currentSettings.Sort.NumberOfLabelCopies = Convert.ToInt32(neCopiesSort.Value)
 
-        currentSettings.Receive.LabelPrinter = cboPrinterRecUpd.Text
+        currentSettings.Receive.LabelPrinter = CStr(cboPrinterRecUpd.Value)
         currentSettings.Receive.NumberOfLabelCopies = Convert.ToInt32(neCopiesRecUpd.Value)
 
-        currentSettings.Misc.RecipientLabelPrinter = cboPrinterRecipient.Text
+        currentSettings.Misc.RecipientLabelPrinter = CStr(cboPrinterRecipient.Value)
 
         If cboLabelRecUpd.Text.Trim.Length <= 0 Then
             currentSettings.Receive.LabelId = Nothing

@@ -34,7 +34,34 @@ Public Class ReceiveSortControl
         If TalriTia.Core.Utils.VSHelper.IsInDesignMode Then Return
         Font = GlobalLibrary.UserFont
         CurrentAssetGrid.DataSource = AssetManifest.Current
+        AddHandler AssetManifest.Current.PropertyChanged, AddressOf AssetManifest_PropertyChanged
         InitGridContextMenu()
+    End Sub
+
+    ''' <summary>The rows the user selects are the manifest's selected items, the active row its active item.</summary>
+    Private Sub CurrentAssetGrid_SelectionChanged(sender As Object, e As EventArgs) Handles CurrentAssetGrid.AfterRowActivate, CurrentAssetGrid.AfterSelectChange
+        If AssetManifest.Current.IsAssetSelectionChanging Then Return
+        Dim rows = CurrentAssetGrid.Selected.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow)().Select(Function(r) r.ListObject).ToList()
+        Dim active = If(CurrentAssetGrid.ActiveRow Is Nothing, Nothing, TryCast(CurrentAssetGrid.ActiveRow.ListObject, Asset))
+        If active IsNot Nothing Then rows.Add(active)
+        For Each a In AssetManifest.Current
+            a.Selected = rows.Contains(a)
+        Next
+        AssetManifest.Current.SetActiveAsset(active, False)
+    End Sub
+
+    ''' <summary>An item the manifest makes active (a scan) becomes the grid's active, selected row.</summary>
+    Private Sub AssetManifest_PropertyChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs)
+        If e.PropertyName <> "ActiveAsset" OrElse sender IsNot AssetManifest.Current Then Return
+        Dim active = AssetManifest.Current.ActiveAsset
+        If CurrentAssetGrid.ActiveRow IsNot Nothing AndAlso CurrentAssetGrid.ActiveRow.ListObject Is active Then Return
+        CurrentAssetGrid.Selected.Rows.Clear()
+        For Each row As Infragistics.Win.UltraWinGrid.UltraGridRow In CurrentAssetGrid.Rows
+            If row.ListObject Is active Then
+                CurrentAssetGrid.ActiveRow = row
+                row.Selected = True
+            End If
+        Next
     End Sub
 
     ''' <summary>The grid's context menu; MainPanel handles its tool clicks.</summary>

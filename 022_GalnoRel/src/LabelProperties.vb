@@ -175,7 +175,7 @@ Public Class LabelProperties
 
         SetTextAlignment(priv_control.TextAlign)
 
-        cboTextAlign.Text = priv_control.TextAlign.ToString
+        cboTextAlign.Value = priv_control.TextAlign
     End Sub
 
     ''' <summary>

@@ -74,7 +74,7 @@ namespace Infragistics.Win.UltraWinDock
     public class DockableControlPane : DockablePaneBase
     {
         bool closed, pinned = true;
-        internal bool FlownOut;
+        internal bool FlownOut, Shown = true;
         public DockableControlPane() { }
         public DockableControlPane(Guid id, Guid parentId, int parentIndex, Guid floatingParentId, int floatingParentIndex) { Key = id.ToString(); }
         public DockableControlPane(string key, string text, Control control) { Key = key; Text = text; Control = control; }
@@ -90,16 +90,16 @@ namespace Infragistics.Win.UltraWinDock
         public bool Closed
         {
             get => closed;
-            set { if (closed == value) return; closed = value; Manager?.Arrange(); if (value) Manager?.OnPaneHidden(this); else Manager?.OnPaneDisplayed(this); }
+            set { if (closed == value) return; closed = value; Manager?.Arrange(); UltraDockManager.NotifyShown(Manager, this); }
         }
-        public bool Pinned { get => pinned; set { pinned = value; FlownOut = false; Manager?.Arrange(); } }
+        public bool Pinned { get => pinned; set { pinned = value; FlownOut = false; Manager?.Arrange(); UltraDockManager.NotifyShown(Manager, this); } }
         public void Close() { Closed = true; }
         public void Show() { Closed = false; if (!pinned) Flyout(); }
         public void Pin() { Pinned = true; }
         public void Unpin() { Pinned = false; }
         public void Activate() { Show(); Control?.Focus(); }
         public void Flyout() { Flyout(true, true); }
-        public void Flyout(bool activatePane, bool animate) { if (closed) Closed = false; if (pinned) return; FlownOut = true; Manager?.Arrange(); if (activatePane) Control?.Focus(); }
+        public void Flyout(bool activatePane, bool animate) { if (closed) Closed = false; if (pinned) return; FlownOut = true; Manager?.Arrange(); UltraDockManager.NotifyShown(Manager, this); if (activatePane) Control?.Focus(); }
     }
 
     public class ControlPanesCollection : KeyedSubObjectsCollectionBase<DockableControlPane>
@@ -145,6 +145,9 @@ namespace Infragistics.Win.UltraWinDock
         public event PaneHiddenEventHandler PaneHidden;
         internal void OnPaneDisplayed(DockableControlPane p) { PaneDisplayed?.Invoke(this, new PaneDisplayedEventArgs(p)); }
         internal void OnPaneHidden(DockableControlPane p) { PaneHidden?.Invoke(this, new PaneHiddenEventArgs(p)); }
+        /// <summary>PaneDisplayed when a pane comes into view (shown pinned, or flown out), PaneHidden when it leaves it.</summary>
+        internal void NotifyShown(DockableControlPane p) { if (p.Shown == p.IsVisible) return; p.Shown = p.IsVisible; if (p.Shown) OnPaneDisplayed(p); else OnPaneHidden(p); }
+        internal static void NotifyShown(UltraDockManager m, DockableControlPane p) { if (m != null) m.NotifyShown(p); else p.Shown = p.IsVisible; }
 
         public void SuspendLayout() { suspend++; }
         public void ResumeLayout() { if (--suspend <= 0) { suspend = 0; Arrange(); } }
@@ -152,7 +155,7 @@ namespace Infragistics.Win.UltraWinDock
         public void EndInit() { ResumeLayout(); }
 
         /// <summary>Flies in every flown-out pane (and, with animation or not, hides it again).</summary>
-        public void FlyIn(bool animate) { foreach (var p in AllPanes().Where(p => p.FlownOut)) p.FlownOut = false; Arrange(); }
+        public void FlyIn(bool animate) { var flown = AllPanes().Where(p => p.FlownOut).ToList(); foreach (var p in flown) p.FlownOut = false; Arrange(); foreach (var p in flown) NotifyShown(p); }
         public void HideAll() { SuspendLayout(); foreach (var p in AllPanes()) p.Closed = true; ResumeLayout(); }
 
         /// <summary>Reads the closed and pinned state of the panes saved as lines "key|closed|pinned" (other content is left alone).</summary>

@@ -319,6 +319,30 @@ namespace Infragistics.Win.UltraWinGrid
             view.DragDrop += (s, e) => OnDragDrop(e);
             view.DragEnter += (s, e) => OnDragEnter(e);
             view.DragOver += (s, e) => OnDragOver(e);
+            // Columns the user drags or sizes keep their new place and width in the model.
+            view.MouseDown += (s, e) => dragColumn = HeaderToMove(e.Location, 4);
+            view.MouseUp += (s, e) => { var target = dragColumn == null ? null : HeaderToMove(e.Location, 0); if (target != null && target != dragColumn) MoveColumn(dragColumn, target); dragColumn = null; };
+            view.ColumnWidthChanged += (s, e) => { if (!syncing && e.Column.Tag is UltraGridColumn c && e.Column.InheritedAutoSizeMode != DataGridViewAutoSizeColumnMode.Fill && c.Width != e.Column.Width) c.Width = e.Column.Width; };
+        }
+
+        DataGridViewColumn dragColumn;
+        /// <summary>The column whose header is at the point (away from its edges by margin), when columns may be moved.</summary>
+        DataGridViewColumn HeaderToMove(Point p, int margin)
+        {
+            var hit = view.HitTest(p.X, p.Y);
+            if (hit.Type != DataGridViewHitTestType.ColumnHeader || hit.ColumnIndex < 0 || DisplayLayout.Override.AllowColMoving == AllowColMoving.NotAllowed) return null;
+            var r = view.GetColumnDisplayRectangle(hit.ColumnIndex, false);
+            return p.X > r.Left + margin && p.X < r.Right - margin ? view.Columns[hit.ColumnIndex] : null;
+        }
+        /// <summary>A header dropped on another one takes that one's place; the others keep their order.</summary>
+        void MoveColumn(DataGridViewColumn moved, DataGridViewColumn target)
+        {
+            var order = view.Columns.Cast<DataGridViewColumn>().OrderBy(c => c.DisplayIndex).Select(c => c.Tag as UltraGridColumn).ToList();
+            var column = (UltraGridColumn)moved.Tag;
+            int to = order.IndexOf((UltraGridColumn)target.Tag);
+            order.Remove(column);
+            order.Insert(to, column);
+            for (int i = 0; i < order.Count; i++) order[i].Header.VisiblePosition = i;
         }
 
         public Selected Selected { get; }

@@ -82,8 +82,11 @@ namespace Infragistics.Win.Misc
     /// <summary>A panel whose children live in its ClientArea.</summary>
     public class UltraPanel : Panel
     {
-        public UltraPanel() { ClientArea = new UltraPanelClientArea { Dock = DockStyle.Fill }; Controls.Add(ClientArea); }
+        public UltraPanel() { ClientArea = new UltraPanelClientArea { Dock = DockStyle.Fill, Size = ClientSize }; Controls.Add(ClientArea); }
         public UltraPanelClientArea ClientArea { get; }
+        // The client area follows the panel's size at once, also while layout is suspended, so the
+        // anchors of its children are measured against the size the designer gave the panel.
+        protected override void OnResize(EventArgs e) { if (ClientArea != null && ClientArea.Dock == DockStyle.Fill) ClientArea.Size = ClientSize; base.OnResize(e); }
         public Appearance Appearance { get; set; } = new Appearance();
         public override bool AutoScroll { get => ClientArea?.AutoScroll ?? false; set { if (ClientArea != null) ClientArea.AutoScroll = value; } }
     }
@@ -364,7 +367,8 @@ namespace Infragistics.Win.UltraWinStatusBar
     public class UltraStatusBar : StatusStrip, ISupportInitialize
     {
         readonly Dictionary<Control, string> statusTexts = new Dictionary<Control, string>();
-        public UltraStatusBar() { Panels = new UltraStatusPanelsCollection(this); }
+        // Keeps the height it is given (Mono's strip grows with fixed-width panels when sized to its items).
+        public UltraStatusBar() { Panels = new UltraStatusPanelsCollection(this); AutoSize = false; }
         public UltraStatusPanelsCollection Panels { get; }
         public DefaultableBoolean SizeGripVisible { get => SizingGrip ? DefaultableBoolean.True : DefaultableBoolean.False; set => SizingGrip = value != DefaultableBoolean.False; }
         public Appearance Appearance { get; set; } = new Appearance();
@@ -392,7 +396,8 @@ namespace Infragistics.Win.UltraWinStatusBar
                     p.ProgressBarInfo.Bar = pb; item = pb; break;
                 case PanelStyle.Control:
                 case PanelStyle.ControlContainer:
-                    item = p.Control != null ? new ToolStripControlHost(p.Control) : (ToolStripItem)new ToolStripStatusLabel(); break;
+                    // Only a control placed on the bar (or on nothing) goes into the panel; one elsewhere on the form stays there.
+                    item = p.Control != null && (p.Control.Parent == null || p.Control.Parent == this) ? new ToolStripControlHost(p.Control) : (ToolStripItem)new ToolStripStatusLabel(); break;
                 case PanelStyle.Button:
                 case PanelStyle.StateButton:
                     var b = new ToolStripButton(); b.Click += (s, e) => ButtonClick?.Invoke(this, new PanelEventArgs(p)); item = b; break;

@@ -76,8 +76,20 @@ namespace Infragistics.Win.UltraWinTabControl
     {
         readonly UltraTabControlBase owner;
         internal UltraTabsCollection(UltraTabControlBase owner) { this.owner = owner; }
-        public override UltraTab Add(UltraTab tab) { tab.Owner = owner; base.Add(tab); owner.SyncHeaders(); return tab; }
-        public UltraTab Add(string key, string text) { return Add(new UltraTab { Key = key, Text = text }); }
+        public override UltraTab Add(UltraTab tab)
+        {
+            tab.Owner = owner;
+            // A tab control (not a strip) gives each tab added in code its own page.
+            if (tab.TabPage == null && owner is UltraTabControl) { tab.TabPage = new UltraTabPageControl(); owner.Controls.Add(tab.TabPage); }
+            base.Add(tab); owner.SyncHeaders(); return tab;
+        }
+        public UltraTab Add(string key, string text)
+        {
+            var tab = new UltraTab { Key = key, Text = text };
+            // A tab control's new tab comes with its own page (a tab strip's has none).
+            if (owner is UltraTabControl) { tab.TabPage = new UltraTabPageControl { Visible = false }; owner.Controls.Add(tab.TabPage); }
+            return Add(tab);
+        }
         public UltraTab Add(string key) { return Add(key, key); }
         public override void Remove(UltraTab tab) { base.Remove(tab); owner.SyncHeaders(); }
     }
@@ -87,7 +99,7 @@ namespace Infragistics.Win.UltraWinTabControl
     {
         readonly TabControl header = new TabControl { Dock = DockStyle.Top, Height = 24 };
         UltraTab selected;
-        bool syncing, initializing;
+        bool syncing, initializing, announced;
         UltraTabSharedControlsPage shared;
         protected UltraTabControlBase()
         {
@@ -126,6 +138,7 @@ namespace Infragistics.Win.UltraWinTabControl
                 selected = value;
                 ShowSelected();
                 SyncHeaders();
+                announced = true;
                 SelectedTabChanged?.Invoke(this, new SelectedTabChangedEventArgs(prev, value));
             }
         }
@@ -164,6 +177,9 @@ namespace Infragistics.Win.UltraWinTabControl
             if (selected == tab) SelectedTab = Tabs.FirstOrDefault(t => t.Visible);
             TabClosed?.Invoke(this, new TabClosedEventArgs(tab));
         }
+        // A tab selected quietly (the first one) is announced once the control is created, as the
+        // real control does when it is first shown.
+        protected override void OnCreateControl() { base.OnCreateControl(); if (!announced && selected != null) { announced = true; SelectedTabChanged?.Invoke(this, new SelectedTabChangedEventArgs(null, selected)); } }
         protected override void OnControlAdded(ControlEventArgs e) { base.OnControlAdded(e); if (e.Control is UltraTabPageControl) ShowSelected(); }
         public void BeginInit() { initializing = true; }
         public void EndInit() { initializing = false; SyncHeaders(); ShowSelected(); }

@@ -247,7 +247,8 @@ namespace Infragistics.Win.UltraWinToolbars
                 if (Manager != null && Manager.OnBeforeToolDropdown(this)) Manager.FillItems(item.DropDownItems, Tools, true);
             };
             var split = item as ToolStripSplitButton;
-            if (split != null) split.ButtonClick += (s, e) => Manager?.OnToolClick(this);
+            // A segmented state button's button part toggles its checked state before the click.
+            if (split != null) split.ButtonClick += (s, e) => { if (DropDownArrowStyle == DropDownArrowStyle.SegmentedStateButton) Checked = !Checked; Manager?.OnToolClick(this); };
             return item;
         }
     }
@@ -622,6 +623,16 @@ namespace Infragistics.Win.UltraWinToolbars
 
         void BuildStrips()
         {
+            // A menu still open keeps its items: the strips are built again once it closes.
+            var open = strips.SelectMany(s => s.Items.OfType<ToolStripDropDownItem>()).FirstOrDefault(i => i.HasDropDownItems && i.DropDown.Visible);
+            if (open != null)
+            {
+                rebuildPending = true;
+                EventHandler closed = null;
+                closed = (s, e) => { open.DropDownClosed -= closed; rebuildPending = false; Rebuild(); };
+                open.DropDownClosed += closed;
+                return;
+            }
             foreach (var s in strips) { s.Parent?.Controls.Remove(s); s.Dispose(); }
             strips.Clear();
             bindings.RemoveAll(b => b.Key.IsDisposed);
@@ -637,17 +648,18 @@ namespace Infragistics.Win.UltraWinToolbars
                     FillItems(file.DropDownItems, Ribbon.ApplicationMenu.ToolAreaLeft.Tools, true);
                     ms.Items.Add(file);
                 }
+                Place(ms, DockedPosition.Top, areas);
+                // Each ribbon tab is a tool strip of its groups' tools, a separator between groups.
                 foreach (var tab in Ribbon.Tabs.Where(t => t.Visible))
                 {
-                    var top = new ToolStripMenuItem(tab.Caption ?? tab.Key);
+                    var ts = new ToolStrip { GripStyle = ToolStripGripStyle.Hidden, LayoutStyle = ToolStripLayoutStyle.Flow, AccessibleName = tab.Caption ?? tab.Key };
                     foreach (var g in tab.Groups)
                     {
-                        if (top.DropDownItems.Count > 0) top.DropDownItems.Add(new ToolStripSeparator());
-                        FillItems(top.DropDownItems, g.Tools, true);
+                        if (ts.Items.Count > 0) ts.Items.Add(new ToolStripSeparator());
+                        FillItems(ts.Items, g.Tools, false);
                     }
-                    ms.Items.Add(top);
+                    Place(ts, DockedPosition.Top, areas);
                 }
-                Place(ms, DockedPosition.Top, areas);
                 if (Ribbon.QuickAccessToolbar.Tools.Count > 0)
                 {
                     var qat = new ToolStrip { Dock = DockStyle.Top, GripStyle = ToolStripGripStyle.Hidden };

@@ -41,7 +41,8 @@ namespace ElriNor.StandinServer
             Route("api/AssetDetails", AssetDetails);
             Route("api/AssetFiles", UploadFile);
             Route("api/AssetFiles/ImageLinks", ImageLinks);
-            Route("api/AssetFiles/Download", Download);
+            // The links the server hands out are fetched as they are (019 ImageDownloader sends no credentials): the file's guid is the key.
+            Route("api/AssetFiles/Download", Download, true);
         }
 
         string UniqueAssetId()

@@ -293,6 +293,7 @@ namespace ElriNor.StandinServer
         Reply AddRecipient(Call c)
         {
             var rec = c.Arg<RecipientRecord>();
+            if (rec != null && string.IsNullOrEmpty(rec.FullName)) rec.FullName = ((rec.FirstName ?? "") + " " + (rec.LastName ?? "")).Trim();
             if (rec == null || string.IsNullOrEmpty(rec.FullName)) throw new RequestException(400, "A recipient needs a name.");
             if (string.IsNullOrEmpty(rec.EmpId))
             {

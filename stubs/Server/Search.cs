@@ -50,9 +50,9 @@ namespace ElriNor.StandinServer
             Route("lapi/dc/GenerateReport", c => GenerateReport(c, c.Json, "reportId", "standardParameters", "reportParameterValues", "exportFormatType"));
             Route("lapi/dc/GetReportFiles", c =>
             {
-                List<ReportFile> files;
-                Store.ReportFiles.TryGetValue(c.Arg<int>("reportId"), out files);
-                return Reply.Json(new { StandardReportParameters = c.Json["standardParameters"], ReportFiles = files ?? new List<ReportFile>() });
+                var report = FindReport(c.Arg<int>("reportId"));
+                var files = report.Query == null ? new ReportFile[0] : new[] { ReportDefinitionFile(report) };
+                return Reply.Json(new { StandardReportParameters = c.Json["standardParameters"], ReportFiles = files });
             });
             Route("lapi/dc/RunReportQuery", RunReportQuery);
         }
@@ -242,7 +242,7 @@ namespace ElriNor.StandinServer
 
         SeedReport FindReport(int id)
         {
-            var r = Store.Seed.Reports.FirstOrDefault(x => x.ID == id);
+            var r = Store.Seed.Reports.Concat(Store.Seed.BuiltInReports).FirstOrDefault(x => x.ID == id);
             if (r == null) throw new RequestException(404, "No report " + id);
             return r;
         }
@@ -295,9 +295,6 @@ namespace ElriNor.StandinServer
             var title = report.ReportName + " - " + DateTime.Now.ToString("g", CultureInfo.InvariantCulture);
             var data = Render(table, title, format, out ext);
             var file = new ReportFile(report.ReportName + ext, data) { Id = Store.NextId(), Description = report.ReportDescription, Format = format, ReportType = ReportType.SQL };
-            List<ReportFile> list;
-            if (!Store.ReportFiles.TryGetValue(report.ID, out list)) Store.ReportFiles[report.ID] = list = new List<ReportFile>();
-            list.Add(file);
             return Reply.Json(file);
         }
 
@@ -369,7 +366,7 @@ namespace ElriNor.StandinServer
         /// </summary>
         Reply RunReportQuery(Call c)
         {
-            var query = c.Arg<string>("query") ?? "";
+            var query = SqlToFilter(c.Arg<string>("query") ?? "");
             var m = Regex.Match(query, @"^\s*select\s+(?<cols>.+?)\s+from\s+(?<table>\w+)(\s+where\s+(?<where>.+?))?(\s+order\s+by\s+(?<order>.+?))?\s*;?\s*$", RegexOptions.IgnoreCase | RegexOptions.Singleline);
             if (!m.Success) throw new RequestException(400, "The stand-in server runs only SELECT ... FROM Items|History|Recipients|Statuses|Carriers [WHERE ...] [ORDER BY ...].");
             var source = NamedTable(m.Groups["table"].Value);

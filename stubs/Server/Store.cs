@@ -53,7 +53,7 @@ namespace ElriNor.StandinServer
     public class SeedReport
     {
         public int ID;
-        public string ReportName, ReportDescription, ReportType, ReportArea;
+        public string ReportName, ReportDescription, ReportType, ReportArea, Query;
         public List<string> Columns = new List<string>();
         public List<SeedReportParameter> Parameters = new List<SeedReportParameter>();
     }
@@ -73,7 +73,7 @@ namespace ElriNor.StandinServer
         public List<SeedRecipient> Recipients = new List<SeedRecipient>();
         public Dictionary<string, string> ClientSettings = new Dictionary<string, string>();
         public Dictionary<string, string> ProfileSettings = new Dictionary<string, string>();
-        public List<SeedReport> Reports = new List<SeedReport>();
+        public List<SeedReport> Reports = new List<SeedReport>(), BuiltInReports = new List<SeedReport>();
         public List<PurchaseOrderRecord> PurchaseOrders = new List<PurchaseOrderRecord>();
         public Dictionary<string, List<JObject>> AdvancedRelationships = new Dictionary<string, List<JObject>>();
     }
@@ -125,7 +125,6 @@ namespace ElriNor.StandinServer
         public Dictionary<string, StoredFile> Files = new Dictionary<string, StoredFile>(StringComparer.OrdinalIgnoreCase);
         public Dictionary<string, PurchaseOrderRecord> PurchaseOrders = new Dictionary<string, PurchaseOrderRecord>(StringComparer.OrdinalIgnoreCase);
         public Dictionary<string, SsoRequest> SsoRequests = new Dictionary<string, SsoRequest>();
-        public Dictionary<int, List<ReportFile>> ReportFiles = new Dictionary<int, List<ReportFile>>();
         public HashSet<string> RunningSearches = new HashSet<string>();
         public DataTable Statuses, Carriers, ValueListValues, HistoryVarValues, ClientConfig, ProfileConfig, Layouts;
         public DataSet AdvRels;

@@ -91,8 +91,14 @@ namespace TalriTia.Windows.Win32Api
     [DllImport("user32.dll")]
     public static extern bool SetForegroundWindow(IntPtr hWnd);
 
-    [DllImport("user32.dll")]
-    public static extern short GetKeyState(int nVirtKey);
+    [DllImport("user32.dll", EntryPoint = "GetKeyState")]
+    private static extern short GetKeyStateNative(int nVirtKey);
+
+    // Off Windows (Mono) there is no user32: every key reads as up.
+    public static short GetKeyState(int nVirtKey)
+    {
+      return Environment.OSVersion.Platform == PlatformID.Win32NT ? GetKeyStateNative(nVirtKey) : (short)0;
+    }
 
     [DllImport("user32.dll")]
     internal static extern int GetSystemMetrics(int nIndex);
