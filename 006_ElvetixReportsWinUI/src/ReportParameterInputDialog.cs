@@ -86,6 +86,7 @@ namespace Elvetix.Reports.Win.UI
 			labelFormat.Margin = new Padding(3, 8, 3, 3);
 			this.comboExportFormat.DropDownStyle = ComboBoxStyle.DropDownList;
 			this.comboExportFormat.Width = 180;
+			this.comboExportFormat.FormattingEnabled = true;
 			this.comboExportFormat.Format += (s, e) => e.Value = ReportExportFormatDialog.GetExportFormatName((ReportExportFormatType)e.ListItem);
 
 			this.btnOK.Text = "OK";

@@ -324,13 +324,13 @@ DrawRectangle:
 			Case EntryType.EXDraw_ELLIPSE
 				'legacy
 				sb.Append("^FO")
-				sb.Append(startPointInDots.X)
+				sb.Append(leftTopForDot.X)
 				sb.Append(",")
-				sb.Append(startPointInDots.Y)
+				sb.Append(rightBottomForDot.Y)
 				sb.Append("^GE")
-				sb.Append(startPointInDots.X - endPointInDots.X)
+				sb.Append(Math.Abs(startPointInDots.X - endPointInDots.X))
 				sb.Append(",")
-				sb.Append(startPointInDots.Y - endPointInDots.Y)
+				sb.Append(Math.Abs(startPointInDots.Y - endPointInDots.Y))
 				sb.Append(",")
 				sb.Append(ConverterHelper.SizeToDots(Convert.ToInt32(graphic.Width), dpi))
 				' width in dots. 1 pixel is 8 dot. 1 pixel is minimum

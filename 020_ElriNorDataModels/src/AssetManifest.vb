@@ -411,7 +411,8 @@ Public Class AssetManifest
                 added = New Asset(rec)
                 added.ManifestId = ManifestId
                 added.State = AssetState.InManifest
-                If String.IsNullOrEmpty(added.Status) Then added.Status = Status
+                ' The status chosen on the screen is the item's new status (the server sends the last one).
+                added.Status = Status
                 If String.IsNullOrEmpty(added.ExternalCarrier) Then added.ExternalCarrier = CustomCarrier
                 For Each prop In Asset.ItemVarProperties.Values
                     If Not added.ItemVars.HasValue(prop.Id) AndAlso Not Elvetix.Core.Utilities.Convert2.IsEmpty(prop.CombinedValue) Then added.ItemVars.SetValue(prop.Id, prop.CombinedValue)

@@ -329,7 +329,7 @@ Partial Public Class MainPanel
     If ZenneRixData.GetClientSettings.Main.AreFlagsIntrusive Then
       ' The relative path resolves against the process working directory. Playback errors are
       ' swallowed so a missing or bad file never blocks the alert.
-      Dim myWav As New SoundPlayer("sound.wav")
+      Dim myWav As New SoundPlayer(IO.Path.GetFullPath("sound.wav"))
       Try
         myWav.Play()
       Catch ex As Exception
@@ -343,7 +343,7 @@ Partial Public Class MainPanel
     Else
       ' If the alerts pane is already visible, only a sound plays and the pane is left as it is.
       If flagsDockableControlPane.IsVisible Then
-        Dim myWav As New SoundPlayer("sound.wav")
+        Dim myWav As New SoundPlayer(IO.Path.GetFullPath("sound.wav"))
         Try
           myWav.Play()
         Catch ex As Exception

@@ -16,6 +16,41 @@ Public Class SearchResultsDialog
         StartPosition = FormStartPosition.CenterParent
         Controls.Add(ResultsGrid)
         Controls.Add(CountLabel)
+        ' The bulk actions of ZenneRixData on the selected rows: change their status, delete them.
+        ResultsGrid.ContextMenuStrip = New ContextMenuStrip()
+        ResultsGrid.ContextMenuStrip.Items.Add(ResourceValuesContext.Instance.GetString("caption_change_status") & "...", Nothing, AddressOf ChangeStatus_Click)
+        ResultsGrid.ContextMenuStrip.Items.Add(ResourceValuesContext.Instance.GetString("delete"), Nothing, AddressOf Delete_Click)
+    End Sub
+
+    Private Function SelectedAssetIds() As String()
+        Dim rows = ResultsGrid.Selected.Rows.Cast(Of UltraGridRow)().ToList()
+        If rows.Count = 0 AndAlso ResultsGrid.ActiveRow IsNot Nothing Then rows.Add(ResultsGrid.ActiveRow)
+        Return rows.Select(Function(r) Convert.ToString(r.Cells("AssetId").Value)).Distinct().ToArray()
+    End Function
+
+    Private Sub ChangeStatus_Click(sender As Object, e As EventArgs)
+        Dim ids = SelectedAssetIds()
+        If ids.Length = 0 Then Return
+        Dim status As String
+        Using dlg As New ChangeStatusDialog()
+            If dlg.ShowDialog(Me) <> DialogResult.OK Then Return
+            status = dlg.Status
+        End Using
+        Core.ZenneRixData.BulkUpdateStatuses(ids, status)
+        For Each row As DataRow In Results.Tables(0).Rows
+            If ids.Contains(Convert.ToString(row("AssetId"))) AndAlso row.Table.Columns.Contains("Status") Then row("Status") = status
+        Next
+    End Sub
+
+    Private Sub Delete_Click(sender As Object, e As EventArgs)
+        Dim ids = SelectedAssetIds()
+        If ids.Length = 0 OrElse Not Core.MessageBoxHelper.ShowDeleteMessage(Me, ids.Length, "item", "items") Then Return
+        Core.ZenneRixData.DeleteAssets(ids)
+        For Each row In Results.Tables(0).Rows.Cast(Of DataRow)().Where(Function(r) ids.Contains(Convert.ToString(r("AssetId")))).ToList()
+            row.Delete()
+        Next
+        Results.Tables(0).AcceptChanges()
+        CountLabel.Text = Results.Tables(0).Rows.Count.ToString() & " " & ResourceValuesContext.Instance.GetString("results")
     End Sub
 
     Public Property Title As String

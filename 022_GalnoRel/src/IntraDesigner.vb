@@ -2335,6 +2335,11 @@ Public Class IntraDesigner
     End Sub
 
     Private Sub LabelPrintDocument_PrintPage(sender As Object, e As PrintPageEventArgs) Handles LabelPrintDocument.PrintPage
+        ' The page (print preview) shows the work panel as the print form prints it: no gridlines,
+        ' shapes added by LabelPrintForm_PostDraw; panel pixels are the page's hundredths of an inch.
+        _bPauseDrawingGridlines = True
+        LabelPrintForm.PrintControl(e.Graphics, New Rectangle(Point.Empty, workPanel.Size), workPanel, 1.0F)
+        _bPauseDrawingGridlines = False
     End Sub
 
     Private Sub workPanel_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles workPanel.Paint

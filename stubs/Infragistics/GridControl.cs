@@ -616,6 +616,29 @@ namespace Infragistics.Win.UltraWinGrid
             BeforeEnterEditMode?.Invoke(this, ce);
             e.Cancel = ce.Cancel;
             if (!e.Cancel) AfterEnterEditMode?.Invoke(this, EventArgs.Empty);
+            var combo = (cell.EditorComponent ?? cell.Column.EditorComponent) as Infragistics.Win.UltraWinEditors.UltraComboEditor;
+            if (!e.Cancel && combo != null && combo.CheckedListSettings.EditorValueSource == EditorWithComboValueSource.CheckedItems)
+            {
+                e.Cancel = true;
+                DropDownCheckedList(cell, combo, view.GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, false));
+            }
+        }
+
+        /// <summary>A checked combo editor's list under the cell; on close the cell holds the checked items' values.</summary>
+        void DropDownCheckedList(UltraGridCell cell, Infragistics.Win.UltraWinEditors.UltraComboEditor combo, Rectangle rect)
+        {
+            var current = (cell.Value as IEnumerable<object>)?.ToList() ?? new List<object>();
+            var list = new CheckedListBox { CheckOnClick = true, BorderStyle = BorderStyle.None, DisplayMember = "DisplayText", Width = Math.Max(rect.Width, 120) };
+            foreach (var item in combo.Items.All) list.Items.Add(item, current.Contains(item.DataValue));
+            list.Height = Math.Min(200, Math.Max(1, list.Items.Count) * list.ItemHeight + 4);
+            var dd = new ToolStripDropDown { Padding = Padding.Empty };
+            dd.Items.Add(new ToolStripControlHost(list) { AutoSize = false, Size = list.Size, Padding = Padding.Empty });
+            dd.Closed += (s, e) =>
+            {
+                cell.Value = list.CheckedItems.Cast<ValueListItem>().Select(i => i.DataValue).ToArray();
+                CellChange?.Invoke(this, new CellEventArgs(cell));
+            };
+            dd.Show(view, new Point(rect.Left, rect.Bottom));
         }
 
         void View_CellValueChanged(object sender, DataGridViewCellEventArgs e)

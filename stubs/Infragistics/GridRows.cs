@@ -292,6 +292,7 @@ namespace Infragistics.Win.UltraWinGrid
                 if (vl != null) { var t = vl.GetText(v); if (t != null) return t; }
                 v = Column.Editor.Filter(ConversionDirection.EditorToDisplay, v);
                 if (v == null || v is DBNull) return Column.NullText ?? "";
+                if (v is object[]) return string.Join(", ", ((object[])v).Select(Convert.ToString));
                 if (!string.IsNullOrEmpty(Column.Format) && v is IFormattable) return ((IFormattable)v).ToString(Column.Format, null);
                 return Convert.ToString(v);
             }

@@ -621,6 +621,11 @@ namespace Infragistics.Win.UltraWinToolbars
             BuildStrips();
         }
 
+        static readonly System.Reflection.PropertyInfo MonoKeyboardCapture = typeof(Application).GetProperty("KeyboardCapture", System.Reflection.BindingFlags.Static | System.Reflection.BindingFlags.NonPublic);
+        /// <summary>Mono keeps a strip left in keyboard mode (Escape on its menu) as Application.KeyboardCapture and sends it the
+        /// next keys: let go of it before the strip is disposed (.NET has no such member).</summary>
+        static void ReleaseKeyboard(ToolStrip s) { if (MonoKeyboardCapture != null && MonoKeyboardCapture.GetValue(null, null) == s) MonoKeyboardCapture.SetValue(null, null, null); }
+
         void BuildStrips()
         {
             // A menu still open keeps its items: the strips are built again once it closes.
@@ -633,7 +638,7 @@ namespace Infragistics.Win.UltraWinToolbars
                 open.DropDownClosed += closed;
                 return;
             }
-            foreach (var s in strips) { s.Parent?.Controls.Remove(s); s.Dispose(); }
+            foreach (var s in strips) { s.Parent?.Controls.Remove(s); ReleaseKeyboard(s); s.Dispose(); }
             strips.Clear();
             bindings.RemoveAll(b => b.Key.IsDisposed);
             if (container == null) return;

@@ -219,6 +219,7 @@ namespace Microsoft.Reporting.WinForms
                     };
                 }
                 Controls.Add(grid);
+                grid.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells);
                 grid.Width = Math.Max(100, grid.Columns.GetColumnsWidth(DataGridViewElementStates.Visible) + 2);
                 grid.Height = grid.ColumnHeadersHeight + grid.Rows.GetRowsHeight(DataGridViewElementStates.Visible) + 2;
                 top = grid.Bottom + 4;

@@ -313,12 +313,12 @@ namespace ElriNor.StandinServer
             });
         }
 
-        /// <summary>The files of one history entry: signature, photo and attachments.</summary>
+        /// <summary>The images of one history entry: signature and photos (attachments are listed with the item's details; 021 AssetDetailsControl shows every link but the signature as a photo).</summary>
         Reply ImageLinks(Call c)
         {
             int ahId;
             int.TryParse(c.Rest, out ahId);
-            var links = Store.Files.Values.Where(f => f.AhIds.Contains(ahId))
+            var links = Store.Files.Values.Where(f => f.AhIds.Contains(ahId) && f.Kind != "attachment")
                 .Select(f => new { FileName = f.Name, FileGuid = f.Guid, Link = BaseUrl + "api/AssetFiles/Download/" + f.Guid + "/", ElvetixFileType = f.Kind }).ToArray();
             return Reply.Json(links);
         }

@@ -294,7 +294,7 @@ namespace ElriNor.StandinServer
             string ext;
             var title = report.ReportName + " - " + DateTime.Now.ToString("g", CultureInfo.InvariantCulture);
             var data = Render(table, title, format, out ext);
-            var file = new ReportFile(report.ReportName + ext, data) { Id = Store.NextId(), Description = report.ReportDescription, Format = format, ReportType = ReportType.SQL };
+            var file = new ReportFile(report.ReportName, data) { Id = Store.NextId(), Description = report.ReportDescription, Format = format, ReportType = ReportType.SQL };
             return Reply.Json(file);
         }
 

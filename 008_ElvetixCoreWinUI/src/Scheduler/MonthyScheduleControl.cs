@@ -219,7 +219,7 @@ namespace Elvetix.Core.Win.UI.Scheduler
                     }
                     parameters.Weeks = weeks;
 
-                    DaysOfWeek days = DaysOfWeek.None;
+                    DaysOfWeek days = DaysOfWeek.Unspecified;
                     foreach (ValueListItem valueListItem in cboOnDays.CheckedItems)
                     {
                         days |= (DaysOfWeek)valueListItem.DataValue;

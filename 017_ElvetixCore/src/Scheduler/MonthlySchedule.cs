@@ -227,7 +227,7 @@ namespace Elvetix.Core.Scheduler
                 expression = expression.Trim();
                 // Needs at least one week word followed by at least one weekday name, e.g. "First
                 // and Third Monday, Friday".
-                string strWeekDayExp = @"((First|Second|Third|Fourth|Last)(,\s*|\s+and\s+)?)+((Sunday|Monday|Tuesday|Wednesday|Thursday|Friday|Saturday)(,\s*|\s+and\s+)?)+";
+                string strWeekDayExp = @"((First|Second|Third|Fourth|Last)(,\s*|\s+and\s+|\s+)?)+((Sunday|Monday|Tuesday|Wednesday|Thursday|Friday|Saturday)(,\s*|\s+and\s+)?)+";
                 string strWeekExp = @"(?<week>First|Second|Third|Fourth|Last)(,\s|\s+and\s+)?";
                 string strDayExp = @"(?<day>Sunday|Monday|Tuesday|Wednesday|Thursday|Friday|Saturday)(,\s*|\s+and\s+)?";
 

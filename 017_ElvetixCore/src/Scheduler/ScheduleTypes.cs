@@ -30,7 +30,6 @@ namespace Elvetix.Core.Scheduler
     public enum DaysOfWeek
     {
         Unspecified = 0,
-        None = Unspecified,
         Sunday = 1 << 0,
         Monday = 1 << 1,
         Tuesday = 1 << 2,

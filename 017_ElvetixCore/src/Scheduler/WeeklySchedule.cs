@@ -211,7 +211,7 @@ namespace Elvetix.Core.Scheduler
             if (bMoveOn)
             {
                 // move to next week and format
-                firstDayInStartWeek = ScheduleUtils.GetDate(ScheduleUtils.GetBeginningOfWeek(StartsInternal.AddDays((totalWeeks + Weeks) * 7)));
+                firstDayInStartWeek = ScheduleUtils.GetDate(ScheduleUtils.GetBeginningOfWeek(StartsInternal.AddDays((totalWeeks + Weeks - totalWeeks % Weeks) * 7)));
             }
 
             // calculate first day in move on week

@@ -1,0 +1,39 @@
+Imports System.Reflection
+Imports ElriNor.Core
+Imports ElriNor.DataModels
+Imports Xunit
+
+Namespace AdvRel
+    ''' <summary>
+    ''' The stand-in server's seed holds the rule "Returned items": when the id field gets a value
+    ''' matching ^RET-\d+$, set the status to Returned and add the item.
+    ''' </summary>
+    <Collection("Client")>
+    Public Class AdvancedRelationshipTests
+
+        <Fact>
+        Public Sub TypedIdMatchingTheRulesPattern_SetsTheStatus()
+            Using session As New UI.StandinSession()
+                Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
+                ZenneRixData.LoadAllData()
+                GlobalLibrary.InitializeGlobals()
+                AssetManifest.DisposeCurrentManifest()
+                Using form As New Form()
+                    Dim panel As New Global.ElriNor.UI.MainPanel() With {.Dock = DockStyle.Fill}
+                    form.Controls.Add(panel)
+                    form.Show()
+                    AssetManifest.Current.Mode = Elvetix.Contracts.Data.Asset.DesktopClientProcessType.Receive
+                    DirectCast(panel.Controls.Find("StatusComboBox", True).Single(), Infragistics.Win.UltraWinEditors.UltraComboEditor).Value = "Received"
+                    Dim box = panel.Controls.Find("AssetTextBox", True).Single()
+
+                    box.Text = "RET-0042"
+                    GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(box, {New KeyEventArgs(Keys.Enter)})
+
+                    Assert.Equal("Returned", AssetManifest.Current.Status)
+                    Assert.Equal("Returned", AssetManifest.Current.Single(Function(a) a.AssetId = "RET-0042").Status)
+                End Using
+            End Using
+        End Sub
+
+    End Class
+End Namespace

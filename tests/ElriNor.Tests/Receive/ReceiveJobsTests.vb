@@ -1,0 +1,90 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports Elvetix.Contracts.Data.Asset
+Imports Elvetix.Contracts.Data.Flags
+Imports ElriNor.Core
+Imports ElriNor.DataModels
+Imports Xunit
+
+Namespace Receive
+    ''' <summary>
+    ''' Jobs 2, 3 and 4 on the scan screen (021 MainPanel) as 018's MainForm.AddMainPanel builds it,
+    ''' after a login and LoadAllData against the stand-in server.
+    ''' </summary>
+    <Collection("Client")>
+    Public Class ReceiveJobsTests
+
+        Private Shared Sub WithMainPanel(test As Action(Of Global.ElriNor.UI.MainPanel, UI.StandinSession))
+            Using session As New UI.StandinSession()
+                Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
+                ZenneRixData.LoadAllData()
+                GlobalLibrary.InitializeGlobals()
+                AssetManifest.DisposeCurrentManifest()
+                Using form As New Form()
+                    Dim panel As New Global.ElriNor.UI.MainPanel() With {.Dock = DockStyle.Fill}
+                    form.Controls.Add(panel)
+                    form.Show()
+                    AssetManifest.Current.Mode = DesktopClientProcessType.Receive
+                    panel.Controls.Find("StatusComboBox", True).OfType(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)().Single().Value = "Received"
+                    test(panel, session)
+                End Using
+            End Using
+        End Sub
+
+        ''' <summary>Types an id into the item box and presses Enter, as a user or a scanner does.</summary>
+        Private Shared Sub Scan(panel As Control, id As String)
+            Dim box = panel.Controls.Find("AssetTextBox", True).Single()
+            Assert.True(box.Enabled, "the item box takes the next id")
+            box.Text = id
+            GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(box, {New KeyEventArgs(Keys.Enter)})
+        End Sub
+
+        <Fact>
+        Public Sub TwoScannedItemsAreSubmittedToTheServer()
+            WithMainPanel(
+                Sub(panel, session)
+                    Scan(panel, "RCV-T-1")
+                    Scan(panel, "RCV-T-2")
+                    Assert.Equal({"RCV-T-1", "RCV-T-2"}, AssetManifest.Current.Select(Function(a) a.AssetId).ToArray())
+
+                    Assert.True(Global.ElriNor.UI.IntraRuntimeHelper.SubmitManifest())
+
+                    For Each id In {"RCV-T-1", "RCV-T-2"}
+                        Assert.Equal("Received", session.Server.Store.Assets.Single(Function(a) a.Record.AssetID = id).Latest.Status)
+                    Next
+                End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub SwitchingToSortWithItemsInTheManifestIsRefused()
+            WithMainPanel(
+                Sub(panel, session)
+                    Scan(panel, "SRT-T-1")
+                    Dim reason As CannotSwitchManifestModeReason? = Nothing
+                    AddHandler AssetManifest.Current.ModeChangeError, Sub(s, e) reason = e
+
+                    AssetManifest.Current.Mode = DesktopClientProcessType.Sort
+
+                    Assert.Equal(CannotSwitchManifestModeReason.AssetsAlreadyInManifest, reason)
+                    Assert.Equal(DesktopClientProcessType.Receive, AssetManifest.Current.Mode)
+                End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub AnItemAlertIsStoredAndShownWhenTheItemIsScanned()
+            WithMainPanel(
+                Sub(panel, session)
+                    Dim alert As New FlagRecord With {.FlagType = FlagType.AssetAlert, .RefId = "ALR-T-1", .Description = "Handle with care",
+                        .Owner = "clerk", .StartDate = DateTime.Today, .EndDate = DateTime.Today.AddDays(7), .IsActive = True}
+                    ZenneRixData.UpdateFlag(alert)
+                    Assert.True(alert.Id > 0)
+                    Dim stored = ZenneRixData.GetAssetFlags("ALR-T-1").Tables(0).Rows.Cast(Of DataRow)()
+                    Assert.Contains(stored, Function(r) Convert.ToString(r("FlagDescription")) = "Handle with care")
+
+                    Scan(panel, "ALR-T-1")
+
+                    Assert.Contains(AssetManifest.Current.Flags, Function(f) f.Id = alert.Id)
+                End Sub)
+        End Sub
+    End Class
+End Namespace

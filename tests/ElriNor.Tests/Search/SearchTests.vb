@@ -1,0 +1,62 @@
+Imports Elvetix.Contracts.Data.Asset
+Imports Elvetix.Contracts.Data.Search
+Imports ElriNor.Core
+Imports ElriNor.DataModels
+Imports ElriNor.UI
+Imports Xunit
+
+Namespace Search
+    <Collection("Client")>
+    Public Class SearchTests
+
+        Private Shared Sub Receive(status As String, ParamArray ids As String())
+            Dim manifest As New AssetManifest With {.Mode = DesktopClientProcessType.Receive, .Status = status}
+            For Each id In ids
+                manifest.AssetId = id
+                Assert.Equal(InvalidManifestAddAssetReason.None, manifest.AddAsset())
+            Next
+            Assert.Equal(SubmitErrorReason.None, manifest.Submit())
+        End Sub
+
+        Private Shared Function Found(criteria As SearchCriteria) As String()
+            criteria.OutputFields = SearchOutputControl.GetDefaultSearchOutputs()
+            criteria.Options = New SearchOptions With {.MaxNumReturnRecords = 200, .AssetSearchType = AssetSearchType.CurrentAssets}
+            Dim ds = ZenneRixData.PerformSearch(criteria, Guid.NewGuid().ToString())
+            Return ds.Tables(0).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("AssetId"))).OrderBy(Function(s) s).ToArray()
+        End Function
+
+        <Fact>
+        Public Sub BasicSearchById_AndGeneralSearchByStatus_ReturnExactlyTheMatchingItems()
+            Using session As New UI.StandinSession()
+                Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
+                ZenneRixData.LoadAllData()
+                Receive("Received", "FIND-01", "FIND-02")
+                Receive("Delivered", "FIND-03", "FIND-04")
+
+                Assert.Equal({"FIND-02"}, Found(New BasicSearchCriteria With {.AssetId = "FIND-02"}))
+
+                Dim general As New GeneralSearchCriteriaControl()
+                general.Criteria = New GeneralSearchCriteria With {.Statuses = {"Delivered"}}
+                Assert.True(general.IsValidSearch(False))
+                Assert.Equal({"FIND-03", "FIND-04"}, Found(general.Criteria))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub SavedSearch_ComesBackFromGetSavedSearches_AndRuns()
+            Using session As New UI.StandinSession()
+                Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
+                ZenneRixData.LoadAllData()
+                Receive("Returned", "SAVED-01")
+                Dim criteria As New GeneralSearchCriteria With {.Statuses = {"Returned"}}
+                criteria.OutputFields = SearchOutputControl.GetDefaultSearchOutputs()
+
+                ZenneRixData.UpdateSavedSearch("Returned items", criteria)
+
+                Dim saved = ZenneRixData.GetSavedSearches().Single(Function(s) s.Name = "Returned items")
+                Assert.Equal({"SAVED-01"}, Found(saved.Criteria))
+            End Using
+        End Sub
+
+    End Class
+End Namespace
