@@ -24,6 +24,8 @@ Public Class LoginForm2
     Private ReadOnly VersionLabel As New Label With {.AutoSize = True, .ForeColor = Color.Gray}
     Friend WithEvents OkButton As New Button With {.Text = "Log in"}
     Friend WithEvents CancelLoginButton As New Button With {.Text = "Cancel", .DialogResult = DialogResult.Cancel}
+    ' Offered instead of user name and password for a profile whose login method is ExternalDelegated.
+    Friend WithEvents SsoControl As SingleSignonControl
 
     Private _settings As SpeedConsoleAppSettings
 
@@ -46,6 +48,7 @@ Public Class LoginForm2
         Controls.AddRange(New Control() {ProfileLabel, ProfileComboBox, UserNameLabel, UserNameTextBox, PasswordLabel, PasswordTextBox, VersionLabel, OkButton, CancelLoginButton})
         AcceptButton = OkButton
         CancelButton = CancelLoginButton
+        AddHandler ProfileComboBox.SelectedIndexChanged, AddressOf ProfileComboBox_SelectedIndexChanged
     End Sub
 
     Public ReadOnly Property UserPrincipal As IPrincipal
@@ -103,6 +106,50 @@ Public Class LoginForm2
         End Try
         ProfileComboBox.DisplayMember = "Name"
         If ProfileComboBox.SelectedIndex < 0 AndAlso ProfileComboBox.Items.Count > 0 Then ProfileComboBox.SelectedIndex = 0
+    End Sub
+
+    ''' <summary>
+    ''' A profile that signs in through its identity provider (LoginMethod ExternalDelegated) gets the
+    ''' single sign-on button, with the browser the profile names; any other profile the password fields.
+    ''' </summary>
+    Private Sub ProfileComboBox_SelectedIndexChanged(sender As Object, e As EventArgs)
+        Dim item = TryCast(ProfileComboBox.SelectedItem, ProfileItem)
+        Dim delegated = item IsNot Nothing AndAlso item.ProfileInfo.LoginMethod = Elvetix.Core.Configuration.Settings.IntraClientLoginMethods.ExternalDelegated
+        If delegated AndAlso SsoControl Is Nothing Then
+            SsoControl = New SingleSignonControl With {.Location = New Point(100, 40), .Size = New Size(205, 80)}
+            Controls.Add(SsoControl)
+        End If
+        If delegated Then
+            SsoControl.ClientName = IntraServiceProxyProperties.Instance.AppInstanceName
+            SsoControl.ProfileID = item.ProfileID
+            SsoControl.BrowserType = CType(If(item.ProfileInfo.DelegatedSsoBrowserType, 0), Elvetix.Core.Configuration.Settings.DesktopClientDelegatedSsoBrowserType)
+        End If
+        If SsoControl IsNot Nothing Then SsoControl.Visible = delegated
+        For Each c As Control In {UserNameLabel, UserNameTextBox, PasswordLabel, PasswordTextBox, OkButton}
+            c.Visible = Not delegated
+        Next
+    End Sub
+
+    ''' <summary>The session the server opened for the signed-in user serves every later call, as after a password login.</summary>
+    Private Sub SsoControl_SignInSuccess(sender As Object, e As EventArgs) Handles SsoControl.SignInSuccess
+        Dim principal = SsoControl.UserPrincipal
+        Dim props = IntraServiceProxyProperties.Instance
+        props.ProfileID = SsoControl.ProfileID
+        props.Username = principal.Identity.Name
+        props.AccessToken = principal.ZenneRixUserIdentity.SessionId
+        LoginHelper.CloseConnections()
+        Threading.Thread.CurrentPrincipal = principal
+        _UserPrincipal = principal
+        _Profile = TryCast(ProfileComboBox.SelectedItem, ProfileItem)
+        If _settings IsNot Nothing Then
+            _settings.LastProfileUsed = SsoControl.ProfileID
+            _settings.Save()
+        End If
+        DialogResult = DialogResult.OK
+    End Sub
+
+    Private Sub SsoControl_SignInFailed(sender As Object, e As EventArgs) Handles SsoControl.SignInFailed
+        MessageBox.Show(Me, "The single sign-on did not complete.", Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
     End Sub
 
     Private Sub OkButton_Click(sender As Object, e As EventArgs) Handles OkButton.Click

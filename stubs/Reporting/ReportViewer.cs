@@ -219,8 +219,10 @@ namespace Microsoft.Reporting.WinForms
                     };
                 }
                 Controls.Add(grid);
-                grid.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells);
-                grid.Width = Math.Max(100, grid.Columns.GetColumnsWidth(DataGridViewElementStates.Visible) + 2);
+                int width = 0;
+                foreach (DataGridViewColumn column in grid.Columns)
+                    width += column.Width = column.GetPreferredWidth(DataGridViewAutoSizeColumnMode.AllCells, true);
+                grid.Width = Math.Max(100, width + 2);
                 grid.Height = grid.ColumnHeadersHeight + grid.Rows.GetRowsHeight(DataGridViewElementStates.Visible) + 2;
                 top = grid.Bottom + 4;
             }

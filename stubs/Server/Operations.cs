@@ -30,7 +30,7 @@ namespace ElriNor.StandinServer
         {
             Route("lapi/login/GetServiceInformation", c => Reply.Json(new ServiceInformationDto { AppVersion = (string)Store.Seed.Server["AppVersion"], HostingEnvironment = ServiceInformationDto.ENV_DEV, UseWebApi = true }), true);
             Route("lapi/login/GetServiceVersion", c => Reply.Json(new Version((string)Store.Seed.Server["ServerVersion"])), true);
-            Route("lapi/login/GetProfileList", c => Reply.Json(new[] { Store.Seed.Profile }), true);
+            Route("lapi/login/GetProfileList", c => Reply.Json(new[] { LoginProfile() }), true);
             Route("lapi/login/GetManagementConsoleLoginProfileList", c => Reply.Json(new[] { Store.Seed.Profile }), true);
             Route("lapi/login/Login", Login);
             Route("lapi/dc/AuthenticateUser", AuthenticateUser);
@@ -473,6 +473,15 @@ namespace ElriNor.StandinServer
             return Reply.Json(true);
         }
 
+        /// <summary>The profile as both ProfileInfo and LoginProfileDto read it: the login method and SSO browser come from the profile settings.</summary>
+        Newtonsoft.Json.Linq.JObject LoginProfile()
+        {
+            var profile = Newtonsoft.Json.Linq.JObject.FromObject(Store.Seed.Profile);
+            string method, browser;
+            if (Store.Seed.ProfileSettings.TryGetValue("DesktopClient.Login.Method", out method)) profile["LoginMethod"] = int.Parse(method);
+            if (Store.Seed.ProfileSettings.TryGetValue("DesktopClient.Login.Delegated.BrowserType", out browser)) profile["DelegatedSsoBrowserType"] = int.Parse(browser);
+            return profile;
+        }
         Reply SsoInitiate(Call c)
         {
             var p = c.Arg<InitiateSsoParametersDto>();

@@ -258,14 +258,17 @@ namespace Elvetix.Core.Templates {
 
 					var ifConstruct = new IfConstruct();
 					((IfGroupConstruct) current.Parent).Children.Add(ifConstruct);
+					current = ifConstruct;
+					this.ParseIfConstruct(ifConstruct, token.Parameters, token.StartIndex);
 
 				} else if (token.Command.Equals(CONDITIONAL_ELSE)) {
 					if (!(current.Parent is IfGroupConstruct))
 						throw new TemplateFormatException("Error parsing template.  Did not see an opening #if command before elseif.", token.StartIndex, this.GetLineNumber(token.StartIndex));
 
 					var ifConstruct = new IfConstruct();
-					ifConstruct.Children.Add(new StaticConstruct("true"));
+					ifConstruct.Conditions.Add(new StaticConstruct("true"));
 					((IfGroupConstruct) current.Parent).Children.Add(ifConstruct);
+					current = ifConstruct;
 
 				} else if (token.Command.Equals(CONDITIONAL_IF_END)) {
 					--nLevel;
@@ -388,9 +391,9 @@ namespace Elvetix.Core.Templates {
 
 			}
 
-			// The regex is tested against one character at a time, so it allows letters, digits
-			// and underscore only.
-			var validCharacters = new Regex("^[a-zA-Z0-9_]$");
+			// The regex is tested against one character at a time: letters, digits, underscore
+			// and the '@' of names such as @index (IsNameValid checks where it stands).
+			var validCharacters = new Regex("^[a-zA-Z0-9_@]$");
 
 			while (!var.IsEnd) {
                 char c = var.Peek();

@@ -1,43 +1,43 @@
 using System;
 using Elvetix.Core.Scheduler;
 using Xunit;
-using Xunit.Abstractions;
 
 namespace Elvetix.Tests.Library
 {
     public class ScheduleTypeTests
     {
-        private readonly ITestOutputHelper _out;
-        public ScheduleTypeTests(ITestOutputHelper o) { _out = o; }
+        private static readonly DateTimeOffset Start = new DateTimeOffset(2024, 1, 1, 9, 0, 0, TimeSpan.Zero); // a Monday
 
-        private static T Utc<T>(T s, DateTimeOffset starts) where T : ISchedule
+        private static ISchedule Utc(ISchedule s, DateTimeOffset? starts = null)
         {
             s.TimeZone = TimeZoneInfo.Utc;
-            s.Starts = starts;
+            s.Starts = starts ?? Start;
             return s;
         }
 
         [Fact]
-        public void EachScheduleTypeGivesItsNextOccurrence()
+        public void EachScheduleTypeGivesItsNextOccurrenceAndReadsBackItsText()
         {
-            var start = new DateTimeOffset(2024, 1, 1, 9, 0, 0, TimeSpan.Zero); // Monday 09:00
-            var baseTime = new DateTimeOffset(2024, 1, 10, 12, 0, 0, TimeSpan.Zero); // Wednesday noon
-            Action<string, ISchedule> show = (n, s) => _out.WriteLine(n + ": " + s + " -> " + s.GetNextOccurrence(baseTime));
+            var wednesday = new DateTimeOffset(2024, 1, 10, 12, 0, 0, TimeSpan.Zero);
+            Func<ISchedule, DateTimeOffset?> next = s => s.GetNextOccurrence(wednesday);
 
-            show("once", Utc(new OneTimeSchedule(), new DateTimeOffset(2024, 2, 1, 8, 0, 0, TimeSpan.Zero)));
-            show("interval", Utc(new IntervalSchedule(TimeSpan.FromHours(5)), start));
-            show("daily", Utc(new DailySchedule(3), start));
-            show("weekly", Utc(new WeeklySchedule(DaysOfWeek.Monday | DaysOfWeek.Friday, 2), start));
-            show("monthlyDays", Utc(new MonthlySchedule(MonthsOfYear.January | MonthsOfYear.March, 15, -1), start));
-            show("monthlyWeek", Utc(new MonthlySchedule(MonthsOfYear.February, WeeksOfMonth.Second, DaysOfWeek.Tuesday), start));
-            show("nearest", new NearestWeekdaySchedule(Utc(new MonthlySchedule(MonthsOfYear.February, 10), start)));
-            var coll = Utc(new ScheduleCollection { Utc(new DailySchedule(3), start), Utc(new OneTimeSchedule(), baseTime.AddHours(1)) }, start);
-            show("coll", coll);
-            foreach (var text in new[] { "Once", "01:30:00", "Everyday", "Every 3 days", "Every 2 weeks on Monday and Friday", "15th and Last days of January and March", "Second Tuesday of February", "Weekday closest to 10th day of February", "0 6 * * 0" })
-            {
-                ISchedule s;
-                _out.WriteLine(text + " parses " + ScheduleUtils.TryParse(text, out s) + " " + (s == null ? "" : s.GetType().Name + " " + s));
-            }
+            Assert.Equal(Start.AddDays(31).AddHours(-1), next(Utc(new OneTimeSchedule(), Start.AddDays(31).AddHours(-1))));
+            Assert.Equal(wednesday.AddHours(1), next(Utc(new IntervalSchedule(TimeSpan.FromHours(5)))));
+            Assert.Equal(Start.AddDays(12), next(Utc(new DailySchedule(3))));
+            // Every other week from the week of Jan 1: the week of Jan 8 is skipped, Jan 15 is next.
+            var fortnightly = Utc(new WeeklySchedule(DaysOfWeek.Monday | DaysOfWeek.Friday, 2));
+            Assert.Equal(Start.AddDays(14), next(fortnightly));
+            Assert.Equal(Start.AddDays(14), Utc(new MonthlySchedule(MonthsOfYear.January | MonthsOfYear.March, 15, -1)).GetNextOccurrence(wednesday));
+            // Feb 10 2024 is a Saturday: the nearest weekday is Friday the 9th.
+            Assert.Equal(new DateTimeOffset(2024, 2, 9, 9, 0, 0, TimeSpan.Zero), next(new NearestWeekdaySchedule(Utc(new MonthlySchedule(MonthsOfYear.February, 10)))));
+            var both = (ScheduleCollection)Utc(new ScheduleCollection());
+            both.Add(Utc(new DailySchedule(3)));
+            both.Add(fortnightly);
+            Assert.Equal(Start.AddDays(12), next(both));
+
+            Assert.Equal("Every 2 weeks on Monday and Friday", fortnightly.ToString());
+            Assert.True(ScheduleUtils.TryParse("Second Tuesday of February", out ISchedule parsed));
+            Assert.Equal(new DateTimeOffset(2024, 2, 13, 9, 0, 0, TimeSpan.Zero), next(Utc(parsed)));
         }
     }
 }

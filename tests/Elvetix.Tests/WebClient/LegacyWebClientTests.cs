@@ -21,7 +21,7 @@ namespace Elvetix.Tests.WebClient
     /// </summary>
     public class LegacyWebClientTests
     {
-        private class SeenRequest
+        internal class SeenRequest
         {
             public Uri RequestedUri;
             public string Method, ContentType, Body;
@@ -51,6 +51,12 @@ namespace Elvetix.Tests.WebClient
         /// Serves one request with the given reply and returns what the client sent.
         /// </summary>
         private static SeenRequest Serve(Action<ElvetixDesktopWebClient> call, int status, string contentType, byte[] reply)
+            => Serve<ElvetixDesktopWebClient>(call, status, contentType, reply);
+
+        /// <summary>
+        /// The same for any of the web clients (desktop, management, kiosk print agent).
+        /// </summary>
+        internal static SeenRequest Serve<T>(Action<T> call, int status, string contentType, byte[] reply) where T : ElvetixWebClientBase, new()
         {
             int port = FreePort();
             var creator = new HttpsToHttp();
@@ -75,7 +81,7 @@ namespace Elvetix.Tests.WebClient
             server.Start();
             try
             {
-                var client = new ElvetixDesktopWebClient
+                var client = new T
                 {
                     Properties = new IntraRequestProperties
                     {
@@ -101,7 +107,7 @@ namespace Elvetix.Tests.WebClient
             return seen;
         }
 
-        private static byte[] Utf8(string s) => Encoding.UTF8.GetBytes(s);
+        internal static byte[] Utf8(string s) => Encoding.UTF8.GetBytes(s);
 
         private static DataSet Layouts()
         {

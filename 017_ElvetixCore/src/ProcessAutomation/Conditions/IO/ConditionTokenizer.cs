@@ -27,7 +27,7 @@ namespace Elvetix.Core.ProcessAutomation.Conditions.IO
             // Allowing StartConditionParameters before the closing bracket permits an empty list
             // such as @x().
             _hshTokenOrder.Add(TokenType.EndConditionParameters, new TokenOrder { CanBeFirst = false, ValidAfter = new TokenType[] { TokenType.Parameter, TokenType.StartConditionParameters } });
-            _hshTokenOrder.Add(TokenType.EndGroup      , new TokenOrder { CanBeFirst = false, ValidAfter = new TokenType[] { TokenType.EndGroup ,  TokenType.EndConditionParameters } });
+            _hshTokenOrder.Add(TokenType.EndGroup      , new TokenOrder { CanBeFirst = false, ValidAfter = new TokenType[] { TokenType.EndGroup ,  TokenType.EndConditionParameters, TokenType.TrueOrFalse } });
             _hshTokenOrder.Add(TokenType.LogicalOperator, new TokenOrder { CanBeFirst = false, ValidAfter = new TokenType[] { TokenType.EndConditionParameters , TokenType.EndGroup , TokenType.TrueOrFalse } });
             _hshTokenOrder.Add(TokenType.Parameter     , new TokenOrder { CanBeFirst = false, ValidAfter = new TokenType[] { TokenType.StartConditionParameters , TokenType.ParameterSeparator } });
             // A separator may only follow a parameter, so a leading or doubled comma is rejected.

@@ -1,0 +1,47 @@
+Imports Elvetix.Labels
+Imports Xunit
+
+Namespace GalnoRel
+
+    ''' <summary>Faults met running the designer's jobs (15, 17) under Mono.</summary>
+    Public Class GalnoRelDesignerTests
+
+        ' Job 15: the text properties dialog opens for a label whose alignment is not the default.
+        <Fact>
+        Public Sub TextPropertiesOpenForACentredLabel()
+            Dim text As New LabelInfo With {.Text = "Mail room", .TextAlign = ContentAlignment.MiddleCenter}
+            Using dlg As New Global.GalnoRel.LabelProperties(text, New Dictionary(Of LabelField, Object)())
+                Assert.Equal(ContentAlignment.MiddleCenter, dlg.GetControl.TextAlign)
+            End Using
+        End Sub
+
+        ' Job 15: QR and Aztec previews are drawn at the scale factor, with dark modules.
+        <Theory>
+        <InlineData(BarcodeType.QrCode)>
+        <InlineData(BarcodeType.Aztec)>
+        Public Sub TwoDimensionalBarcodeIsDrawnAtItsScale(type As BarcodeType)
+            Dim barcode As New BarcodeInfo With {.BarcodeType = type, .BarcodeData = "TRK-0042", .ScaleFactor = 1}
+            barcode.Refresh()
+            Dim oneFold = barcode.Image.Width
+            barcode.ScaleFactor = 3
+            barcode.Refresh()
+
+            Dim bmp = DirectCast(barcode.Image, Bitmap)
+            Assert.Equal(oneFold * 3, bmp.Width)
+            Assert.Contains(Enumerable.Range(0, bmp.Width * bmp.Height), Function(i) bmp.GetPixel(i Mod bmp.Width, i \ bmp.Width).R < 128)
+        End Sub
+
+        ' Job 17: a circle drawn left to right prints as a ^GE from its top-left corner with a positive size.
+        <Fact>
+        Public Sub ZplCircleStartsAtItsTopLeftCorner()
+            Dim builder As New ElvetixLabelBuilder(400, 300)
+            builder.CustGraphics.Add(New DrawInfo(EntryType.Ellipse, 100, 50, 200, 100, 1, "Black"))
+
+            Dim zpl = ZplLabelConverter.Create(builder.Label, 203, New Dictionary(Of LabelField, Object), Nothing)
+
+            Assert.Contains("^FO203,102^GE203,101,", zpl)
+        End Sub
+
+    End Class
+
+End Namespace
