@@ -209,7 +209,20 @@ namespace Infragistics.Win.UltraWinDock
                 var sz = area.Size.IsEmpty ? shown[0].Size : area.Size;
                 var panel = new Panel { Dock = dock, Width = sz.Width > 0 ? sz.Width : 220, Height = sz.Height > 0 ? sz.Height : 180 };
                 var split = new Splitter { Dock = dock };
-                foreach (var p in shown.AsEnumerable().Reverse()) panel.Controls.Add(PaneFrame(p, shown.Count));
+                // Several panes share the area: each gets its own size (else an even share), the last one the rest, with splitters between.
+                bool vertical = dock == DockStyle.Left || dock == DockStyle.Right;
+                foreach (var p in shown.AsEnumerable().Reverse())
+                {
+                    var frame = PaneFrame(p, shown.Count);
+                    if (shown.Count > 1 && p != shown[shown.Count - 1])
+                    {
+                        frame.Dock = vertical ? DockStyle.Top : DockStyle.Left;
+                        if (vertical) frame.Height = p.Size.Height > 0 ? p.Size.Height : Math.Max(panel.Height, host.ClientSize.Height) / shown.Count;
+                        else frame.Width = p.Size.Width > 0 ? p.Size.Width : Math.Max(panel.Width, host.ClientSize.Width) / shown.Count;
+                    }
+                    panel.Controls.Add(frame);
+                    if (p != shown[0]) panel.Controls.Add(new Splitter { Dock = vertical ? DockStyle.Top : DockStyle.Left });
+                }
                 Add(split); Add(panel);
             }
             host.ResumeLayout(true);
@@ -218,7 +231,7 @@ namespace Infragistics.Win.UltraWinDock
 
         Control PaneFrame(DockableControlPane p, int count)
         {
-            var frame = new Panel { Dock = count == 1 ? DockStyle.Fill : DockStyle.Top, Height = 200 };
+            var frame = new Panel { Dock = DockStyle.Fill };
             var caption = new ToolStrip { Dock = DockStyle.Top, GripStyle = ToolStripGripStyle.Hidden };
             caption.Items.Add(new ToolStripLabel(p.Text ?? p.Key));
             var close = new ToolStripButton("x") { Alignment = ToolStripItemAlignment.Right };

@@ -220,14 +220,16 @@ namespace Infragistics.Win.UltraWinEditors
             Box = box;
             box.TextChanged += (s, e) => { OnTextChanged(e); OnValueChanged(); };
         }
+        /// <summary>An editor over another control (the combo editor, a text editor in Infragistics too): Box stays null.</summary>
+        protected TextEditorControlBase(Control inner) : base(inner) { }
         public override string Text { get => Box.Text; set => Box.Text = value ?? ""; }
-        public object Value { get => Text; set => Text = value == null || value is DBNull ? "" : Convert.ToString(value); }
+        public virtual object Value { get => Text; set => Text = value == null || value is DBNull ? "" : Convert.ToString(value); }
         protected override object EditorValue { get => Text; set => Text = Convert.ToString(value); }
-        public int TextLength => Box.TextLength;
-        public int SelectionStart { get => Box.SelectionStart; set => Box.SelectionStart = value; }
-        public int SelectionLength { get => Box.SelectionLength; set => Box.SelectionLength = value; }
+        public virtual int TextLength => Box.TextLength;
+        public virtual int SelectionStart { get => Box.SelectionStart; set => Box.SelectionStart = value; }
+        public virtual int SelectionLength { get => Box.SelectionLength; set => Box.SelectionLength = value; }
         public string SelectedText { get => Box.SelectedText; set => Box.SelectedText = value; }
-        public void SelectAll() { Box.SelectAll(); }
+        public virtual void SelectAll() { Box.SelectAll(); }
         public bool ReadOnly { get => Box.ReadOnly; set => Box.ReadOnly = value; }
         public int MaxLength { get => Box.MaxLength; set => Box.MaxLength = value; }
     }
@@ -265,7 +267,7 @@ namespace Infragistics.Win.UltraWinEditors
     }
 
     /// <summary>A combo box over a value list: Value is the chosen item's data value; in checked-list mode, picking an item checks it and Value is the list of checked values.</summary>
-    public class UltraComboEditor : EditorControlBase
+    public class UltraComboEditor : TextEditorControlBase
     {
         readonly ComboBox combo;
         ValueList valueList;
@@ -342,11 +344,12 @@ namespace Infragistics.Win.UltraWinEditors
         public void CloseUp() { combo.DroppedDown = false; }
         public void Clear() { combo.SelectedIndex = -1; combo.Text = ""; }
         public void SetCheckState(CheckState state) { valueList.SetCheckState(state); }
-        public int SelectionStart { get => combo.SelectionStart; set => combo.SelectionStart = value; }
-        public int SelectionLength { get => combo.SelectionLength; set => combo.SelectionLength = value; }
-        public void SelectAll() { combo.SelectAll(); }
+        public override int TextLength => combo.Text.Length;
+        public override int SelectionStart { get => combo.SelectionStart; set => combo.SelectionStart = value; }
+        public override int SelectionLength { get => combo.SelectionLength; set => combo.SelectionLength = value; }
+        public override void SelectAll() { combo.SelectAll(); }
 
-        public object Value
+        public override object Value
         {
             get
             {

@@ -460,7 +460,7 @@ namespace Infragistics.Win.UltraWinGrid
         protected override void OnFontChanged(EventArgs e) { base.OnFontChanged(e); view.Font = Font; }
         public override bool AllowDrop { get => base.AllowDrop; set { base.AllowDrop = value; view.AllowDrop = value; } }
 
-        bool FilterRowShown => DisplayLayout.Override.FilterUIType == FilterUIType.FilterRow && DisplayLayout.Override.AllowRowFiltering == DefaultableBoolean.True && Rows.Band != null;
+        bool FilterRowShown => DisplayLayout.Override.FilterUIType == FilterUIType.FilterRow && DisplayLayout.Override.AllowRowFiltering != DefaultableBoolean.False && Rows.Band != null; // FilterUIType alone shows the filter row
         UltraGridRow RowAt(int index) { return index >= 0 && index < view.Rows.Count ? view.Rows[index].Tag as UltraGridRow : null; }
         UltraGridCell CellAt(int rowIndex, int colIndex)
         {
@@ -570,6 +570,8 @@ namespace Infragistics.Win.UltraWinGrid
         {
             if (syncing || view.CurrentCell == null) return;
             var row = RowAt(view.CurrentCell.RowIndex);
+            // The view still shows rows the list has dropped until the next sync: those are no row of the grid.
+            if (row != null && row.IsDataRow && !Rows.Descendants().Contains(row)) return;
             var cell = CellAt(view.CurrentCell.RowIndex, view.CurrentCell.ColumnIndex);
             syncing = true;
             try { if (row != null && !row.IsFilterRow) ActiveRow = row; activeCell = cell; }

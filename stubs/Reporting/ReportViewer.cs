@@ -219,9 +219,16 @@ namespace Microsoft.Reporting.WinForms
                     };
                 }
                 Controls.Add(grid);
+                // The columns fit their text (measured here: Mono sizes no column before the grid is shown).
+                grid.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.None;
                 int width = 0;
                 foreach (DataGridViewColumn column in grid.Columns)
-                    width += column.Width = column.GetPreferredWidth(DataGridViewAutoSizeColumnMode.AllCells, true);
+                {
+                    int w = TextRenderer.MeasureText(column.HeaderText, grid.Font).Width;
+                    foreach (DataGridViewRow r in grid.Rows)
+                        w = Math.Max(w, TextRenderer.MeasureText(Convert.ToString(r.Cells[column.Index].Value), grid.Font).Width);
+                    width += column.Width = w + 12;
+                }
                 grid.Width = Math.Max(100, width + 2);
                 grid.Height = grid.ColumnHeadersHeight + grid.Rows.GetRowsHeight(DataGridViewElementStates.Visible) + 2;
                 top = grid.Bottom + 4;

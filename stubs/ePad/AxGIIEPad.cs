@@ -1,7 +1,8 @@
 // Stand-in for the GIIEPad ActiveX control's interop wrapper (AxGIIEPADLib.AxGIIEPad), through which
 // 019 EPadInkSigCapControl reads an ePad-Ink signature pad. There is no COM and no pad here: the
-// control offers one provider ("ePad-Ink") with one device, and the control itself is the pad's
-// surface. While a connection is open, mouse strokes over it raise PadData with the pen position in
+// control offers one provider ("ePad-Ink") with one device. The pad is a device of its own: while a
+// connection is open, a small "ePad" window is its writing surface (the control on the form is too small
+// to write on, but strokes over it count too). Mouse strokes raise PadData with the pen position in
 // the device's data range, fTouch true while the button is down and false when the pen is lifted.
 // Only the members the caller uses are here.
 using System;
@@ -38,6 +39,7 @@ namespace AxGIIEPADLib
         bool _providerOpen;
         bool _connectionOpen;
         bool _penDown;
+        Form _padWindow;
 
         public event _DGIIEPadEvents_PadDataEventHandler PadData;
 
@@ -87,6 +89,15 @@ namespace AxGIIEPADLib
         public bool OpenConnection(short device)
         {
             _connectionOpen = _providerOpen && device == 0;
+            if (_connectionOpen && _padWindow == null)
+            {
+                _padWindow = new Form { Text = "ePad (stand-in)", ClientSize = new System.Drawing.Size(400, 200), FormBorderStyle = FormBorderStyle.FixedToolWindow,
+                    ShowInTaskbar = false, TopMost = true, StartPosition = FormStartPosition.CenterScreen, ControlBox = false };
+                _padWindow.MouseDown += (s, e) => PenDown(_padWindow, e);
+                _padWindow.MouseMove += (s, e) => PenMove(_padWindow, e);
+                _padWindow.MouseUp += (s, e) => PenUp(_padWindow, e);
+                _padWindow.Show();
+            }
             return _connectionOpen;
         }
 
@@ -94,6 +105,18 @@ namespace AxGIIEPADLib
         {
             _connectionOpen = false;
             _penDown = false;
+            if (_padWindow != null)
+            {
+                _padWindow.Dispose();
+                _padWindow = null;
+            }
+        }
+
+        protected override void Dispose(bool disposing)
+        {
+            if (disposing)
+                CloseConnection();
+            base.Dispose(disposing);
         }
 
         public int ConnGetDataRangeMinX() { return _connectionOpen ? MinX : 0; }
@@ -106,40 +129,56 @@ namespace AxGIIEPADLib
         protected override void OnMouseDown(MouseEventArgs e)
         {
             base.OnMouseDown(e);
-            if (e.Button == MouseButtons.Left)
-            {
-                _penDown = true;
-                Report(e, true);
-            }
+            PenDown(this, e);
         }
 
         protected override void OnMouseMove(MouseEventArgs e)
         {
             base.OnMouseMove(e);
-            if (_penDown)
-                Report(e, true);
+            PenMove(this, e);
         }
 
         protected override void OnMouseUp(MouseEventArgs e)
         {
             base.OnMouseUp(e);
-            if (_penDown)
+            PenUp(this, e);
+        }
+
+        void PenDown(Control surface, MouseEventArgs e)
+        {
+            if (e.Button == MouseButtons.Left)
             {
-                _penDown = false;
-                Report(e, false);
+                _penDown = true;
+                Report(surface, e, true);
             }
         }
 
-        /// <summary>Maps the mouse position on the control onto the data range and raises PadData.</summary>
-        void Report(MouseEventArgs e, bool touch)
+        void PenMove(Control surface, MouseEventArgs e)
         {
-            if (!_connectionOpen || ClientSize.Width <= 0 || ClientSize.Height <= 0)
+            if (_penDown)
+                Report(surface, e, true);
+        }
+
+        void PenUp(Control surface, MouseEventArgs e)
+        {
+            if (_penDown)
+            {
+                _penDown = false;
+                Report(surface, e, false);
+            }
+        }
+
+        /// <summary>Maps the mouse position on the writing surface onto the data range and raises PadData.</summary>
+        void Report(Control surface, MouseEventArgs e, bool touch)
+        {
+            var size = surface.ClientSize;
+            if (!_connectionOpen || size.Width <= 0 || size.Height <= 0)
                 return;
-            int x = Math.Max(0, Math.Min(ClientSize.Width, e.X));
-            int y = Math.Max(0, Math.Min(ClientSize.Height, e.Y));
+            int x = Math.Max(0, Math.Min(size.Width, e.X));
+            int y = Math.Max(0, Math.Min(size.Height, e.Y));
             PadData?.Invoke(this, new _DGIIEPadEvents_PadDataEvent(
-                MinX + x * (MaxX - MinX) / ClientSize.Width,
-                MinY + y * (MaxY - MinY) / ClientSize.Height,
+                MinX + x * (MaxX - MinX) / size.Width,
+                MinY + y * (MaxY - MinY) / size.Height,
                 touch));
         }
     }

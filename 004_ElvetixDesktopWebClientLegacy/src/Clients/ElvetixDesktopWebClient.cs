@@ -62,7 +62,15 @@ namespace Elvetix.Desktop.WebClient.Legacy.Clients
 
         public AddNewRecipientReturn AddRecipient(RecipientRecord recipient)
         {
-            return RecipientRequests.AddRecipient(Client, recipient);
+            try
+            {
+                return RecipientRequests.AddRecipient(Client, recipient);
+            }
+            catch (System.Net.WebException webEx) when ((webEx.Response as System.Net.HttpWebResponse)?.StatusCode == System.Net.HttpStatusCode.Conflict)
+            {
+                // A taken id comes back as 409: the fault the add-recipient dialogs catch over WCF.
+                throw new System.ServiceModel.FaultException<DuplicateRecipientException>(new DuplicateRecipientException());
+            }
         }
 
         public DataSet GetCustomRepientViewData(int customRecipViewConfigSetId, Dictionary<string, string> queryParameters)

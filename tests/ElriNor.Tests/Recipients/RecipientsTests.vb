@@ -1,0 +1,30 @@
+Imports Elvetix.Contracts.Data
+Imports Elvetix.Contracts.Data.Recipient
+Imports Elvetix.Contracts.Data.Search
+Imports ElriNor.Core
+Imports Xunit
+
+Namespace Recipients
+    <Collection("Client")>
+    Public Class RecipientsTests
+
+        ' Job 5: a recipient added the way both add dialogs do (names only, no full name) is stored and
+        ' found again by the server query GetFilteredRecipients, as the lazy-load grid asks it.
+        <Fact>
+        Public Sub AddedRecipientIsFoundByGetFilteredRecipients()
+            Using session As New UI.StandinSession()
+                Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
+                ZenneRixData.LoadAllData()
+                Dim empId = "T" & Guid.NewGuid().ToString("N").Substring(0, 8)
+                Dim rec As New RecipientRecord With {.EmpId = empId, .FirstName = "Tess", .LastName = "Tester", .RecipientType = RecipientType.Person, .Status = 1}
+
+                Assert.Equal(empId, ZenneRixData.AddRecipient(rec).Recipient.EmpId)
+
+                Dim found = ZenneRixData.GetRecipients({New RecipientFilterClause(RecipientFilterField.EmpID, SearchComparisonType.Equals, empId)}).Tables.Item(0)
+                Assert.Single(found.Rows.Cast(Of DataRow)())
+                Assert.True(ZenneRixData.DoesRecipientExist(empId))
+            End Using
+        End Sub
+
+    End Class
+End Namespace
