@@ -1521,7 +1521,7 @@ Public Module AdvRelProcessor
 
     Dim processAssetInput As New Elvetix.Contracts.Data.Asset.ProcessAssetInput(currentAssetId)
     processAssetInput.ProcessExtCarrier = False
-    processAssetInput.ProcessType = AssetManifest.Current.Mode.ToString
+    processAssetInput.ProcessType = CType(AssetManifest.Current.Mode, ScreenMode).ToString
     processAssetInput.ManifestId = New Guid().ToString()
     processAssetInput.DecodePurolator = False
 

@@ -114,7 +114,7 @@ Public Class LoginForm2
     ''' </summary>
     Private Sub ProfileComboBox_SelectedIndexChanged(sender As Object, e As EventArgs)
         Dim item = TryCast(ProfileComboBox.SelectedItem, ProfileItem)
-        Dim delegated = item IsNot Nothing AndAlso item.ProfileInfo.LoginMethod = Elvetix.Core.Configuration.Settings.IntraClientLoginMethods.ExternalDelegated
+        Dim delegated = item IsNot Nothing AndAlso If(item.ProfileInfo.LoginMethod, 0) = Elvetix.Core.Configuration.Settings.IntraClientLoginMethods.ExternalDelegated
         If delegated AndAlso SsoControl Is Nothing Then
             SsoControl = New SingleSignonControl With {.Location = New Point(100, 40), .Size = New Size(205, 80)}
             Controls.Add(SsoControl)

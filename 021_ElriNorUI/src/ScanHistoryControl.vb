@@ -392,13 +392,13 @@ Public Class ScanHistoryControl
                         Dim record As AssetRecord = DirectCast(row.ListObject, AssetRecord)
                         Dim defaultPrinter As String = Nothing
                         Dim origin As String = record.ProcessType
-                        If origin = DesktopClientProcessType.Label.ToString Then
+                        If origin = CType(DesktopClientProcessType.Label, ScreenMode).ToString Then
                             alternateLabelid = ZenneRixData.GetClientSettings().Receive.LabelId
                             defaultPrinter = ZenneRixData.GetClientSettings().Receive.LabelPrinter
-                        ElseIf origin = DesktopClientProcessType.Sort.ToString Then
+                        ElseIf origin = CType(DesktopClientProcessType.Sort, ScreenMode).ToString Then
                             alternateLabelid = ZenneRixData.GetClientSettings().Sort.LabelId
                             defaultPrinter = ZenneRixData.GetClientSettings().Sort.LabelPrinter
-                        ElseIf origin = DesktopClientProcessType.Inventory.ToString Then
+                        ElseIf origin = CType(DesktopClientProcessType.Inventory, ScreenMode).ToString Then
                             alternateLabelid = ZenneRixData.GetClientSettings().ToDo.LabelId
                             defaultPrinter = ZenneRixData.GetClientSettings().ToDo.LabelPrinter
                         End If

@@ -110,6 +110,7 @@ namespace Infragistics.Win.UltraWinGrid
                     AddBand(band0, null, null, new PropertyDescriptor[0], old, 0);
                     notifier = boundList as IBindingList;
                     if (notifier != null) notifier.ListChanged += OnListChanged;
+                    Rows.List.Clear(); // the old list's rows must not meet the new columns (PerformAutoResize in InitializeLayout)
                     InitializeLayout?.Invoke(this, new InitializeLayoutEventArgs(layout));
                 }
                 finally { binding = false; }
@@ -410,7 +411,11 @@ namespace Infragistics.Win.UltraWinGrid
                 case UltraGridAction.EnterEditModeAndDropdown:
                     if (activeCell == null) return false;
                     ToViewCurrent();
-                    return view.CurrentCell != null && view.BeginEdit(true);
+                    if (view.CurrentCell == null || !view.BeginEdit(true)) return false;
+                    // Asked while Mono's grid detaches its editing control (a focus change inside EndEdit), the edit is left
+                    // without a control and every later EndEdit fails: begin it again once that is over.
+                    BeginInvoke((Action)(() => { if (view.IsCurrentCellInEditMode && view.EditingControl == null) { view.CancelEdit(); view.BeginEdit(true); } }));
+                    return true;
                 case UltraGridAction.ExitEditMode:
                 case UltraGridAction.CommitRow:
                     return view.EndEdit();
@@ -478,6 +483,8 @@ namespace Infragistics.Win.UltraWinGrid
             try
             {
                 var band = Rows.Band ?? (DisplayLayout.Bands.Count > 0 ? DisplayLayout.Bands[0] : null);
+                // Leave the current cell first: Mono's DataGridView otherwise raises CellLeave for a row it has already removed.
+                try { if (view.IsCurrentCellInEditMode) view.EndEdit(); view.CurrentCell = null; } catch (InvalidOperationException) { }
                 view.Rows.Clear();
                 view.Columns.Clear();
                 if (band == null) return;
@@ -485,8 +492,9 @@ namespace Infragistics.Win.UltraWinGrid
                 view.RowHeadersVisible = ov.RowSelectors != DefaultableBoolean.False;
                 view.ColumnHeadersVisible = band.ColHeadersVisible;
                 view.MultiSelect = ov.SelectTypeRow != SelectType.Single && ov.SelectTypeRow != SelectType.SingleAutoDrag;
-                view.SelectionMode = ov.CellClickAction == CellClickAction.RowSelect ? DataGridViewSelectionMode.FullRowSelect : DataGridViewSelectionMode.RowHeaderSelect;
-                view.ReadOnly = ov.AllowUpdate == DefaultableBoolean.False;
+                view.SelectionMode = ov.CellClickAction == CellClickAction.RowSelect || band.Columns.Any(c => !c.Hidden && c.CellClickAction == CellClickAction.RowSelect) ? DataGridViewSelectionMode.FullRowSelect : DataGridViewSelectionMode.RowHeaderSelect;
+                // With a filter row the filter cells stay editable: read-only data cells are marked cell by cell (AddViewRow).
+                view.ReadOnly = ov.AllowUpdate == DefaultableBoolean.False && !FilterRowShown;
                 view.AutoSizeColumnsMode = DisplayLayout.AutoFitStyle == AutoFitStyle.ResizeAllColumns ? DataGridViewAutoSizeColumnsMode.Fill : DataGridViewAutoSizeColumnsMode.None;
                 var cols = band.Columns.Where(c => !c.Hidden).OrderBy(c => c.Header.VisiblePosition).ToList();
                 foreach (var c in cols)
@@ -494,7 +502,7 @@ namespace Infragistics.Win.UltraWinGrid
                     DataGridViewColumn vc = c.Style == ColumnStyle.Button || c.Style == ColumnStyle.EditButton ? new DataGridViewButtonColumn()
                         : c.DataType == typeof(bool) || c.Style == ColumnStyle.CheckBox ? (DataGridViewColumn)new DataGridViewCheckBoxColumn() : new DataGridViewTextBoxColumn();
                     vc.Name = c.Key; vc.HeaderText = c.Header.Caption; vc.Tag = c; vc.Width = Math.Max(c.Width, 5);
-                    vc.ReadOnly = c.CellActivation != Activation.AllowEdit || c.CellClickAction == CellClickAction.RowSelect;
+                    vc.ReadOnly = ReadOnlyColumn(c) && !FilterRowShown;
                     vc.SortMode = DataGridViewColumnSortMode.Programmatic;
                     view.Columns.Add(vc);
                 }
@@ -507,6 +515,8 @@ namespace Infragistics.Win.UltraWinGrid
             ToViewSelection();
             ToViewCurrent();
         }
+
+        static bool ReadOnlyColumn(UltraGridColumn c) { return c.CellActivation != Activation.AllowEdit || c.CellClickAction == CellClickAction.RowSelect; }
 
         void AddViewRow(UltraGridRow r, List<UltraGridColumn> cols)
         {
@@ -529,7 +539,7 @@ namespace Infragistics.Win.UltraWinGrid
                     if (!cell.Appearance.BackColor.IsEmpty) vcell.Style.BackColor = cell.Appearance.BackColor;
                     if (!cell.Appearance.ForeColor.IsEmpty) vcell.Style.ForeColor = cell.Appearance.ForeColor;
                     if (!string.IsNullOrEmpty(cell.ToolTipText)) vcell.ToolTipText = cell.ToolTipText;
-                    if (!r.IsFilterRow && cell.Activation != Activation.AllowEdit) vcell.ReadOnly = true;
+                    if (!r.IsFilterRow && (cell.Activation != Activation.AllowEdit || ReadOnlyColumn(cols[i]) || DisplayLayout.Override.AllowUpdate == DefaultableBoolean.False)) vcell.ReadOnly = true;
                 }
                 if (r.IsFilterRow) vr.DefaultCellStyle.BackColor = SystemColors.Info;
                 if (!r.Appearance.BackColor.IsEmpty) vr.DefaultCellStyle.BackColor = r.Appearance.BackColor;

@@ -249,6 +249,8 @@ namespace Infragistics.Win.UltraWinToolbars
             var split = item as ToolStripSplitButton;
             // A segmented state button's button part toggles its checked state before the click.
             if (split != null) split.ButtonClick += (s, e) => { if (DropDownArrowStyle == DropDownArrowStyle.SegmentedStateButton) Checked = !Checked; Manager?.OnToolClick(this); };
+            // In a menu, a click on a segmented item's text (not its submenu arrow) is its tool click.
+            else if (inMenu && DropDownArrowStyle == DropDownArrowStyle.Segmented) item.Click += (s, e) => Manager?.OnToolClick(this);
             return item;
         }
     }

@@ -86,5 +86,18 @@ Namespace Receive
                     Assert.Contains(AssetManifest.Current.Flags, Function(f) f.Id = alert.Id)
                 End Sub)
         End Sub
+        <Fact>
+        Public Sub AToDoItemIsStoredUnderTheProcessTypeTheScanHistoryReprintsBy()
+            WithMainPanel(
+                Sub(panel, session)
+                    AssetManifest.Current.Mode = DesktopClientProcessType.ToDo
+                    Scan(panel, "TDO-T-1")
+                    Assert.True(Global.ElriNor.UI.IntraRuntimeHelper.SubmitManifest())
+
+                    Dim stored = session.Server.Store.Assets.Single(Function(a) a.Record.AssetID = "TDO-T-1").Latest.ProcessType
+                    Assert.Equal(Global.Elvetix.Core.ClientProcessType.Pickup, stored)
+                    Assert.Equal(CType(DesktopClientProcessType.Inventory, ScreenMode).ToString, stored)
+                End Sub)
+        End Sub
     End Class
 End Namespace

@@ -30,12 +30,11 @@ namespace Elvetix.Contracts.Data.Asset
         SortBagOut = Sort,
         GenBoxing = Sort,
         AssetDetailsUpdate = SearchUpdate,
+        // The scan history's names for the receive and to-do screens (021 ScanHistoryControl).
+        Label = Receive,
+        Inventory = Pickup,
         [EnumMember]
         Recall = 5,
-        [EnumMember]
-        Label = 6,
-        [EnumMember]
-        Inventory = 7,
         [EnumMember]
         Error = -1,
     }
