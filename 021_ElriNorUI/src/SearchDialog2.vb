@@ -171,7 +171,7 @@ Public Class SearchDialog2
             ' reads the field rather than its argument, and Invoke blocks until it has run on the
             ' UI thread.
             ShowSearchResultsDialog(_dsSearchResults, args.SearchCriteria)
-        Catch abortEx As Threading.ThreadAbortException
+        Catch abortEx As Exception When TypeOf abortEx Is Threading.ThreadAbortException OrElse TypeOf abortEx.InnerException Is Threading.ThreadAbortException ' Mono wraps the abort of a running request in a WebException
         Catch ex As Exception
             Core.LoggingHandler.HandleError(ex)
             DisplayError(ex, "An error occurred while performing a search.")

@@ -256,7 +256,6 @@ Public Class SearchOutputControl2
 
     Private Sub AssignSelectedOutputFields()
         Dim outputs = New List(Of SearchOutputField)
-        Console.WriteLine("DBG72 sel=" & gridAvailableFields.Selected.Rows.Count & " active=" & (gridAvailableFields.ActiveRow IsNot Nothing))
         For Each row In gridAvailableFields.Selected.Rows
             'Prevent group labels from being assigned
             If Not IsLabelRow(row) AndAlso row.IsDataRow Then
@@ -281,7 +280,6 @@ Public Class SearchOutputControl2
         For Each f In outputFields
             ' Lookups use SearchOutputField as the key. A field passed in from elsewhere is found
             ' only when it compares equal to a tag created in CreateAvailableFieldsDataSource.
-            Console.WriteLine("DBG72 f=" & f.ToString() & " has=" & _hshAvailableFields.ContainsKey(f))
             If _hshAvailableFields.ContainsKey(f) Then
                 Dim dr As DataRow = _hshAvailableFields(f)
                 ' A Deleted row means the field is already in the output list. Duplicates in the
@@ -582,7 +580,6 @@ Public Class SearchOutputControl2
 
         Try
             Dim lDefaults() As String = ZenneRixData.GetClientSettings.Misc.SearchDefaultOutputs
-            Console.WriteLine("DBG72 defaults=" & If(lDefaults Is Nothing, "<nothing>", String.Join("|", lDefaults)))
             ' A null or empty setting falls back to the built-in list. Any exception while reading
             ' or converting the setting also falls back to the whole built-in list, even if only
             ' one entry caused it.
@@ -595,7 +592,6 @@ Public Class SearchOutputControl2
                 Return defaultOutputsList.ToArray()
             End If
         Catch ex As Exception
-            Console.WriteLine("DBG72 " & ex.ToString())
         End Try
         Return defaultOutputs
     End Function

@@ -342,7 +342,7 @@ namespace Infragistics.Win.UltraWinEditors
         public bool IsDroppedDown => combo.DroppedDown;
         public void DropDown() { combo.DroppedDown = true; }
         public void CloseUp() { combo.DroppedDown = false; }
-        public void Clear() { combo.SelectedIndex = -1; combo.Text = ""; }
+        public void Clear() { if (CheckedMode) { Value = null; return; } combo.SelectedIndex = -1; combo.Text = ""; }
         public void SetCheckState(CheckState state) { valueList.SetCheckState(state); }
         public override int TextLength => combo.Text.Length;
         public override int SelectionStart { get => combo.SelectionStart; set => combo.SelectionStart = value; }

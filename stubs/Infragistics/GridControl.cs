@@ -607,6 +607,15 @@ namespace Infragistics.Win.UltraWinGrid
             var cell = CellAt(e.RowIndex, e.ColumnIndex);
             if (cell == null || row.IsFilterRow) return;
             ClickCell?.Invoke(this, new ClickCellEventArgs(cell));
+            // A cell editor with a drop-down button (e.g. a grid of a history entry's files) drops its control under the cell.
+            var drop = ((cell.EditorComponent ?? cell.Column.EditorComponent) as Infragistics.Win.UltraWinEditors.EditorControlBase)?.ButtonsRight.OfType<Infragistics.Win.UltraWinEditors.DropDownEditorButton>().FirstOrDefault(b => b.Control != null);
+            if (drop != null && cell.Activation == Activation.AllowEdit)
+            {
+                var r = view.GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, false);
+                var dd = new ToolStripDropDown { Padding = Padding.Empty };
+                dd.Items.Add(new ToolStripControlHost(drop.Control) { AutoSize = false, Size = drop.Control.Size, Padding = Padding.Empty });
+                dd.Show(view, new Point(r.Left, r.Bottom));
+            }
             if (cell.Column.Style == ColumnStyle.Button || cell.Column.Style == ColumnStyle.EditButton || cell.Style == ColumnStyle.Button) ClickCellButton?.Invoke(this, new CellEventArgs(cell));
             if (cell.Column.DataType == typeof(bool) && cell.Activation == Activation.AllowEdit && DisplayLayout.Override.AllowUpdate != DefaultableBoolean.False)
             { cell.Value = !(cell.Value is bool && (bool)cell.Value); CellChange?.Invoke(this, new CellEventArgs(cell)); }

@@ -58,5 +58,21 @@ Namespace Search
             End Using
         End Sub
 
+        <Fact>
+        Public Sub SavedDefaultOutputs_AreReadBackAfterReload()
+            Using session As New UI.StandinSession()
+                Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
+                ZenneRixData.ClearAllData() ' the settings object of an earlier session would take the value
+                ZenneRixData.LoadAllData()
+                ' What SearchOutputOptionsControl's "save as default output" does; the setting is new to this client.
+                ZenneRixData.GetClientSettings().Misc.SearchDefaultOutputs = {"1", "2", "80_2"}
+                ZenneRixData.SaveClientConfig()
+
+                ZenneRixData.ClearAllData()
+                ZenneRixData.LoadAllData()
+                Assert.Equal({"1", "2", "80_2"}, SearchOutputControl2.GetDefaultSearchOutputs().Select(Function(f) f.ToStringKey()).ToArray())
+            End Using
+        End Sub
+
     End Class
 End Namespace

@@ -136,6 +136,11 @@ namespace Elvetix.Core.Configuration.Providers {
 				{
 					initalFieldValue = Convert.ToInt32(initialValue).ToString();
 				}
+				else if (initialValue is System.Collections.IEnumerable && !(initialValue is string))
+				{
+					// A list (e.g. string[]) is written in its setting's own text form, not as its type name.
+					initalFieldValue = this.SettingDescriptions[ZenneRixSettingsKeyAttribute.GetAttribute(key.Field).Key].SerializeValue(initialValue);
+				}
 				else
 				{
 					initalFieldValue = Convert.ToString(initialValue);
