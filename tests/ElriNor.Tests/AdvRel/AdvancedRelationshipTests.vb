@@ -13,16 +13,8 @@ Namespace AdvRel
 
         <Fact>
         Public Sub TypedIdMatchingTheRulesPattern_SetsTheStatus()
-            Using session As New UI.StandinSession()
-                Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
-                ZenneRixData.LoadAllData()
-                GlobalLibrary.InitializeGlobals()
-                AssetManifest.DisposeCurrentManifest()
-                Using form As New Form()
-                    Dim panel As New Global.ElriNor.UI.MainPanel() With {.Dock = DockStyle.Fill}
-                    form.Controls.Add(panel)
-                    form.Show()
-                    AssetManifest.Current.Mode = Elvetix.Contracts.Data.Asset.DesktopClientProcessType.Receive
+            UI.StandinSession.WithMainPanel(
+                Sub(panel, session)
                     DirectCast(panel.Controls.Find("StatusComboBox", True).Single(), Infragistics.Win.UltraWinEditors.UltraComboEditor).Value = "Received"
                     Dim box = panel.Controls.Find("AssetTextBox", True).Single()
 
@@ -31,32 +23,21 @@ Namespace AdvRel
 
                     Assert.Equal("Returned", AssetManifest.Current.Status)
                     Assert.Equal("Returned", AssetManifest.Current.Single(Function(a) a.AssetId = "RET-0042").Status)
-                End Using
-            End Using
+                End Sub)
         End Sub
 
         ''' <summary>The seed's "before submit" rule: status Delivered sets the status back to Received and returns false, which cancels the submit.</summary>
         <Fact>
         Public Sub BeforeSubmitRule_ReturningFalse_CancelsTheSubmit()
-            Using session As New UI.StandinSession()
-                Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
-                ZenneRixData.LoadAllData()
-                GlobalLibrary.InitializeGlobals()
-                AssetManifest.DisposeCurrentManifest()
-                Using form As New Form()
-                    Dim panel As New Global.ElriNor.UI.MainPanel() With {.Dock = DockStyle.Fill}
-                    form.Controls.Add(panel)
-                    form.Show()
-                    Global.ElriNor.UI.AdvRelProcessor.MainForm = form
-                    AssetManifest.Current.Mode = Elvetix.Contracts.Data.Asset.DesktopClientProcessType.Receive
+            UI.StandinSession.WithMainPanel(
+                Sub(panel, session)
                     AssetManifest.Current.Status = "Delivered"
                     AssetManifest.Current.AddAsset(New Elvetix.Contracts.Data.Asset.ProcessAssetInput("PKG-300"), True)
 
                     Assert.Equal(SubmitErrorReason.Cancelled, AssetManifest.Current.Submit())
                     Assert.Equal("Received", AssetManifest.Current.Status)
                     Assert.Equal(1, AssetManifest.Current.Count)
-                End Using
-            End Using
+                End Sub)
         End Sub
 
     End Class

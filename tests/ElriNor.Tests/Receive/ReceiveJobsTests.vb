@@ -15,20 +15,11 @@ Namespace Receive
     Public Class ReceiveJobsTests
 
         Private Shared Sub WithMainPanel(test As Action(Of Global.ElriNor.UI.MainPanel, UI.StandinSession))
-            Using session As New UI.StandinSession()
-                Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
-                ZenneRixData.LoadAllData()
-                GlobalLibrary.InitializeGlobals()
-                AssetManifest.DisposeCurrentManifest()
-                Using form As New Form()
-                    Dim panel As New Global.ElriNor.UI.MainPanel() With {.Dock = DockStyle.Fill}
-                    form.Controls.Add(panel)
-                    form.Show()
-                    AssetManifest.Current.Mode = DesktopClientProcessType.Receive
+            UI.StandinSession.WithMainPanel(
+                Sub(panel, session)
                     panel.Controls.Find("StatusComboBox", True).OfType(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)().Single().Value = "Received"
                     test(panel, session)
-                End Using
-            End Using
+                End Sub)
         End Sub
 
         ''' <summary>Types an id into the item box and presses Enter, as a user or a scanner does.</summary>

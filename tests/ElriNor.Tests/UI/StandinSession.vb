@@ -43,6 +43,27 @@ Namespace UI
             Global.ElriNor.UI.AdvRelProcessor.MainForm = New Form()
         End Sub
 
+        ''' <summary>
+        ''' Logs in, loads the data and shows the scan screen on a form as 018's MainForm does (the form is
+        ''' the rule processor's main form), in Receive mode; then runs the test.
+        ''' </summary>
+        Public Shared Sub WithMainPanel(test As Action(Of Global.ElriNor.UI.MainPanel, StandinSession))
+            Using session As New StandinSession()
+                Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
+                Global.ElriNor.Core.ZenneRixData.LoadAllData()
+                Global.ElriNor.Core.GlobalLibrary.InitializeGlobals()
+                Global.ElriNor.DataModels.AssetManifest.DisposeCurrentManifest()
+                Using form As New Form()
+                    Dim panel As New Global.ElriNor.UI.MainPanel() With {.Dock = DockStyle.Fill}
+                    form.Controls.Add(panel)
+                    form.Show()
+                    Global.ElriNor.UI.AdvRelProcessor.MainForm = form
+                    Global.ElriNor.DataModels.AssetManifest.Current.Mode = Elvetix.Contracts.Data.Asset.DesktopClientProcessType.Receive
+                    test(panel, session)
+                End Using
+            End Using
+        End Sub
+
         Public Sub Dispose() Implements IDisposable.Dispose
             Server.Stop()
             Global.ElriNor.UI.AdvRelProcessor.MainForm.Dispose()
