@@ -2026,7 +2026,7 @@ Partial Public Class AssetDetailsControl
         If MouseButtons = MouseButtons.Left Then
             Dim cell = UltraGridHelper.GetClickedLinkCell(sender)
             If cell IsNot Nothing Then
-                If String.Equals(cell.Column.Key, SearchFilterFields.AssetId.ToString(), StringComparison.OrdinalIgnoreCase) Then
+                If String.Equals(cell.Column.Key, Elvetix.Core.Utilities.EnumEx.GetDeclaredName(SearchFilterFields.AssetId), StringComparison.OrdinalIgnoreCase) Then
                     ' the asset id 
                     Dim clickedAssetId As String = cell.Text
                     IntraRuntimeHelper.ShowAssetDetailsDialog(Me.ParentForm, clickedAssetId, False)
@@ -2047,14 +2047,14 @@ Partial Public Class AssetDetailsControl
         e.Layout.Override.RowSelectors = DefaultableBoolean.True
 
         ' Column keys are SearchFilterFields names, so the child items table must contain them.
-        col = band.Columns(SearchFilterFields.AssetId.ToString())
+        col = band.Columns(Elvetix.Core.Utilities.EnumEx.GetDeclaredName(SearchFilterFields.AssetId))
         col.Hidden = False
         col.Header.Caption = ResourceValuesContext.Instance.GetString("asset_id")
         col.Style = ColumnStyle.URL
         col.Header.VisiblePosition = iPosition
         iPosition += 1
 
-        col = band.Columns(SearchFilterFields.Status.ToString())
+        col = band.Columns(Elvetix.Core.Utilities.EnumEx.GetDeclaredName(SearchFilterFields.Status))
         col.Hidden = False
         col.Header.Caption = ResourceValuesContext.Instance.GetString("status")
         col.Header.VisiblePosition = iPosition
@@ -2063,7 +2063,7 @@ Partial Public Class AssetDetailsControl
         ' Scan Date
         Dim fmt = System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern & " " & System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortTimePattern
         ' Same short date and short time pattern as the history grid.
-        col = band.Columns(SearchFilterFields.ScanDate.ToString())
+        col = band.Columns(Elvetix.Core.Utilities.EnumEx.GetDeclaredName(SearchFilterFields.ScanDate))
         col.Hidden = False
         col.Format = fmt
         col.Editor.DataFilter = New TalriTia.Infragistics.Win.LocalizeDate_DataFilter(True)

@@ -31,7 +31,7 @@ Public Class FlagDetailsDialog
         CancelButton = CloseDialogButton
 
         DetailsTextBox.Text = String.Join(Environment.NewLine, {
-            alert.FlagType.ToString() & ": " & alert.RefId,
+            Elvetix.Core.Utilities.EnumEx.GetDeclaredName(alert.FlagType) & ": " & alert.RefId,
             alert.Description,
             "",
             "Owner: " & alert.Owner,

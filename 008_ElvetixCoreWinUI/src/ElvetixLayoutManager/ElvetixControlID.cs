@@ -64,7 +64,7 @@ namespace Elvetix.Core.Win.UI.ElvetixLayoutManager
 
         public override string ToString()
         {
-            return Index == 0 ? ID.ToString() : ID.ToString() + Index.ToString();
+            return Index == 0 ? Elvetix.Core.Utilities.EnumEx.GetDeclaredName(ID) : Elvetix.Core.Utilities.EnumEx.GetDeclaredName(ID) + Index.ToString();
         }
     }
 

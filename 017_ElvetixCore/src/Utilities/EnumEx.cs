@@ -291,5 +291,21 @@ namespace Elvetix.Core.Utilities
 
             return attributes[0].Value;
         }
+
+        /// <summary>
+        /// The name of the first member declared with this value. Where other names share the value
+        /// (members added after it), Enum.ToString under Mono may give any of them.
+        /// </summary>
+        public static string GetDeclaredName(object enumValue)
+        {
+            foreach (var field in enumValue.GetType().GetFields(System.Reflection.BindingFlags.Public | System.Reflection.BindingFlags.Static))
+            {
+                if (field.GetValue(null).Equals(enumValue))
+                {
+                    return field.Name;
+                }
+            }
+            return enumValue.ToString();
+        }
     }
 }

@@ -168,7 +168,7 @@ namespace Elvetix.Core.Vars
         /// </summary>
         public override string ToString()
         {
-            string c = Field.ToString();
+            string c = EnumEx.GetDeclaredName(Field);
             if (VarId != null)
             {
                 c += VarId.Value.ToString();

@@ -25,7 +25,8 @@ Namespace Core
 
                 Assert.Equal(SubmitErrorReason.None, manifest.Submit())
 
-                Assert.Equal({"Before", "SubmittingParentManifest", "SubmittingSubAsset", "SubmittingSubAsset", "PostProcessingManifest", "Completed", "Submitted"}, events.ToArray())
+                Dim subAsset As String = SubmitActionProgress.SubmittingSubAsset.ToString()
+                Assert.Equal({"Before", SubmitActionProgress.SubmittingParentManifest.ToString(), subAsset, subAsset, SubmitActionProgress.PostProcessingManifest.ToString(), SubmitActionProgress.Completed.ToString(), "Submitted"}, events.ToArray())
                 For Each id In {"SUB-0001", "SUB-0002"}
                     Dim stored = session.Server.Store.Assets.Single(Function(a) a.Record.AssetID = id)
                     Assert.Equal("Received", stored.Latest.Status)
