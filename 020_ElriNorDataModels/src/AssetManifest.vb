@@ -281,6 +281,7 @@ Public Class AssetManifest
             End If
             _activeAsset = asset
             ShowSelectedItemVars()
+            RefreshSelectedFiles()
             OnPropertyChanged("ActiveAsset")
         Finally
             IsAssetSelectionChanging = False
@@ -813,6 +814,12 @@ Public Class FlagCollection
     End Property
 
     Protected Overrides Sub InsertItem(index As Integer, item As FlagRecord)
+        ' An edited or rescanned alert is one already listed: it takes that entry's place.
+        Dim listed = Items.FirstOrDefault(Function(f) f Is item OrElse (item.Id > 0 AndAlso f.Id = item.Id))
+        If listed IsNot Nothing Then
+            SetItem(IndexOf(listed), item)
+            Return
+        End If
         MyBase.InsertItem(index, item)
         RaiseEvent FlagAdded(Me, EventArgs.Empty)
     End Sub

@@ -343,6 +343,7 @@ Public Class AdvancedSearchCriteriaControl
         addAsOrClauseButtonTool = New ButtonTool("AddAsOr")
         UltraToolbarsManager1.Tools.Add(addAsOrClauseButtonTool)
         addClausePopupTool.Tools.AddTool(addAsOrClauseButtonTool.Key)
+        btnAddClause.PopupItem = addClausePopupTool
         addAsOrClauseButtonTool.SharedProps.Caption = Intra.Resources.Core.ResourceValuesContext.Instance.GetString("add_as_or")
 
         fieldSelector.DataSource = fieldDataTable

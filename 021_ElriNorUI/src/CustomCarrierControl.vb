@@ -17,6 +17,8 @@ Public Class CustomCarrierControl
     Friend WithEvents AddCarrierButton As New Infragistics.Win.Misc.UltraButton()
 
     Public Sub New()
+        ' Sized before the anchored children are added, so their anchors keep these bounds.
+        Size = New Size(199, 60)
         CarrierLabel.SetBounds(0, 0, 120, 18)
         CarrierInfoComboBox.SetBounds(0, 20, 140, 22)
         CarrierInfoComboBox.Anchor = AnchorStyles.Left Or AnchorStyles.Top Or AnchorStyles.Right
@@ -27,7 +29,6 @@ Public Class CustomCarrierControl
         LockCheckBox.SetBounds(172, 22, 20, 18)
         LockCheckBox.Anchor = AnchorStyles.Top Or AnchorStyles.Right
         Controls.AddRange(New Control() {CarrierLabel, CarrierInfoComboBox, AddCarrierButton, LockCheckBox})
-        Size = New Size(199, 60)
 
         If TalriTia.Core.Utils.VSHelper.IsInDesignMode Then Return
         Font = GlobalLibrary.UserFont
@@ -80,7 +81,7 @@ Public Class CustomCarrierControl
 
     Private Sub CarrierInfoComboBox_ValueChanged(sender As Object, e As EventArgs) Handles CarrierInfoComboBox.ValueChanged
         If AssetManifest.Current.CustomCarrier <> CarrierInfoComboBox.Text Then
-            AssetManifest.Current.SetCustomCarrier(CarrierInfoComboBox.Text, "")
+            AssetManifest.Current.SetCustomCarrier(CarrierInfoComboBox.Text, ZenneRixData.GetCarrierCode(CarrierInfoComboBox.Text))
         End If
     End Sub
 

@@ -38,6 +38,16 @@ Public Class ReceiveSortControl
         InitGridContextMenu()
     End Sub
 
+    ''' <summary>MainPanel anchors this control on all sides (and sets AutoSize); Mono lays an AutoSize control out at
+    ''' its own size and ignores its anchors, so it would keep its height over the buttons below. It follows its anchors.</summary>
+    Public Overrides Property AutoSize As Boolean
+        Get
+            Return False
+        End Get
+        Set(value As Boolean)
+        End Set
+    End Property
+
     ''' <summary>The rows the user selects are the manifest's selected items, the active row its active item.</summary>
     Private Sub CurrentAssetGrid_SelectionChanged(sender As Object, e As EventArgs) Handles CurrentAssetGrid.AfterRowActivate, CurrentAssetGrid.AfterSelectChange
         If AssetManifest.Current.IsAssetSelectionChanging Then Return

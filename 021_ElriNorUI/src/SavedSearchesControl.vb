@@ -189,6 +189,8 @@ Public Class SavedSearchesControl
         Dim searchRec As SearchCriteriaRecord = savedSearchesGrid.ActiveRow.ListObject
         ' Cancel is True when the user declines, which keeps the rows.
         e.Cancel = Not MessageBoxHelper.ShowDeleteMessage(Me, 1, "saved search: '" & searchRec.Name & "'", "saved searches")
+        ' The server delete also takes the records out of the bound list, so the grid removes none itself.
+        If Not e.Cancel Then ZenneRixData.DeleteSavedSearches(e.Rows.Select(Function(r) CType(r.ListObject, SearchCriteriaRecord)).ToArray()) : e.Cancel = True
     End Sub
 
     Private Sub savedSearchesGrid_InitializeLayout(sender As Object, e As Infragistics.Win.UltraWinGrid.InitializeLayoutEventArgs) _

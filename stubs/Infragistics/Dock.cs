@@ -34,7 +34,9 @@ namespace Infragistics.Win.UltraWinDock
     {
         public DockableGroupPane Parent { get; internal set; }
         public virtual UltraDockManager Manager => Parent?.Manager;
-        public string Text { get; set; }
+        string text;
+        internal ToolStripLabel CaptionLabel;
+        public string Text { get => text; set { text = value; if (CaptionLabel != null) CaptionLabel.Text = value ?? Key; } }
         public Size Size { get; set; }
         public abstract bool IsVisible { get; }
     }
@@ -233,7 +235,7 @@ namespace Infragistics.Win.UltraWinDock
         {
             var frame = new Panel { Dock = DockStyle.Fill };
             var caption = new ToolStrip { Dock = DockStyle.Top, GripStyle = ToolStripGripStyle.Hidden };
-            caption.Items.Add(new ToolStripLabel(p.Text ?? p.Key));
+            caption.Items.Add(p.CaptionLabel = new ToolStripLabel(p.Text ?? p.Key));
             var close = new ToolStripButton("x") { Alignment = ToolStripItemAlignment.Right };
             close.Click += (s, e) => p.Close();
             var pin = new ToolStripButton(p.Pinned ? "unpin" : "pin") { Alignment = ToolStripItemAlignment.Right };

@@ -147,6 +147,11 @@ namespace Infragistics.Win.UltraWinEditors
             Size = new Size(100, inner.PreferredSize.Height);
             ButtonsRight = new EditorButtonsCollection(this);
             EditorCore = new EditorWithText { ValueGetter = () => EditorValue, ValueSetter = v => EditorValue = v, TextGetter = () => Text };
+            Wire(inner);
+        }
+        /// <summary>The editor's key, mouse and edit-mode events, raised for a control of the editor.</summary>
+        protected void Wire(Control inner)
+        {
             inner.KeyDown += (s, e) => OnKeyDown(e);
             inner.KeyUp += (s, e) => OnKeyUp(e);
             inner.KeyPress += (s, e) => OnKeyPress(e);
@@ -203,7 +208,8 @@ namespace Infragistics.Win.UltraWinEditors
         }
         internal void OnBeforeDropDown(BeforeEditorButtonDropDownEventArgs e) { BeforeEditorButtonDropDown?.Invoke(this, e); }
         protected override void OnEnabledChanged(EventArgs e) { base.OnEnabledChanged(e); Inner.Enabled = Enabled; }
-        protected override void OnGotFocus(EventArgs e) { base.OnGotFocus(e); Inner.Focus(); }
+        protected override void OnGotFocus(EventArgs e) { base.OnGotFocus(e); FocusTarget.Focus(); }
+        protected virtual Control FocusTarget => Inner;
         protected override void OnFontChanged(EventArgs e) { base.OnFontChanged(e); Inner.Font = Font; }
         protected override void OnBackColorChanged(EventArgs e) { base.OnBackColorChanged(e); Inner.BackColor = BackColor; }
         public void BeginInit() { }
@@ -282,7 +288,28 @@ namespace Infragistics.Win.UltraWinEditors
             ValueList = new ValueList();
             combo.SelectedIndexChanged += Combo_SelectedIndexChanged;
             combo.TextChanged += (s, e) => { if (syncing) return; OnTextChanged(e); if (combo.SelectedIndex < 0 && !CheckedMode) OnValueChanged(); };
+            // As in Infragistics, text is typed into an EmbeddableTextBox of the editor (over the combo's text area), so the
+            // focused control leads back to its editor; the combo keeps the items, the selection and the drop-down.
+            Controls.Add(edit); edit.BringToFront(); Wire(edit); combo.TabStop = false;
+            edit.TextChanged += (s, e) => { if (typing || combo.Text == edit.Text) return; typing = true; try { syncing = true; combo.SelectedIndex = -1; syncing = false; combo.Text = edit.Text; } finally { typing = syncing = false; } };
+            EventHandler show = (s, e) => { if (!typing && edit.Text != combo.Text) edit.Text = combo.Text; };
+            combo.TextChanged += show; combo.SelectedIndexChanged += show; // Mono's combo raises no TextChanged when an item is selected from code over typed text
+            combo.DropDownClosed += (s, e) => { if (Typed && combo.Focused) edit.Focus(); };
+            edit.KeyDown += (s, e) =>
+            {
+                if (e.Handled) return;
+                if (e.KeyCode == Keys.F4 || e.Alt && e.KeyCode == Keys.Down) DropDown();
+                else if (e.KeyCode == Keys.Down && combo.SelectedIndex + 1 < combo.Items.Count) combo.SelectedIndex++;
+                else if (e.KeyCode == Keys.Up && combo.SelectedIndex > 0) combo.SelectedIndex--;
+                else return;
+                e.Handled = true;
+            };
         }
+        readonly EmbeddableTextBox edit = new EmbeddableTextBox { BorderStyle = System.Windows.Forms.BorderStyle.None };
+        bool typing;
+        bool Typed => combo.DropDownStyle != ComboBoxStyle.DropDownList;
+        protected override Control FocusTarget => Typed ? edit : combo;
+        protected override void OnLayout(LayoutEventArgs e) { base.OnLayout(e); if (combo != null) edit.SetBounds(combo.Left + 3, combo.Top + 3, Math.Max(0, combo.Width - SystemInformation.VerticalScrollBarWidth - 6), Math.Max(0, combo.Height - 6)); }
         public CheckedListSettings CheckedListSettings { get; } = new CheckedListSettings();
         bool CheckedMode => CheckedListSettings.EditorValueSource == EditorWithComboValueSource.CheckedItems;
         public ValueList ValueList
@@ -302,7 +329,7 @@ namespace Infragistics.Win.UltraWinEditors
         public Infragistics.Win.DropDownStyle DropDownStyle
         {
             get => combo.DropDownStyle == ComboBoxStyle.DropDownList ? Infragistics.Win.DropDownStyle.DropDownList : Infragistics.Win.DropDownStyle.DropDown;
-            set => combo.DropDownStyle = value == Infragistics.Win.DropDownStyle.DropDownList ? ComboBoxStyle.DropDownList : ComboBoxStyle.DropDown;
+            set { combo.DropDownStyle = value == Infragistics.Win.DropDownStyle.DropDownList ? ComboBoxStyle.DropDownList : ComboBoxStyle.DropDown; edit.Visible = value != Infragistics.Win.DropDownStyle.DropDownList; combo.TabStop = !Typed; }
         }
         public string NullText { get; set; }
         public bool Nullable { get; set; } = true;
@@ -345,9 +372,9 @@ namespace Infragistics.Win.UltraWinEditors
         public void Clear() { if (CheckedMode) { Value = null; return; } combo.SelectedIndex = -1; combo.Text = ""; }
         public void SetCheckState(CheckState state) { valueList.SetCheckState(state); }
         public override int TextLength => combo.Text.Length;
-        public override int SelectionStart { get => combo.SelectionStart; set => combo.SelectionStart = value; }
-        public override int SelectionLength { get => combo.SelectionLength; set => combo.SelectionLength = value; }
-        public override void SelectAll() { combo.SelectAll(); }
+        public override int SelectionStart { get => edit.SelectionStart; set => edit.SelectionStart = value; }
+        public override int SelectionLength { get => edit.SelectionLength; set => edit.SelectionLength = value; }
+        public override void SelectAll() { edit.SelectAll(); }
 
         public override object Value
         {
@@ -496,7 +523,9 @@ namespace Infragistics.Win.UltraWinEditors
         readonly DateTimePicker picker;
         bool isNull, syncing;
         string format;
-        public UltraDateTimeEditor() : this(new DateTimePicker { Format = DateTimePickerFormat.Short }) { }
+        public UltraDateTimeEditor() : this(new MinDatePicker { Format = DateTimePickerFormat.Short }) { }
+        /// <summary>Mono's picker throws when a key steps a part below MinDate; the editor keeps its value instead.</summary>
+        class MinDatePicker : DateTimePicker { protected override void OnKeyDown(KeyEventArgs e) { try { base.OnKeyDown(e); } catch (ArgumentOutOfRangeException) { } } }
         UltraDateTimeEditor(DateTimePicker picker) : base(picker)
         {
             this.picker = picker;

@@ -278,6 +278,21 @@ namespace Infragistics.Win.UltraWinGrid
         }
     }
 
+    /// <summary>Mono's DataGridView takes Enter in a cell's edit as a dialog key and raises no KeyDown; Infragistics ends the
+    /// edit (a filter cell's value becomes its filter) and raises the grid's KeyDown, without moving to another row.</summary>
+    class EditKeysView : DataGridView
+    {
+        internal Action<KeyEventArgs> EditKeyDown;
+        protected override bool ProcessDialogKey(Keys keyData)
+        {
+            if ((keyData & Keys.KeyCode) != Keys.Enter || !IsCurrentCellInEditMode) return base.ProcessDialogKey(keyData);
+            Focus(); // while the edit control is still attached: Mono raises Enter up from the form for focus leaving a detached one
+            EndEdit();
+            EditKeyDown(new KeyEventArgs(keyData));
+            return true;
+        }
+    }
+
     /// <summary>The grid: shows the bound rows in a DataGridView and keeps the active and selected rows in step with the user.</summary>
     public class UltraGrid : UltraGridBase
     {
@@ -285,13 +300,14 @@ namespace Infragistics.Win.UltraWinGrid
         bool syncing;
         UltraGridCell activeCell;
         UltraGridRow active;
+        bool shown, activatePending; // a row activated on a form not yet shown is announced once the grid is up, after the Load of its form and user controls
 
         public UltraGrid()
         {
             Selected = new Selected(this);
-            view = new DataGridView
+            view = new EditKeysView
             {
-                Dock = DockStyle.Fill, AllowUserToAddRows = false, AllowUserToDeleteRows = false, AllowUserToResizeRows = false,
+                EditKeyDown = OnKeyDown, Dock = DockStyle.Fill, AllowUserToAddRows = false, AllowUserToDeleteRows = false, AllowUserToResizeRows = false,
                 SelectionMode = DataGridViewSelectionMode.RowHeaderSelect, BackgroundColor = SystemColors.Window,
                 RowHeadersWidth = 24, EditMode = DataGridViewEditMode.EditOnKeystrokeOrF2
             };
@@ -371,6 +387,12 @@ namespace Infragistics.Win.UltraWinGrid
         public event RowEventHandler AfterRowCancelUpdate;
         public event SelectionDragEventHandler SelectionDrag;
 
+        protected override void OnCreateControl()
+        {
+            base.OnCreateControl();
+            shown = true;
+            if (activatePending) BeginInvoke((Action)(() => { activatePending = false; if (active != null) AfterRowActivate?.Invoke(this, EventArgs.Empty); }));
+        }
         public override UltraGridRow ActiveRow
         {
             get => active;
@@ -380,7 +402,7 @@ namespace Infragistics.Win.UltraWinGrid
                 active = value;
                 if (activeCell != null && activeCell.Row != value) activeCell = null;
                 if (value != null) { for (var p = value.ParentRow; p != null; p = p.ParentRow) if (!p.Expanded) { p.Expanded = true; if (p is UltraGridGroupByRow) RememberExpanded((UltraGridGroupByRow)p); } }
-                if (value != null) AfterRowActivate?.Invoke(this, EventArgs.Empty); // only when a row becomes active
+                if (value != null) { if (shown || FindForm() == null) AfterRowActivate?.Invoke(this, EventArgs.Empty); else activatePending = true; } // only when a row becomes active
                 ToViewCurrent();
             }
         }
@@ -409,7 +431,12 @@ namespace Infragistics.Win.UltraWinGrid
                 case UltraGridAction.LastRowInGrid: if (rows.Count > 0) MoveActive(rows[rows.Count - 1]); return rows.Count > 0;
                 case UltraGridAction.EnterEditMode:
                 case UltraGridAction.EnterEditModeAndDropdown:
-                    if (activeCell == null) return false;
+                    // Not while the view is rebuilt (SyncView's EndEdit moves the focus and the program may ask from Enter):
+                    // an edit begun then makes Mono's Rows.Clear fail half-way (CellLeave of a gone row, then "Invalid ColumnIndex").
+                    if (activeCell == null || syncing) return false;
+                    // Asked while the view detaches its editing control (EndEdit on Enter or a click moves the focus out and
+                    // back, and the program's Enter asks again): begin the edit once the view is done, not inside its EndEdit.
+                    if (!view.IsCurrentCellInEditMode && view.EditingControl != null) { BeginInvoke((Action)(() => PerformAction(action))); return true; }
                     ToViewCurrent();
                     if (view.CurrentCell == null || !view.BeginEdit(true)) return false;
                     // Asked while Mono's grid detaches its editing control (a focus change inside EndEdit), the edit is left
@@ -605,6 +632,7 @@ namespace Infragistics.Win.UltraWinGrid
             var g = row as UltraGridGroupByRow;
             if (g != null) { g.Expanded = !g.Expanded; RememberExpanded(g); LayoutChanged(); return; }
             var cell = CellAt(e.RowIndex, e.ColumnIndex);
+            if (row != null && row.IsFilterRow) ActiveRow = row; // a click into the filter row makes it the active row
             if (cell == null || row.IsFilterRow) return;
             ClickCell?.Invoke(this, new ClickCellEventArgs(cell));
             // A cell editor with a drop-down button (e.g. a grid of a history entry's files) drops its control under the cell.

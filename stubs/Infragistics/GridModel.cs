@@ -153,7 +153,7 @@ namespace Infragistics.Win.UltraWinGrid
                 }
                 if ((categories & PropertyCategories.ColumnFilters) != 0)
                 {
-                    band.ColumnFilters.ClearAllFilters();
+                    band.ColumnFilters.ClearConditions();
                     foreach (var f in b.Elements("Filter"))
                         band.ColumnFilters[(string)f.Attribute("Key")].FilterConditions.Add(
                             (FilterComparisionOperator)Enum.Parse(typeof(FilterComparisionOperator), (string)f.Attribute("Op")), (string)f.Attribute("Value"));
@@ -443,7 +443,15 @@ namespace Infragistics.Win.UltraWinGrid
         public ColumnFilter this[UltraGridColumn column] { get { ColumnFilter f; if (!filters.TryGetValue(column, out f)) filters[column] = f = new ColumnFilter(column); return f; } }
         public ColumnFilter this[string key] => this[band.Columns[key]];
         public int Count => filters.Count;
-        public void ClearAllFilters() { filters.Clear(); band.Layout?.Grid?.RebuildRows(false); }
+        /// <summary>Clears the filters and the filter row's cells, which show them.</summary>
+        public void ClearAllFilters()
+        {
+            ClearConditions();
+            var g = band.Layout?.Grid;
+            if (g != null && g.Rows.Band == band) foreach (UltraGridCell c in g.Rows.FilterRow.Cells) c.Value = null;
+            g?.RebuildRows(false);
+        }
+        internal void ClearConditions() { filters.Clear(); }
         internal bool Passes(UltraGridRow row) { return filters.Values.All(f => f.FilterConditions.All(c => c.Matches(row.GetCellValue(f.Column)))); }
         public IEnumerator<ColumnFilter> GetEnumerator() { return filters.Values.Where(f => f.FilterConditions.Count > 0).GetEnumerator(); }
         IEnumerator IEnumerable.GetEnumerator() { return GetEnumerator(); }

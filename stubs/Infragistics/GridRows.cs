@@ -366,7 +366,8 @@ namespace Infragistics.Win.UltraWinGrid
         internal void Set(IEnumerable<UltraGridRow> rows) { list.Clear(); list.AddRange(rows); }
         internal void RemoveWhere(Func<UltraGridRow, bool> pred) { list.RemoveAll(r => pred(r)); }
         public UltraGridRow[] All => list.ToArray();
-        public IEnumerator<UltraGridRow> GetEnumerator() { return list.ToList().GetEnumerator(); }
+        public RowEnumerator GetEnumerator() { return new RowEnumerator(list); }
+        IEnumerator<UltraGridRow> IEnumerable<UltraGridRow>.GetEnumerator() { return list.ToList().GetEnumerator(); }
         IEnumerator IEnumerable.GetEnumerator() { return GetEnumerator(); }
     }
 

@@ -86,7 +86,11 @@ namespace Infragistics.Win.Misc
         public UltraPanelClientArea ClientArea { get; }
         // The client area follows the panel's size at once, also while layout is suspended, so the
         // anchors of its children are measured against the size the designer gave the panel.
-        protected override void OnResize(EventArgs e) { if (ClientArea != null && ClientArea.Dock == DockStyle.Fill) ClientArea.Size = ClientSize; base.OnResize(e); }
+        // Not while the panel is autoscaled: the client area is scaled with it (its layout suspended),
+        // else Mono lays its anchored children out against a passing size and loses their anchors.
+        protected override void OnResize(EventArgs e) { if (!scaling && ClientArea != null && ClientArea.Dock == DockStyle.Fill) ClientArea.Size = ClientSize; base.OnResize(e); }
+        bool scaling;
+        protected override void ScaleControl(SizeF factor, BoundsSpecified specified) { scaling = true; try { base.ScaleControl(factor, specified); } finally { scaling = false; } }
         public Appearance Appearance { get; set; } = new Appearance();
         public override bool AutoScroll { get => ClientArea?.AutoScroll ?? false; set { if (ClientArea != null) ClientArea.AutoScroll = value; } }
     }
@@ -314,7 +318,8 @@ namespace Infragistics.Win.Misc
 namespace Infragistics.Win.UltraWinStatusBar
 {
     public enum PanelSizingMode { Default, Adjustable, Automatic, Spring, Fixed }
-    public enum PanelStyle { Default, Text, AutoStatusText, Button, StateButton, ProgressBar, Control, ControlContainer, Date, Time, KeyState, MDIList, Marquee }
+    // In the order whose numbers the program's designer code uses (5 is its date panel, 12 its time panel).
+    public enum PanelStyle { AutoStatusText, Button, CharacterPosition, ControlContainer, CursorPosition, Date, KeyState, Marquee, MDIList, ProgressBar, StateButton, Text, Time, Control = ControlContainer }
 
     public class ProgressBarInfo
     {
@@ -336,7 +341,7 @@ namespace Infragistics.Win.UltraWinStatusBar
     public class UltraStatusPanel : KeyedSubObjectBase
     {
         string text, toolTip; int width = 100; bool visible = true, enabled = true;
-        PanelSizingMode sizing; PanelStyle style; Control control;
+        PanelSizingMode sizing; PanelStyle style = PanelStyle.Text; Control control;
         internal UltraStatusBar Bar;
         internal ToolStripItem Item;
         void Changed() { Bar?.Refit(this); }
@@ -394,17 +399,18 @@ namespace Infragistics.Win.UltraWinStatusBar
                 case PanelStyle.ProgressBar:
                     var pb = new ToolStripProgressBar { Minimum = p.ProgressBarInfo.Minimum, Maximum = p.ProgressBarInfo.Maximum };
                     p.ProgressBarInfo.Bar = pb; item = pb; break;
-                case PanelStyle.Control:
                 case PanelStyle.ControlContainer:
                     // Only a control placed on the bar (or on nothing) goes into the panel; one elsewhere on the form stays there.
-                    item = p.Control != null && (p.Control.Parent == null || p.Control.Parent == this) ? new ToolStripControlHost(p.Control) : (ToolStripItem)new ToolStripStatusLabel(); break;
+                    var holder = p.Control?.Parent as ControlHolder;
+                    if (holder == null && p.Control != null && (p.Control.Parent == null || p.Control.Parent == this)) holder = new ControlHolder(p.Control);
+                    item = holder != null ? new ToolStripControlHost(holder) { AutoSize = false, Width = p.Control.Width } : (ToolStripItem)new ToolStripStatusLabel(); break;
                 case PanelStyle.Button:
                 case PanelStyle.StateButton:
                     var b = new ToolStripButton(); b.Click += (s, e) => ButtonClick?.Invoke(this, new PanelEventArgs(p)); item = b; break;
                 default:
                     item = new ToolStripStatusLabel { Spring = p.SizingMode == PanelSizingMode.Spring, TextAlign = ContentAlignment.MiddleLeft }; break;
             }
-            if (!(item is ToolStripProgressBar)) item.Text = p.Text;
+            if (!(item is ToolStripControlHost)) item.Text = p.Style == PanelStyle.Date || p.Style == PanelStyle.Time ? DateTime.Now.ToString(p.DateTimeFormat) : p.Text; // a hosted control (or progress bar) keeps its own text
             if (p.SizingMode == PanelSizingMode.Fixed || p.SizingMode == PanelSizingMode.Adjustable) { item.AutoSize = false; item.Width = p.Width; }
             item.Visible = p.Visible; item.Enabled = p.Enabled; item.ToolTipText = p.ToolTipText;
             p.Item = item;
@@ -412,6 +418,12 @@ namespace Infragistics.Win.UltraWinStatusBar
         }
         public void BeginInit() { }
         public void EndInit() { }
+
+        /// <summary>Mono neither paints nor sizes a Label (LinkLabel) set straight on a ToolStrip, so a panel's control sits in a plain panel that is hosted.</summary>
+        class ControlHolder : Panel
+        {
+            internal ControlHolder(Control control) { BackColor = Color.Transparent; Size = control.Size; control.Location = Point.Empty; Controls.Add(control); }
+        }
     }
 }
 

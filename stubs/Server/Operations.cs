@@ -268,7 +268,8 @@ namespace ElriNor.StandinServer
                 Op = cl.LogicalOperator,
                 Left = cl.HasLeftParenthesis,
                 Right = cl.HasRightParenthesis,
-                Value = Matcher.Compare(RecipientField(r, cl.Field), cl.ComparisonType, cl.FilterValue)
+                // Special (sent with every lazy-load lookup) marks the request, it names no recipient field.
+                Value = cl.Field == RecipientFilterField.Special || Matcher.Compare(RecipientField(r, cl.Field), cl.ComparisonType, cl.FilterValue)
             }))).ToList();
         }
 
@@ -487,6 +488,7 @@ namespace ElriNor.StandinServer
             var p = c.Arg<InitiateSsoParametersDto>();
             var id = Guid.NewGuid().ToString("N");
             Store.SsoRequests[id] = new SsoRequest { ClientName = p == null ? null : p.ClientName };
+            Log.WriteLine("SSO sign-in page: " + BaseUrl + "api/sso/signin/?requestId=" + id);
             return Reply.Json(new InitiateSsoResultDto { RequestId = id, SignInUrl = BaseUrl + "api/sso/signin/?requestId=" + id });
         }
 

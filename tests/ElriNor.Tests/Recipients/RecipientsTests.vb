@@ -20,7 +20,7 @@ Namespace Recipients
 
                 Assert.Equal(empId, ZenneRixData.AddRecipient(rec).Recipient.EmpId)
 
-                Dim found = ZenneRixData.GetRecipients({New RecipientFilterClause(RecipientFilterField.EmpID, SearchComparisonType.Equals, empId)}).Tables.Item(0)
+                Dim found = ZenneRixData.GetRecipients({New RecipientFilterClause(RecipientFilterField.EmpID, SearchComparisonType.Equals, empId), New RecipientFilterClause(RecipientFilterField.Special, SearchComparisonType.Equals, "1")}).Tables.Item(0)
                 Assert.Single(found.Rows.Cast(Of DataRow)())
                 Assert.True(ZenneRixData.DoesRecipientExist(empId))
             End Using

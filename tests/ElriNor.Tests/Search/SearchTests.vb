@@ -59,6 +59,31 @@ Namespace Search
         End Sub
 
         <Fact>
+        Public Sub SavedSearch_DeletedAsGridRow_IsGoneFromTheServer()
+            Using session As New UI.StandinSession()
+                Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
+                ZenneRixData.ClearAllData() ' saved searches cached by an earlier session
+                ZenneRixData.LoadAllData()
+                ZenneRixData.UpdateSavedSearch("Drop me", New GeneralSearchCriteria With {.Statuses = {"Returned"}, .OutputFields = SearchOutputControl.GetDefaultSearchOutputs()})
+                MessageBoxHelper.Manager = New Infragistics.Win.UltraMessageBox.UltraMessageBoxManager() ' as MainForm sets it
+                Using ctl As New SavedSearchesControl()
+                    ' The context menu's Delete (and the Delete key) end in the grid's row delete.
+                    Dim grid = DirectCast(ctl.Controls.Find("savedSearchesGrid", True).Single(), Infragistics.Win.UltraWinGrid.UltraGrid)
+                    Dim row = grid.Rows.Single(Function(r) DirectCast(r.ListObject, SearchCriteriaRecord).Name = "Drop me")
+                    grid.ActiveRow = row
+                    row.Selected = True
+                    Using yes As New Timer With {.Interval = 200} ' answers the delete prompt Yes
+                        AddHandler yes.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.DialogResult = DialogResult.Yes)
+                        yes.Start()
+                        grid.DeleteSelectedRows(False)
+                    End Using
+                End Using
+                ZenneRixData.ClearAllData()
+                Assert.DoesNotContain(ZenneRixData.GetSavedSearches(), Function(s) s.Name = "Drop me")
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub SavedDefaultOutputs_AreReadBackAfterReload()
             Using session As New UI.StandinSession()
                 Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
