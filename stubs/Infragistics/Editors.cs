@@ -298,7 +298,7 @@ namespace Infragistics.Win.UltraWinEditors
             edit.KeyDown += (s, e) =>
             {
                 if (e.Handled) return;
-                if (e.KeyCode == Keys.F4 || e.Alt && e.KeyCode == Keys.Down) DropDown();
+                if (e.KeyCode == Keys.F4 || e.Alt && e.KeyCode == Keys.Down) { combo.Focus(); DropDown(); } // the open list takes the keys (Enter, Escape) in the combo
                 else if (e.KeyCode == Keys.Down && combo.SelectedIndex + 1 < combo.Items.Count) combo.SelectedIndex++;
                 else if (e.KeyCode == Keys.Up && combo.SelectedIndex > 0) combo.SelectedIndex--;
                 else return;

@@ -373,7 +373,11 @@ namespace Infragistics.Win.UltraWinStatusBar
     {
         readonly Dictionary<Control, string> statusTexts = new Dictionary<Control, string>();
         // Keeps the height it is given (Mono's strip grows with fixed-width panels when sized to its items).
-        public UltraStatusBar() { Panels = new UltraStatusPanelsCollection(this); AutoSize = false; }
+        public UltraStatusBar() { Panels = new UltraStatusPanelsCollection(this); AutoSize = false; clock.Tick += (s, e) => ShowClock(); clock.Start(); }
+        // Date and time panels follow the clock.
+        readonly System.Windows.Forms.Timer clock = new System.Windows.Forms.Timer { Interval = 1000 };
+        void ShowClock() { foreach (var p in Panels) if (p.Item != null && (p.Style == PanelStyle.Date || p.Style == PanelStyle.Time)) p.Item.Text = DateTime.Now.ToString(p.DateTimeFormat); }
+        protected override void Dispose(bool disposing) { if (disposing) clock.Dispose(); base.Dispose(disposing); }
         public UltraStatusPanelsCollection Panels { get; }
         public DefaultableBoolean SizeGripVisible { get => SizingGrip ? DefaultableBoolean.True : DefaultableBoolean.False; set => SizingGrip = value != DefaultableBoolean.False; }
         public Appearance Appearance { get; set; } = new Appearance();

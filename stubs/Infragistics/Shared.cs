@@ -226,7 +226,11 @@ namespace Infragistics.Win
     }
 
     /// <summary>The text box an editor shows while it is in edit mode.</summary>
-    public class EmbeddableTextBox : TextBox { }
+    public class EmbeddableTextBox : TextBox
+    {
+        // Mono's text box takes Alt+Down as a dialog key and raises no KeyDown; the editor drops its list on it.
+        protected override bool IsInputKey(Keys keyData) { return keyData == (Keys.Alt | Keys.Down) || base.IsInputKey(keyData); }
+    }
 
     public class UIElementEventArgs : EventArgs
     {
