@@ -18,8 +18,7 @@ Namespace ClientLabels
         <Fact>
         Public Sub SubmitPrintsZplLabelWithTheItemsId()
             Using session As New UI.StandinSession()
-                Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
-                ZenneRixData.LoadAllData()
+                session.LogIn()
                 Dim builder As New ElvetixLabelBuilder(400, 200)
                 builder.PreviewImage = New Bitmap(40, 20)
                 builder.Components.Add(New LabelInfo With {.IsTemplate = True, .MapTo = New LabelField(LabelTemplateKey.AssetId), .Location = New Point(10, 10), .Size = New Size(300, 30)})

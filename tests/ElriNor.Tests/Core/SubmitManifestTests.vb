@@ -10,8 +10,7 @@ Namespace Core
         <Fact>
         Public Sub Submit_SendsTheItemsToTheServer_AndRaisesTheSubmitEventsInOrder()
             Using session As New UI.StandinSession()
-                Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
-                ZenneRixData.LoadAllData()
+                session.LogIn()
                 Dim manifest As New AssetManifest With {.Mode = DesktopClientProcessType.Receive, .Status = "Received"}
                 For Each id In {"SUB-0001", "SUB-0002"}
                     manifest.AssetId = id

@@ -10,8 +10,7 @@ Namespace Devices
         <Fact>
         Public Sub SelectedFiles_FollowTheSelectedItem()
             Using session As New UI.StandinSession()
-                Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
-                ZenneRixData.LoadAllData()
+                session.LogIn()
                 Dim manifest As New AssetManifest With {.Mode = DesktopClientProcessType.Receive, .Status = "Received"}
                 For Each id In {"FILES-TEST-1", "FILES-TEST-2"}
                     manifest.AssetId = id

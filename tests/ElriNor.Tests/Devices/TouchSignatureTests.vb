@@ -15,8 +15,7 @@ Namespace Devices
         <Fact>
         Public Sub SignatureDrawnWithTheMouse_IsSentWithTheSubmittedItem()
             Using session As New UI.StandinSession()
-                Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
-                ZenneRixData.LoadAllData()
+                session.LogIn()
                 Using pad As New Global.Elvetix.Core.Win.UI.Controls.TouchSignatureControl() With {.Size = New Size(400, 160), .AcquireSigEnabled = True}
                     Mouse(pad, "OnMouseDown", 20, 80)
                     For x = 30 To 380 Step 10

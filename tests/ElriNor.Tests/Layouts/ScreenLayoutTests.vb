@@ -34,8 +34,7 @@ Namespace Layouts
         <Fact>
         Public Sub SavedLayoutPutsTheManifestColumnsBackInItsOrder()
             Using session As New UI.StandinSession()
-                Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
-                ZenneRixData.LoadAllData()
+                session.LogIn()
                 GlobalLibrary.InitializeGlobals()
                 Dim saved As String() = Nothing
                 OnReceiveScreen(

@@ -11,8 +11,7 @@ Namespace Preferences
         <Fact>
         Public Sub OkSavesThePagesSettingsToTheServer()
             Using session As New UI.StandinSession()
-                Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
-                ZenneRixData.LoadAllData()
+                session.LogIn()
                 GlobalLibrary.InitializeGlobals()
                 Dim intrusive = Not ZenneRixData.GetClientSettings().Main.AreFlagsIntrusive
                 Using dialog As New Global.ElriNor.UI.IntraOptionDialog(Global.ElriNor.UI.IntraOptionDialog.NodeSelectType.None)

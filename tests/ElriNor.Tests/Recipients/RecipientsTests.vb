@@ -13,8 +13,7 @@ Namespace Recipients
         <Fact>
         Public Sub AddedRecipientIsFoundByGetFilteredRecipients()
             Using session As New UI.StandinSession()
-                Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
-                ZenneRixData.LoadAllData()
+                session.LogIn()
                 Dim empId = "T" & Guid.NewGuid().ToString("N").Substring(0, 8)
                 Dim rec As New RecipientRecord With {.EmpId = empId, .FirstName = "Tess", .LastName = "Tester", .RecipientType = RecipientType.Person, .Status = 1}
 

@@ -28,8 +28,7 @@ Namespace Reports
         <Fact>
         Public Sub DateRangeReport_HoldsTheItemsSubmittedInTheRange_AndNoOthers()
             Using session As New UI.StandinSession()
-                Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
-                ZenneRixData.LoadAllData()
+                session.LogIn()
                 Global.Elvetix.Core.Win.UI.ZenneRixUiHelper.ClientType = Global.Elvetix.Core.ZenneRixClientType.Speed
                 Submit(DateTime.Now.AddDays(-10), "RPT-OLD")
                 Submit(DateTime.Now, "RPT-NEW-1", "RPT-NEW-2")

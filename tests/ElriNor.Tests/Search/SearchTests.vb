@@ -28,8 +28,7 @@ Namespace Search
         <Fact>
         Public Sub BasicSearchById_AndGeneralSearchByStatus_ReturnExactlyTheMatchingItems()
             Using session As New UI.StandinSession()
-                Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
-                ZenneRixData.LoadAllData()
+                session.LogIn()
                 Receive("Received", "FIND-01", "FIND-02")
                 Receive("Delivered", "FIND-03", "FIND-04")
 
@@ -45,8 +44,7 @@ Namespace Search
         <Fact>
         Public Sub SavedSearch_ComesBackFromGetSavedSearches_AndRuns()
             Using session As New UI.StandinSession()
-                Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
-                ZenneRixData.LoadAllData()
+                session.LogIn()
                 Receive("Returned", "SAVED-01")
                 Dim criteria As New GeneralSearchCriteria With {.Statuses = {"Returned"}}
                 criteria.OutputFields = SearchOutputControl.GetDefaultSearchOutputs()

@@ -43,14 +43,19 @@ Namespace UI
             Global.ElriNor.UI.AdvRelProcessor.MainForm = New Form()
         End Sub
 
+        ''' <summary>Logs in as 018's command-line login does and loads the data.</summary>
+        Public Sub LogIn()
+            Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, Props, False))
+            Global.ElriNor.Core.ZenneRixData.LoadAllData()
+        End Sub
+
         ''' <summary>
         ''' Logs in, loads the data and shows the scan screen on a form as 018's MainForm does (the form is
         ''' the rule processor's main form), in Receive mode; then runs the test.
         ''' </summary>
         Public Shared Sub WithMainPanel(test As Action(Of Global.ElriNor.UI.MainPanel, StandinSession))
             Using session As New StandinSession()
-                Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
-                Global.ElriNor.Core.ZenneRixData.LoadAllData()
+                session.LogIn()
                 Global.ElriNor.Core.GlobalLibrary.InitializeGlobals()
                 Global.ElriNor.DataModels.AssetManifest.DisposeCurrentManifest()
                 Using form As New Form()
