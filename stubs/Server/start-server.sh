@@ -13,6 +13,9 @@ port="${1:-8443}"
 state="$HOME/.config/elrinor-standin"
 listener="$HOME/.config/.mono/httplistener"
 mkdir -p "$state" "$listener"
+# Two processes (the two test projects) may set up for the first time together: one at a time.
+exec 9>"$state/.lock"
+flock 9
 
 if [ ! -f "$state/ca.pem" ]; then
     openssl req -x509 -newkey rsa:2048 -nodes -days 3650 -subj "/CN=ElriNor Stand-in CA" \
@@ -36,6 +39,7 @@ if ! cmp -s "$state/leaf.cer" "$listener/$port.cer"; then
     cp "$state/leaf.cer" "$listener/$port.cer"
     cp "$state/leaf.pvk" "$listener/$port.pvk"
 fi
+flock -u 9
 [ "$certs_only" = 1 ] && exit 0
 
 # Run from stubs/Server (builds on first use) or from the build output, where the script is copied.
