@@ -541,6 +541,7 @@ Public Class SearchOutputControl2
             For Each row In gridOutputFields.Rows
                 If Not IsLabelRow(row) AndAlso row.IsDataRow Then
                     Dim outputField As SearchOutputField = DirectCast(row.GetCellValue(COL_TAG), SearchOutputField)
+                    outputField.FriendlyName = Convert.ToString(row.GetCellValue(COL_NAME))
                     outputs.Add(outputField)
                 End If
             Next

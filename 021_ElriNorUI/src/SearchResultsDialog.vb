@@ -75,6 +75,15 @@ Public Class SearchResultsDialog
             Return
         End If
         ResultsGrid.DataSource = results.Tables(0)
+        ' A column is named as its output field names itself (ItemVar1) and takes the caption the search's
+        ' output list shows for that field; the history entry's id (AhId) is internal.
+        Dim columns = ResultsGrid.DisplayLayout.Bands(0).Columns
+        Using outputs As New SearchOutputControl2 With {.OutputFields = criteria?.OutputFields}
+            For Each f In outputs.OutputFields.Where(Function(o) columns.Exists(o.ToString()))
+                columns(f.ToString()).Header.Caption = f.FriendlyName
+            Next
+        End Using
+        If columns.Exists("AhId") Then columns("AhId").Hidden = True
         CountLabel.Text = results.Tables(0).Rows.Count.ToString() & " " & ResourceValuesContext.Instance.GetString("results")
     End Sub
 

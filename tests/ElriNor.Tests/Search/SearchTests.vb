@@ -42,6 +42,23 @@ Namespace Search
         End Sub
 
         <Fact>
+        Public Sub Results_ShowTheChosenOutputFieldsCaptions_AndHideTheHistoryId()
+            Using session As New UI.StandinSession()
+                session.LogIn()
+                Receive("Received", "CAPT-01")
+                ' The search dialog's output tab, and its search as SearchDialog2 runs and shows it.
+                Dim outputs As New SearchOutputControl2()
+                outputs.OutputFields = {New SearchOutputField(SearchOutputFields.asset_id), New SearchOutputField(SearchOutputFields.last_scanned_by), New SearchOutputField(SearchOutputFields.custitem_set, 1)}
+                Dim criteria As New BasicSearchCriteria With {.AssetId = "CAPT-01", .OutputFields = outputs.OutputFields}
+                Using dlg As New SearchResultsDialog()
+                    dlg.AssignData(ZenneRixData.PerformSearch(criteria, Guid.NewGuid().ToString()), criteria)
+                    Dim columns = dlg.Controls.OfType(Of Infragistics.Win.UltraWinGrid.UltraGrid)().Single().DisplayLayout.Bands(0).Columns
+                    Assert.Equal({"Item #", "Last scanned by", "Weight"}, columns.Where(Function(c) Not c.Hidden).Select(Function(c) c.Header.Caption).ToArray())
+                End Using
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub SavedSearch_ComesBackFromGetSavedSearches_AndRuns()
             Using session As New UI.StandinSession()
                 session.LogIn()
