@@ -148,8 +148,9 @@ Public Class LoginForm2
         DialogResult = DialogResult.OK
     End Sub
 
+    ''' <summary>Shown without an owner: the dialog may be disposed by then (Mono ends the application on an error in the browser window).</summary>
     Private Sub SsoControl_SignInFailed(sender As Object, e As EventArgs) Handles SsoControl.SignInFailed
-        MessageBox.Show(Me, "The single sign-on did not complete.", Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
+        MessageBox.Show("The single sign-on did not complete.", Text, MessageBoxButtons.OK, MessageBoxIcon.Warning)
     End Sub
 
     Private Sub OkButton_Click(sender As Object, e As EventArgs) Handles OkButton.Click
