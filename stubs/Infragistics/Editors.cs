@@ -248,6 +248,7 @@ namespace Infragistics.Win.UltraWinEditors
         public char PasswordChar { get => Box.PasswordChar; set => Box.PasswordChar = value; }
         public bool ShowOverflowIndicator { get; set; }
         public bool Nullable { get; set; } = true;
+        public override object Value { get => Nullable && Text.Length == 0 ? null : Text; set => base.Value = value; }
         public CharacterCasing CharacterCasing { get => Box.CharacterCasing; set => Box.CharacterCasing = value; }
         public void Clear() { Box.Clear(); }
     }

@@ -15,7 +15,7 @@ namespace Infragistics.Win.Misc
     public enum GroupBoxViewStyle { Default, Office2003, Office2007, XP, VisualStudio2005, Rectangular }
     public enum ValidationTrigger { Default, Explicit, Programmatic, LostFocus, ControlValidating, PropertyChanged }
     public enum EmptyValueCriteria { Default, NullOnly, NullOrDBNull, NullOrEmptyString, NullString, TrimWhitespace, WhenTrimmedTextIsEmpty }
-    public enum NotificationAction { Default, None, MessageBox, ErrorIcon, NotificationBox, DisplayImmediate, Beep }
+    [Flags] public enum NotificationAction { Default = 0, None = 1, MessageBox = 2, ErrorIcon = 4, NotificationBox = 8, DisplayImmediate = 16, Beep = 32 }
     public enum ValidationStatus { Valid, EmptyValue, ConditionFailed, UserDefinedError }
 
     /// <summary>A button; its Appearance's image and colours are shown.</summary>
@@ -240,6 +240,7 @@ namespace Infragistics.Win.Misc
     {
         readonly Dictionary<Control, ValidationSettings> settings = new Dictionary<Control, ValidationSettings>();
         ErrorProvider errors;
+        System.Windows.Forms.ToolTip box;
         public UltraValidator() { }
         public UltraValidator(IContainer container) { container?.Add(this); }
         public Appearance ErrorAppearance { get; set; } = new Appearance();
@@ -303,9 +304,10 @@ namespace Infragistics.Win.Misc
                 if (!showNotification) continue;
                 var text = s.NotificationSettings.Text ?? NotificationSettings.Text ?? (status == ValidationStatus.EmptyValue ? "A value is required." : "The value is not valid.");
                 var action = s.NotificationSettings.Action != NotificationAction.Default ? s.NotificationSettings.Action : NotificationSettings.Action;
-                if (action == NotificationAction.MessageBox) MessageBox.Show(s.Control.FindForm(), text, s.NotificationSettings.Caption ?? NotificationSettings.Caption ?? "Validation");
-                else if (action == NotificationAction.Beep) System.Media.SystemSounds.Beep.Play();
-                else if (action != NotificationAction.None) errors.SetError(s.Control, text);
+                if ((action & NotificationAction.Beep) != 0) System.Media.SystemSounds.Beep.Play();
+                if ((action & NotificationAction.MessageBox) != 0) MessageBox.Show(s.Control.FindForm(), text, s.NotificationSettings.Caption ?? NotificationSettings.Caption ?? "Validation");
+                else if ((action & NotificationAction.NotificationBox) != 0) (box = box ?? new System.Windows.Forms.ToolTip()).Show(text, s.Control, 0, s.Control.Height, 5000);
+                else if (action != NotificationAction.None && action != NotificationAction.Beep) errors.SetError(s.Control, text);
             }
             if (!result.IsValid) ValidationError?.Invoke(this, new ValidationErrorEventArgs(result));
             return result;

@@ -25,5 +25,21 @@ Namespace Recipients
             End Using
         End Sub
 
+        ' Job 5: 021's add-recipient dialog refuses OK with the name left empty and stays open, as its
+        ' validator is set up (the name is required; only a null value counts as empty).
+        <Fact>
+        Public Sub AddNewRecipientDialog_WithEmptyName_StaysOpen()
+            Using session As New UI.StandinSession()
+                session.LogIn()
+                Using dlg As New Global.ElriNor.UI.AddNewRecipientDialog()
+                    dlg.RecipientType = RecipientType.Person
+                    dlg.Show()
+                    dlg.Controls.Find("txtEmpID", True).Single().Text = "T-NONAME"
+                    DirectCast(dlg.Controls.Find("btnOk", True).Single(), Button).PerformClick()
+                    Assert.Equal(DialogResult.None, dlg.DialogResult)
+                End Using
+            End Using
+        End Sub
+
     End Class
 End Namespace
