@@ -488,7 +488,7 @@ namespace Infragistics.Win.UltraWinEditors
         {
             this.box = box;
             box.ValueChanged += (s, e) => { if (syncing) return; isNull = false; OnValueChanged(); };
-            box.TextChanged += (s, e) => { if (syncing) return; if (box.Text == "" && Nullable) { isNull = true; OnValueChanged(); } };
+            box.TextChanged += (s, e) => { if (box.Text != "") isNull = false; if (syncing) return; if (box.Text == "" && Nullable) { isNull = true; OnValueChanged(); } };
         }
         public NumericType NumericType { get => numericType; set { numericType = value; box.DecimalPlaces = value == NumericType.Integer ? 0 : 2; } }
         object Boxed(decimal d) { return numericType == NumericType.Integer ? (object)(int)d : numericType == NumericType.Double ? (object)(double)d : d; }

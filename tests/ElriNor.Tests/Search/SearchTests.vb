@@ -41,6 +41,20 @@ Namespace Search
             End Using
         End Sub
 
+        ' General criteria "Within the last" as the screen shows it after Clear (the number box reads 1,
+        ' days): the search is valid and finds what was received today.
+        <Fact>
+        Public Sub GeneralSearchWithinTheLast_AsShown_FindsTodaysItems()
+            Using session As New UI.StandinSession()
+                session.LogIn()
+                Receive("Received", "WITHIN-01")
+                Dim general As New GeneralSearchCriteriaControl()
+                DirectCast(general.Controls.Find("DateWithinButton", True).Single(), RadioButton).Checked = True
+                Assert.True(general.IsValidSearch(False))
+                Assert.Contains("WITHIN-01", Found(general.Criteria))
+            End Using
+        End Sub
+
         <Fact>
         Public Sub SavedSearch_ComesBackFromGetSavedSearches_AndRuns()
             Using session As New UI.StandinSession()
