@@ -108,6 +108,7 @@ namespace Infragistics.Win.Misc
             get => collapsed;
             set { collapsed = value; var t = Target; if (t != null) t.Visible = !value; }
         }
+        protected override void OnMouseDown(MouseEventArgs e) { if (collapsed) Collapsed = false; else base.OnMouseDown(e); }
     }
 
     /// <summary>A button whose click (or arrow) drops down a popup menu tool, a popup container or a control.</summary>
