@@ -117,7 +117,7 @@ namespace Infragistics.Win.UltraWinToolbars
         public object Owner => Container is ToolsCollection ? ((ToolsCollection)Container).OwnerObject : (object)Manager;
         public bool EnabledResolved => SharedProps.Enabled;
         public bool VisibleResolved => SharedProps.Visible && InstanceProps.Visible != DefaultableBoolean.False;
-        public string CaptionResolved => InstanceProps.Caption ?? SharedProps.Caption ?? Key;
+        public string CaptionResolved => InstanceProps.Caption ?? SharedProps.Caption ?? "";
 
         /// <summary>A new instance of this tool (same key and shared settings, own instance settings).</summary>
         internal ToolBase CreateInstance()
