@@ -353,6 +353,11 @@ Public Class AssetManifest
         SelectedFiles.Clear()
         Signature = Nothing
         PurchaseOrder = Nothing
+        ' The next manifest starts with no recipient, as the cleared recipients grid shows, unless it is locked.
+        If Not IsDestinationLocked Then
+            DestinationId = String.Empty
+            OwnerId = String.Empty
+        End If
         For Each a In removed
             a.State = AssetState.Deleted
             RaiseEvent AssetRemoved(Me, New AssetCollectionModifiedEventArgs(a))
@@ -688,10 +693,10 @@ Public Class AssetManifest
         rec.CurrentID = CurrentId
         rec.DestinationID = DestinationId
         rec.OwnerID = OwnerId
-        rec.ParentID = ParentId.Value
+        If ParentId.HasValue Then rec.ParentID = ParentId.Value
         rec.Status = a.Status
         rec.ExternalCarrier = a.ExternalCarrier
-        rec.ExternalCarrierCode = _customCarrierCode
+        If Not String.IsNullOrEmpty(CustomCarrier) AndAlso a.ExternalCarrier = CustomCarrier Then rec.ExternalCarrierCode = _customCarrierCode
         rec.ElvetixUsername = IntraUsername
         rec.ClientName = Environment.MachineName
         rec.Date = a.Date

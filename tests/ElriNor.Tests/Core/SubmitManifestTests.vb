@@ -35,5 +35,64 @@ Namespace Core
             End Using
         End Sub
 
+        <Fact>
+        Public Sub Submit_StoresTheCustomCarrierCodeOnItsItemsOnly_AndTheParentIdOfMultiples()
+            Using session As New UI.StandinSession()
+                session.LogIn()
+                Dim manifest As New AssetManifest With {.Mode = DesktopClientProcessType.Receive, .Status = "Received"}
+                manifest.Settings.ProcessExtCarrierRelationship = True
+                manifest.AssetId = "CAR-NONE"
+                Assert.Equal(InvalidManifestAddAssetReason.None, manifest.AddAsset())
+                ' The custom carrier UPS is chosen as CustomCarrierControl chooses it.
+                manifest.SetCustomCarrier("UPS", ZenneRixData.GetCarrierCode("UPS"))
+                For Each id In {"CAR-UPS", "794611234567"}
+                    manifest.AssetId = id
+                    Assert.Equal(InvalidManifestAddAssetReason.None, manifest.AddAsset())
+                Next
+                manifest.AssetId = "PKG-2000"
+                manifest.MultiplesCount = 2
+                Assert.Equal(InvalidManifestAddAssetReason.None, manifest.AddAsset())
+
+                Assert.Equal(SubmitErrorReason.None, manifest.Submit())
+
+                Dim stored = Function(id As String) session.Server.Store.Assets.Single(Function(a) a.Record.AssetID = id).Latest
+                Assert.True(String.IsNullOrEmpty(stored("CAR-NONE").ExternalCarrierCode))
+                Assert.Equal("UPS", stored("CAR-UPS").ExternalCarrierCode)
+                Assert.Equal("FDX", stored("794611234567").ExternalCarrierCode)
+                Assert.Equal("PKG-2000", stored("PKG-2000-1").ParentID)
+                Assert.Equal("PKG-2000", stored("PKG-2000-2").ParentID)
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub TheNextManifestAfterSubmitOrClearAllHasNoRecipient_UnlessItIsLocked()
+            Using session As New UI.StandinSession()
+                session.LogIn()
+                Dim manifest As New AssetManifest With {.Mode = DesktopClientProcessType.Receive, .Status = "Received"}
+                Dim submit = Sub(id As String)
+                                 manifest.AssetId = id
+                                 Assert.Equal(InvalidManifestAddAssetReason.None, manifest.AddAsset())
+                                 Assert.Equal(SubmitErrorReason.None, manifest.Submit())
+                             End Sub
+                ' The recipients grid sets the destination; an advanced relationship may set the owner.
+                manifest.DestinationId = "1001"
+                manifest.OwnerId = "1001"
+                submit("RCP-1")
+                submit("RCP-2")
+                manifest.DestinationId = "1002"
+                manifest.Clear() ' Clear All
+                submit("RCP-3")
+                manifest.DestinationId = "1003"
+                manifest.IsDestinationLocked = True
+                submit("RCP-4")
+                manifest.Clear()
+                submit("RCP-5")
+
+                Dim stored = Function(id As String) session.Server.Store.Assets.Single(Function(a) a.Record.AssetID = id).Latest
+                Assert.Equal({"1001", "", "", "1003", "1003"}, {"RCP-1", "RCP-2", "RCP-3", "RCP-4", "RCP-5"}.Select(Function(id) If(stored(id).DestinationID, "")).ToArray())
+                Assert.True(String.IsNullOrEmpty(stored("RCP-2").OwnerID))
+            End Using
+        End Sub
+
     End Class
 End Namespace
