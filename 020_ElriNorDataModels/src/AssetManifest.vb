@@ -112,6 +112,7 @@ Public Class AssetManifest
                 Return
             End If
             _mode = value
+            ClearRecipient()
             OnPropertyChanged("Mode")
             RaiseEvent ModeChanged(Me, EventArgs.Empty)
         End Set
@@ -261,6 +262,16 @@ Public Class AssetManifest
         CurrentId = Settings.ModeSettings.DefaultCurrentId
     End Sub
 
+    ''' <summary>
+    ''' The next manifest, after a submit, Clear All or a switch of screen, has no recipient, as the
+    ''' emptied recipients grid shows, unless the destination is locked.
+    ''' </summary>
+    Private Sub ClearRecipient()
+        If IsDestinationLocked Then Return
+        DestinationId = String.Empty
+        OwnerId = String.Empty
+    End Sub
+
 #End Region
 
 #Region "Items"
@@ -353,11 +364,7 @@ Public Class AssetManifest
         SelectedFiles.Clear()
         Signature = Nothing
         PurchaseOrder = Nothing
-        ' The next manifest starts with no recipient, as the cleared recipients grid shows, unless it is locked.
-        If Not IsDestinationLocked Then
-            DestinationId = String.Empty
-            OwnerId = String.Empty
-        End If
+        ClearRecipient()
         For Each a In removed
             a.State = AssetState.Deleted
             RaiseEvent AssetRemoved(Me, New AssetCollectionModifiedEventArgs(a))

@@ -65,7 +65,7 @@ Namespace Core
         End Sub
 
         <Fact>
-        Public Sub TheNextManifestAfterSubmitOrClearAllHasNoRecipient_UnlessItIsLocked()
+        Public Sub TheNextManifestAfterSubmitClearAllOrAScreenSwitchHasNoRecipient_UnlessItIsLocked()
             Using session As New UI.StandinSession()
                 session.LogIn()
                 Dim manifest As New AssetManifest With {.Mode = DesktopClientProcessType.Receive, .Status = "Received"}
@@ -82,14 +82,17 @@ Namespace Core
                 manifest.DestinationId = "1002"
                 manifest.Clear() ' Clear All
                 submit("RCP-3")
+                manifest.DestinationId = "L100"
+                manifest.Mode = DesktopClientProcessType.ToDo ' the To-Do screen after a choice on this one
+                submit("RCP-4")
                 manifest.DestinationId = "1003"
                 manifest.IsDestinationLocked = True
-                submit("RCP-4")
-                manifest.Clear()
                 submit("RCP-5")
+                manifest.Clear()
+                submit("RCP-6")
 
                 Dim stored = Function(id As String) session.Server.Store.Assets.Single(Function(a) a.Record.AssetID = id).Latest
-                Assert.Equal({"1001", "", "", "1003", "1003"}, {"RCP-1", "RCP-2", "RCP-3", "RCP-4", "RCP-5"}.Select(Function(id) If(stored(id).DestinationID, "")).ToArray())
+                Assert.Equal({"1001", "", "", "", "1003", "1003"}, {"RCP-1", "RCP-2", "RCP-3", "RCP-4", "RCP-5", "RCP-6"}.Select(Function(id) If(stored(id).DestinationID, "")).ToArray())
                 Assert.True(String.IsNullOrEmpty(stored("RCP-2").OwnerID))
             End Using
         End Sub
