@@ -112,6 +112,7 @@ Public Class AssetManifest
                 Return
             End If
             _mode = value
+            ClearRecipient()
             OnPropertyChanged("Mode")
             RaiseEvent ModeChanged(Me, EventArgs.Empty)
         End Set
@@ -261,6 +262,16 @@ Public Class AssetManifest
         CurrentId = Settings.ModeSettings.DefaultCurrentId
     End Sub
 
+    ''' <summary>
+    ''' The next manifest, after a submit, Clear All or a switch of screen, has no recipient, as the
+    ''' emptied recipients grid shows, unless the destination is locked.
+    ''' </summary>
+    Private Sub ClearRecipient()
+        If IsDestinationLocked Then Return
+        DestinationId = String.Empty
+        OwnerId = String.Empty
+    End Sub
+
 #End Region
 
 #Region "Items"
@@ -353,6 +364,7 @@ Public Class AssetManifest
         SelectedFiles.Clear()
         Signature = Nothing
         PurchaseOrder = Nothing
+        ClearRecipient()
         For Each a In removed
             a.State = AssetState.Deleted
             RaiseEvent AssetRemoved(Me, New AssetCollectionModifiedEventArgs(a))
@@ -688,10 +700,10 @@ Public Class AssetManifest
         rec.CurrentID = CurrentId
         rec.DestinationID = DestinationId
         rec.OwnerID = OwnerId
-        rec.ParentID = ParentId.Value
+        If ParentId.HasValue Then rec.ParentID = ParentId.Value
         rec.Status = a.Status
         rec.ExternalCarrier = a.ExternalCarrier
-        rec.ExternalCarrierCode = _customCarrierCode
+        If Not String.IsNullOrEmpty(CustomCarrier) AndAlso a.ExternalCarrier = CustomCarrier Then rec.ExternalCarrierCode = _customCarrierCode
         rec.ElvetixUsername = IntraUsername
         rec.ClientName = Environment.MachineName
         rec.Date = a.Date
