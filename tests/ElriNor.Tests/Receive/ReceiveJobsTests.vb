@@ -82,8 +82,10 @@ Namespace Receive
             WithMainPanel(
                 Sub(panel, session)
                     AssetManifest.Current.Mode = DesktopClientProcessType.ToDo
+                    panel.Controls.Find("StatusComboBox", True).OfType(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)().Single().Value = "Delivered"
                     Scan(panel, "TDO-T-1")
                     Assert.True(Global.ElriNor.UI.IntraRuntimeHelper.SubmitManifest())
+                    Assert.Equal("Delivered", session.Server.Store.Assets.Single(Function(a) a.Record.AssetID = "TDO-T-1").Latest.Status)
 
                     Dim stored = session.Server.Store.Assets.Single(Function(a) a.Record.AssetID = "TDO-T-1").Latest.ProcessType
                     Assert.Equal(Global.Elvetix.Core.ClientProcessType.Pickup, stored)
