@@ -366,7 +366,8 @@ namespace Infragistics.Win.UltraWinEditors
         }
         public int SelectedIndex { get => combo.SelectedIndex; set => combo.SelectedIndex = value; }
         public ValueListItem SelectedItem { get => combo.SelectedItem as ValueListItem; set => combo.SelectedItem = value; }
-        public override string Text { get => combo.Text; set => combo.Text = value ?? ""; }
+        /// <summary>As in Infragistics, a text that is no item's (DropDown style) leaves no item selected: the value is the text.</summary>
+        public override string Text { get => combo.Text; set { if (Typed && combo.FindStringExact(value ?? "") < 0) combo.SelectedIndex = -1; combo.Text = value ?? ""; } }
         public bool IsDroppedDown => combo.DroppedDown;
         public void DropDown() { combo.DroppedDown = true; }
         public void CloseUp() { combo.DroppedDown = false; }

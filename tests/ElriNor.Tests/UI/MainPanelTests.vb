@@ -28,5 +28,17 @@ Namespace UI
                     Assert.Equal(other, AssetManifest.Current.Status)
                 End Sub)
         End Sub
+
+        <Fact>
+        Public Sub ASwitchOfScreenLeavesTheManifestTheStatusTheBoxShows()
+            StandinSession.WithMainPanel(
+                Sub(panel, session)
+                    Dim combo = Find(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(panel, "StatusComboBox")
+                    combo.Value = "Received"
+                    AssetManifest.Current.Mode = Elvetix.Contracts.Data.Asset.DesktopClientProcessType.ToDo
+
+                    Assert.Equal(combo.Text, AssetManifest.Current.Status)
+                End Sub)
+        End Sub
     End Class
 End Namespace
