@@ -166,8 +166,9 @@ namespace Elvetix.Core.AdvancedRelationships
 			Sort = 2,
 			ToDo = 4,
 			ManifestScreens = ReceiveUpdate | Sort | ToDo,
-			GenBoxing = 8,
-			Processing = 16,
+			// The client's other names of the screens (as in DesktopClientProcessType).
+			GenBoxing = Sort,
+			Processing = ReceiveUpdate,
 		}
 
 		// Icon Names and other settings for the Admin interface depend on these from zero
