@@ -177,7 +177,7 @@ namespace Infragistics.Win.UltraWinGrid
             foreach (var r in Rows.Descendants().Where(r => r.IsDataRow)) old[ItemKey(r.ListObject)] = r;
             FillRows(Rows, boundList, band0, old);
             var present = new HashSet<UltraGridRow>(Rows.Descendants());
-            if (activeRow != null && !present.Contains(activeRow) && !activeRow.IsFilterRow) ActiveRow = null;
+            if (ActiveRow != null && !present.Contains(ActiveRow) && !ActiveRow.IsFilterRow) ActiveRow = null;
             var grid = this as UltraGrid;
             if (grid != null) { grid.Selected.Rows.RemoveWhere(r => !present.Contains(r)); grid.Selected.Cells.RemoveWhere(c => !present.Contains(c.Row)); }
             LayoutChanged();

@@ -4,6 +4,8 @@ Imports ElriNor.DataModels
 Imports Elvetix.Contracts.Data.Asset
 Imports Elvetix.Core.Win.UI.ElvetixLayoutManager
 Imports Infragistics.Win.UltraWinGrid
+Imports Infragistics.Win.UltraWinToolbars
+Imports ElriNor.UI
 
 Namespace Layouts
     ''' <summary>
@@ -16,6 +18,19 @@ Namespace Layouts
         Private Shared Function ManifestColumns() As List(Of UltraGridColumn)
             Dim band = ElvetixLayoutManager.Grids(GridID.ManifestItems).Grid.DisplayLayout.Bands(0)
             Return band.Columns.Cast(Of UltraGridColumn)().Where(Function(c) Not c.Hidden).OrderBy(Function(c) c.Header.VisiblePosition).ToList()
+        End Function
+
+        ''' <summary> The strip item of a toolbar tool on the form (in a drop-down once it is open). </summary>
+        Private Shared Function ToolItem(parent As Control, key As String) As ToolStripItem
+            For Each c As Control In parent.Controls
+                Dim items = If(TypeOf c Is ToolStrip, DirectCast(c, ToolStrip).Items.Cast(Of ToolStripItem)(), Enumerable.Empty(Of ToolStripItem)())
+                For Each i In items.Concat(items.OfType(Of ToolStripDropDownItem)().SelectMany(Function(d) d.DropDownItems.Cast(Of ToolStripItem)()))
+                    If TypeOf i.Tag Is ToolBase AndAlso DirectCast(i.Tag, ToolBase).Key = key Then Return i
+                Next
+                Dim inner = ToolItem(c, key)
+                If inner IsNot Nothing Then Return inner
+            Next
+            Return Nothing
         End Function
 
         ''' <summary> The receive screen as MainForm.AddMainPanel and PreLoad build it at start. </summary>
@@ -57,6 +72,39 @@ Namespace Layouts
                 ' The next start reads the layout and the screen's default layout back from the server.
                 ZenneRixData.LoadAllData()
                 OnReceiveScreen(Sub() Assert.Equal(saved, ManifestColumns().Select(Function(c) c.Key).ToArray()))
+            End Using
+        End Sub
+
+        <Fact>
+        Public Sub UnsavedCopyDeletedInManageLayouts_LeavesTheOtherChangesToSave()
+            Using session As New UI.StandinSession()
+                session.LogIn()
+                Dim layout = ElvetixLayoutManager.CaptureLayout(ElvetixLayoutManager.GetAllCaptureSettings())
+                layout.Name = "Original"
+                ZenneRixData.AddScreenLayout(Nothing, layout, LayoutType.Receive)
+                Using owner As New Form()
+                    owner.Show()
+                    Cursor.Position = Drawing.Point.Empty ' off the dialog: Mono's LinkLabel throws on a mouse move before its first paint
+                    IntraRuntimeHelper.ShowManageScreenLayoutsDialog(owner) ' MainForm's Manage layouts
+                    Application.DoEvents()
+                    Dim dlg = owner.OwnedForms.OfType(Of ManageScreenLayoutsDialog)().Single()
+                    Dim grid = DirectCast(dlg.Controls.Find("layoutsGrid", True).Single(), UltraGrid)
+                    grid.ActiveRow = grid.Rows.GetRowEnumerator(GridRowType.DataRow, Nothing, Nothing).Cast(Of UltraGridRow)().Single()
+                    ' Copy > Receive twice (each copy becomes the active, selected row), then Delete, Yes, and Save.
+                    For i = 1 To 2
+                        DirectCast(ToolItem(dlg, "Copy"), ToolStripDropDownItem).ShowDropDown()
+                        ToolItem(dlg, "CopyToReceiveUpdate").PerformClick()
+                    Next
+                    Using yes As New Timer With {.Interval = 200} ' answers the delete prompt Yes
+                        AddHandler yes.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.DialogResult = DialogResult.Yes)
+                        yes.Start()
+                        ToolItem(dlg, "Delete").PerformClick()
+                    End Using
+                    ToolItem(dlg, "Save").PerformClick()
+                    dlg.Dispose()
+                End Using
+                ZenneRixData.LoadAllData()
+                Assert.Equal({"Copy of Original", "Original"}, ZenneRixData.GetScreenLayouts().Tables(0).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Layout_Name"))).OrderBy(Function(n) n).ToArray())
             End Using
         End Sub
     End Class
