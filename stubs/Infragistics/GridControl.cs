@@ -682,8 +682,11 @@ namespace Infragistics.Win.UltraWinGrid
             list.Height = Math.Min(200, Math.Max(1, list.Items.Count) * list.ItemHeight + 4);
             var dd = new ToolStripDropDown { Padding = Padding.Empty };
             dd.Items.Add(new ToolStripControlHost(list) { AutoSize = false, Size = list.Size, Padding = Padding.Empty });
+            EventHandler moved = (s, e) => { if (ActiveCell != cell) dd.Close(); }; // the list closes when the active cell changes
+            view.CurrentCellChanged += moved;
             dd.Closed += (s, e) =>
             {
+                view.CurrentCellChanged -= moved;
                 cell.Value = list.CheckedItems.Cast<ValueListItem>().Select(i => i.DataValue).ToArray();
                 CellChange?.Invoke(this, new CellEventArgs(cell));
             };
