@@ -200,11 +200,11 @@ namespace Infragistics.Win.UltraWinEditors
             Controls.Add(b.Ui);
             Inner.BringToFront();
         }
-        internal void OnButtonClick(EditorButtonBase b)
+        internal void OnButtonClick(EditorButtonBase b, object context = null)
         {
             if (b is DropDownEditorButton || b is SpinEditorButton) return;
             (b as EditorButton)?.RaiseClick();
-            EditorButtonClick?.Invoke(this, new EditorButtonEventArgs(b, null));
+            EditorButtonClick?.Invoke(this, new EditorButtonEventArgs(b, context));
         }
         internal void OnBeforeDropDown(BeforeEditorButtonDropDownEventArgs e) { BeforeEditorButtonDropDown?.Invoke(this, e); }
         protected override void OnEnabledChanged(EventArgs e) { base.OnEnabledChanged(e); Inner.Enabled = Enabled; }

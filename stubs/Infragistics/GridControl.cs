@@ -321,6 +321,7 @@ namespace Infragistics.Win.UltraWinGrid
             view.CellValueChanged += View_CellValueChanged;
             view.CurrentCellDirtyStateChanged += (s, e) => { var c = CellAt(view.CurrentCell?.RowIndex ?? -1, view.CurrentCell?.ColumnIndex ?? -1); if (!syncing && c != null && view.IsCurrentCellDirty) CellChange?.Invoke(this, new CellEventArgs(c)); };
             view.CellMouseEnter += View_CellMouseEnter;
+            view.CellPainting += View_CellPainting;
             view.DataError += (s, e) => { e.ThrowException = false; };
             view.RowHeaderMouseDoubleClick += (s, e) => { var r = RowAt(e.RowIndex); if (r != null) DoubleClickRow?.Invoke(this, new DoubleClickRowEventArgs(r)); };
             view.MouseDown += (s, e) => OnMouseDown(e);
@@ -635,6 +636,9 @@ namespace Infragistics.Win.UltraWinGrid
             if (row != null && row.IsFilterRow) ActiveRow = row; // a click into the filter row makes it the active row
             if (cell == null || row.IsFilterRow) return;
             ClickCell?.Invoke(this, new ClickCellEventArgs(cell));
+            // A plain button of the cell's editor raises the editor's EditorButtonClick, with the cell as its context.
+            var button = ButtonAt(e.RowIndex, e.ColumnIndex, view.PointToClient(MousePosition));
+            button?.Owner.OnButtonClick(button, cell);
             // A cell editor with a drop-down button (e.g. a grid of a history entry's files) drops its control under the cell.
             var drop = ((cell.EditorComponent ?? cell.Column.EditorComponent) as Infragistics.Win.UltraWinEditors.EditorControlBase)?.ButtonsRight.OfType<Infragistics.Win.UltraWinEditors.DropDownEditorButton>().FirstOrDefault(b => b.Control != null);
             if (drop != null && cell.Activation == Activation.AllowEdit)
@@ -740,7 +744,38 @@ namespace Infragistics.Win.UltraWinGrid
         protected override UIElement HitTest(Point p)
         {
             var h = view.HitTest(p.X, p.Y);
-            return ElementAt(h.RowIndex, h.ColumnIndex);
+            var button = ButtonAt(h.RowIndex, h.ColumnIndex, p);
+            return button == null ? ElementAt(h.RowIndex, h.ColumnIndex) : new EditorButtonUIElement(ElementAt(h.RowIndex, h.ColumnIndex), button);
+        }
+
+        /// <summary>The plain buttons of a cell's editor, side by side at the cell's right edge, with their rectangles.</summary>
+        List<KeyValuePair<Infragistics.Win.UltraWinEditors.EditorButton, Rectangle>> CellButtons(UltraGridCell cell, Rectangle r)
+        {
+            var result = new List<KeyValuePair<Infragistics.Win.UltraWinEditors.EditorButton, Rectangle>>();
+            var buttons = ((cell?.EditorComponent ?? cell?.Column.EditorComponent) as Infragistics.Win.UltraWinEditors.EditorControlBase)?.ButtonsRight.OfType<Infragistics.Win.UltraWinEditors.EditorButton>().Where(b => b.Visible).ToList();
+            if (buttons == null) return result;
+            int x = r.Right - buttons.Sum(b => b.Width) - 1;
+            foreach (var b in buttons) { result.Add(new KeyValuePair<Infragistics.Win.UltraWinEditors.EditorButton, Rectangle>(b, new Rectangle(x, r.Top + 1, b.Width, r.Height - 3))); x += b.Width; }
+            return result;
+        }
+        Infragistics.Win.UltraWinEditors.EditorButton ButtonAt(int rowIndex, int colIndex, Point p)
+        {
+            var cell = CellAt(rowIndex, colIndex);
+            return cell == null ? null : CellButtons(cell, view.GetCellDisplayRectangle(colIndex, rowIndex, false)).FirstOrDefault(b => b.Value.Contains(p)).Key;
+        }
+
+        /// <summary>Draws the cell, then its editor's plain buttons over its right edge, as the editor control shows them.</summary>
+        void View_CellPainting(object sender, DataGridViewCellPaintingEventArgs e)
+        {
+            var buttons = CellButtons(CellAt(e.RowIndex, e.ColumnIndex), e.CellBounds);
+            if (buttons.Count == 0) return;
+            e.Paint(e.ClipBounds, DataGridViewPaintParts.All);
+            foreach (var b in buttons)
+            {
+                ControlPaint.DrawButton(e.Graphics, b.Value, ButtonState.Normal);
+                TextRenderer.DrawText(e.Graphics, b.Key.ButtonText, view.Font, b.Value, SystemColors.ControlText);
+            }
+            e.Handled = true;
         }
 
         void View_CellMouseEnter(object sender, DataGridViewCellEventArgs e)
