@@ -646,6 +646,7 @@ Public Class AssetManifest
         End Try
 
         If submitError = SubmitErrorReason.None Then
+            ToDos.ToDoItems?.AcceptChanges() ' the delivered to-dos stay processed when Clear removes their items
             Clear()
             ManifestId = Guid.NewGuid().ToString()
         End If

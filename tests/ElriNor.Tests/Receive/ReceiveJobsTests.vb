@@ -22,9 +22,9 @@ Namespace Receive
                 End Sub)
         End Sub
 
-        ''' <summary>Types an id into the item box and presses Enter, as a user or a scanner does.</summary>
-        Private Shared Sub Scan(panel As Control, id As String)
-            Dim box = panel.Controls.Find("AssetTextBox", True).Single()
+        ''' <summary>Types an id into the item box (or another box) and presses Enter, as a user or a scanner does.</summary>
+        Private Shared Sub Scan(panel As Control, id As String, Optional boxName As String = "AssetTextBox")
+            Dim box = panel.Controls.Find(boxName, True).Single()
             Assert.True(box.Enabled, "the item box takes the next id")
             box.Text = id
             GetType(Control).GetMethod("OnKeyDown", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(box, {New KeyEventArgs(Keys.Enter)})
@@ -90,6 +90,32 @@ Namespace Receive
                     Dim stored = session.Server.Store.Assets.Single(Function(a) a.Record.AssetID = "TDO-T-1").Latest.ProcessType
                     Assert.Equal(Global.Elvetix.Core.ClientProcessType.Pickup, stored)
                     Assert.Equal(CType(DesktopClientProcessType.Inventory, ScreenMode).ToString, stored)
+                End Sub)
+        End Sub
+
+        <Fact>
+        Public Sub AnItemDeliveredFromTheToDoListIsNotListedAgain()
+            WithMainPanel(
+                Sub(panel, session)
+                    AssetManifest.Current.ToDos.Enabled = ZenneRixData.GetClientSettings().ToDo.Enabled ' as 018's MainForm.PreLoad
+                    AssetManifest.Current.DestinationId = "1001"
+                    Scan(panel, "TDO-A-1")
+                    Scan(panel, "TDO-A-2")
+                    Assert.True(Global.ElriNor.UI.IntraRuntimeHelper.SubmitManifest())
+                    AssetManifest.Current.Mode = DesktopClientProcessType.ToDo
+                    panel.Controls.Find("StatusComboBox", True).OfType(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)().Single().Value = "Delivered"
+                    Scan(panel, "Ada", "IDLookupTextBox")
+                    Dim grid = DirectCast(panel.Controls.Find("ToDoGrid", True).Single(), Infragistics.Win.UltraWinGrid.UltraGrid)
+                    Dim listed = Function() grid.Rows.Select(Function(r) Convert.ToString(r.Cells("AssetId").Value)).ToArray()
+                    Assert.Equal({"TDO-A-1", "TDO-A-2"}, listed())
+
+                    Scan(panel, "TDO-A-1")
+                    Scan(panel, "TDO-A-2")
+                    AssetManifest.Current.RemoveAt(1) ' deleted from the manifest before the submit: listed again
+                    Assert.True(Global.ElriNor.UI.IntraRuntimeHelper.SubmitManifest())
+
+                    Assert.Equal({"TDO-A-2"}, listed())
+                    Assert.True(panel.Controls.Find("IDLookupTextBox", True).Single().Enabled)
                 End Sub)
         End Sub
     End Class
