@@ -306,7 +306,8 @@ namespace Elvetix.Reports.Win.UI
                     // With no message loop running yet, Application.Run blocks until the viewer
                     // closes and then falls through to return false; inside a running loop the
                     // form is shown modelessly and true is returned at once.
-                    if (!Application.MessageLoop)
+                    // Mono's MessageLoop reads false once any modal dialog has closed: an open form means a loop too.
+                    if (!Application.MessageLoop && Application.OpenForms.Count == 0)
                     {
                         Application.Run(reportForm);
                     }

@@ -236,6 +236,14 @@ namespace Microsoft.Reporting.WinForms
             ResumeLayout();
         }
 
+        /// <summary>The context menu goes with the viewer (a control no parent disposes).</summary>
+        protected override void Dispose(bool disposing)
+        {
+            if (disposing)
+                ContextMenuStrip.Dispose();
+            base.Dispose(disposing);
+        }
+
         private void ShowError(Exception ex)
         {
             content = null;
