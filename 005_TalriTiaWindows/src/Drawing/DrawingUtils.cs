@@ -13,6 +13,12 @@ namespace TalriTia.Windows.Drawing
         {
             var bmp = new Bitmap(Math.Max(1, control.Width), Math.Max(1, control.Height));
             control.DrawToBitmap(bmp, new Rectangle(Point.Empty, bmp.Size));
+            // Mono's DrawToBitmap draws no child controls: each visible one is drawn at its place, back to front.
+            using (Graphics g = Graphics.FromImage(bmp))
+                for (int i = control.Controls.Count - 1; i >= 0; i--)
+                    if (control.Controls[i].Visible)
+                        using (Image child = CaptureWindowImage(control.Controls[i]))
+                            g.DrawImage(child, control.Controls[i].Location);
             return bmp;
         }
 

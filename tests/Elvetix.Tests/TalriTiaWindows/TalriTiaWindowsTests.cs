@@ -2,6 +2,7 @@ using System.Drawing;
 using System.Runtime.Remoting;
 using System.Runtime.Remoting.Channels;
 using System.Runtime.Remoting.Messaging;
+using System.Windows.Forms;
 using TalriTia.Windows.Drawing;
 using TalriTia.Windows.Runtime.Remoting.Services;
 using Xunit;
@@ -50,6 +51,27 @@ namespace Elvetix.Tests.TalriTiaWindows
                 }
                 using (var rotated = ImageHelper.RotateImageNoClip(bmp, 45))
                     Assert.Equal(new Size(106, 106), rotated.Size);
+            }
+        }
+
+        [Fact]
+        public void CaptureWindowImageDrawsTheChildControls()
+        {
+            // As the layout preview captures the main panel: a shown panel and a child inside a child.
+            using (var form = new Form())
+            {
+                var panel = new Panel { Size = new Size(200, 100), BackColor = Color.White };
+                var inner = new Panel { Location = new Point(50, 20), Size = new Size(100, 60), BackColor = Color.Blue };
+                inner.Controls.Add(new Panel { Location = new Point(10, 10), Size = new Size(20, 20), BackColor = Color.Red });
+                panel.Controls.Add(inner);
+                form.Controls.Add(panel);
+                form.Show();
+                using (var image = (Bitmap)DrawingUtils.CaptureWindowImage(panel))
+                {
+                    Assert.Equal(Color.White.ToArgb(), image.GetPixel(10, 10).ToArgb());
+                    Assert.Equal(Color.Blue.ToArgb(), image.GetPixel(120, 60).ToArgb());
+                    Assert.Equal(Color.Red.ToArgb(), image.GetPixel(65, 35).ToArgb());
+                }
             }
         }
     }
