@@ -202,9 +202,9 @@ Public Class BarcodeInfo
     Private Function CreateBitmap(bitMatrix As ZXing.Common.BitMatrix, Optional scale As Integer = 2) As Bitmap
         Dim height = (bitMatrix.Height * scale)
         Dim Width = (bitMatrix.Width * scale)
-        ' 32 bpp: libgdiplus (Mono) can't draw on a 16 bpp bitmap (Graphics.FromImage fails)
-        ' and shows SetPixel changes on a 24 bpp one blank.
-        Dim bitmap As Bitmap = New Bitmap(Width, height, System.Drawing.Imaging.PixelFormat.Format32bppRgb)
+        ' 32 bpp ARGB: libgdiplus (Mono) can't draw on a 16 bpp bitmap (Graphics.FromImage fails)
+        ' and corrupts its heap rotating a 24 or 32 bpp RGB one (RotateFlip).
+        Dim bitmap As Bitmap = New Bitmap(Width, height, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
         Using graphics As Graphics = System.Drawing.Graphics.FromImage(bitmap)
             ' The whole bitmap starts white, so only dark modules need SetPixel.
             graphics.Clear(Color.White)

@@ -31,6 +31,19 @@ Namespace GalnoRel
             Assert.Contains(Enumerable.Range(0, bmp.Width * bmp.Height), Function(i) bmp.GetPixel(i Mod bmp.Width, i \ bmp.Width).R < 128)
         End Sub
 
+        ' Job 15: a PDF417 barcode at scale 2 turned by 90 degrees is drawn on its side (libgdiplus
+        ' crashed the designer rotating the enlarged bitmap).
+        <Fact>
+        Public Sub TwoDimensionalBarcodeIsDrawnRotated()
+            Dim barcode As New BarcodeInfo With {.BarcodeType = BarcodeType.PDF417, .BarcodeData = "TRK-0042", .ScaleFactor = 2}
+            barcode.Refresh()
+            Dim upright = barcode.Image.Size
+            barcode.Rotation = 90
+            barcode.Refresh()
+
+            Assert.Equal(New Size(upright.Height, upright.Width), barcode.Image.Size)
+        End Sub
+
         ' Job 17: a circle drawn left to right prints as a ^GE from its top-left corner with a positive size.
         <Fact>
         Public Sub ZplCircleStartsAtItsTopLeftCorner()
