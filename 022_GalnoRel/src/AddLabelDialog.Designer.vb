@@ -159,7 +159,6 @@ Partial Class AddLabelDialog
         'OkButton
         '
         Me.OkButton.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.OkButton.DialogResult = System.Windows.Forms.DialogResult.OK
         Me.OkButton.Location = New System.Drawing.Point(384, 377)
         Me.OkButton.Name = "OkButton"
         Me.OkButton.Size = New System.Drawing.Size(84, 23)

@@ -1085,6 +1085,8 @@ Public Class IntraDesigner
                 ' shapes before sizing the panel.
                 Dim builder As New IntraLabelBuilder(newLabelSize)
                 LoadLabel(builder.Label)
+                loadedLabelRec = Nothing
+                loadedLabelLocation = Nothing
             End If
         End Using
     End Sub

@@ -2,14 +2,15 @@ Imports System.Drawing.Printing
 Imports System.IO
 Imports System.Text
 Imports System.Threading
+Imports Elvetix.Contracts.Data.Labels
 Imports Elvetix.Labels
 Imports Xunit
 
 Namespace GalnoRel
 
     ''' <summary>
-    ''' The label designer's jobs that run without the server. The print test needs the CUPS queue
-    ''' "labelq" writing to /tmp/labelq.out (see README, label printer stand-in).
+    ''' The label designer's jobs; the save test runs against the stand-in server. The print test needs
+    ''' the CUPS queue "labelq" writing to /tmp/labelq.out (see README, label printer stand-in).
     ''' </summary>
     Public Class GalnoRelTests
 
@@ -72,6 +73,57 @@ Namespace GalnoRel
             Dim line = loaded.CustGraphics.Single()
             Assert.Equal(EntryType.Line, line.Type)
             Assert.Equal(New Point(390, 150), New Point(line.EndX, line.EndY))
+        End Sub
+
+        ' Job 16: after FILE > New, Save... asks for a name; choosing a stored label there and answering
+        ' Cancel to its overwrite question keeps the dialog open and the stored label as it was.
+        <Fact>
+        Public Sub SaveOfANewLabelOverAStoredOneCanBeCancelled()
+            Using session As New UI.StandinSession()
+                session.LogIn()
+                Dim labelId As Integer
+                Using ms As New MemoryStream()
+                    ElvetixLabelFileHelper.Save(BuildLabel(False), ms)
+                    labelId = ElriNor.Core.ZenneRixData.UpdateLabel(New LabelRecord With {.Name = "Mail room", .Description = "", .Data = ms.ToArray()})
+                End Using
+                Dim stored = session.Server.Store.Labels(labelId)
+                Using designer As New Global.GalnoRel.IntraDesigner(), answer As New Windows.Forms.Timer With {.Interval = 200}
+                    designer.Show()
+                    designer.LoadLabel(labelId)
+                    Dim overwriteAsked = False, stayedOpen = False
+                    AddHandler answer.Tick,
+                        Sub()
+                            Dim dialog = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Modal)
+                            Dim addLabel = TryCast(dialog, Global.GalnoRel.AddLabelDialog)
+                            If TypeOf dialog Is Global.GalnoRel.LabelSizeDialog Then
+                                dialog.DialogResult = DialogResult.OK
+                            ElseIf addLabel IsNot Nothing AndAlso Not overwriteAsked Then
+                                overwriteAsked = True
+                                DirectCast(addLabel.Controls.Find("LabelSelectionControl1", True).Single(), Global.GalnoRel.LabelSelectionControl).ActiveLabelId = labelId
+                                DirectCast(addLabel.Controls.Find("ceOverwrite", True).Single(), CheckBox).Checked = True
+                                ' Clicked after this tick returns: the timer ticks again only then, to answer the question.
+                                addLabel.BeginInvoke(New Action(AddressOf DirectCast(addLabel.Controls.Find("OkButton", True).Single(), Button).PerformClick))
+                            ElseIf addLabel IsNot Nothing Then
+                                stayedOpen = True
+                                dialog.DialogResult = DialogResult.Cancel
+                            ElseIf dialog IsNot Nothing Then
+                                dialog.DialogResult = DialogResult.Cancel ' a question: Cancel (or No)
+                            End If
+                        End Sub
+                    answer.Start()
+                    Application.DoEvents() ' the stand-in builds the menus once the window has its handle
+                    ClickFileMenu(designer, "NewLabel")
+                    ClickFileMenu(designer, "Save")
+
+                    Assert.True(stayedOpen)
+                    Assert.Same(stored, session.Server.Store.Labels(labelId))
+                End Using
+            End Using
+        End Sub
+
+        Private Shared Sub ClickFileMenu(designer As Form, key As String)
+            Dim file = DirectCast(designer.MainMenuStrip.Items(0), ToolStripMenuItem)
+            file.DropDownItems.Cast(Of ToolStripItem)().Single(Function(i) TryCast(i.Tag, Infragistics.Win.UltraWinToolbars.ToolBase)?.Key = key).PerformClick()
         End Sub
 
         ' Job 17: ZPL direct printing sends what ZplLabelConverter makes to the printer queue.
