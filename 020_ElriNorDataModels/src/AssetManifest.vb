@@ -762,10 +762,16 @@ Public Class AssetManifest
     ''' <summary>
     ''' Has the server render the manifest report for manifestId and saves it in the report folder;
     ''' with bOpen the file is opened. Without a report id the built-in manifest report runs. Returns the file's path.
+    ''' "View Report" (None) shows the report in the report viewer instead and returns Nothing.
     ''' </summary>
     Public Shared Function RunManifestReport(reportId As Integer?, title As String, format As ReportExportFormatType, manifestId As String, bOpen As Boolean) As String
         Dim stdParams As New IntraStandardReportParameters(ZenneRixData.ProfileId)
         Dim values = {New ReportParameterInputValue() With {.Name = "ManifestId", .Value = manifestId}}
+        If format = ReportExportFormatType.None Then
+            Dim id = If(reportId, CInt(BuiltInReportId.Manifest))
+            Elvetix.Reports.Win.UI.ReportRunner.RunSsrsReport(Nothing, id, ZenneRixData.GetReportParameters(id, stdParams), stdParams, values, format, True)
+            Return Nothing
+        End If
         Dim file = ZenneRixData.GenerateReport(If(reportId, CInt(BuiltInReportId.Manifest)), stdParams, values, format, True)
         If file Is Nothing OrElse file.Data Is Nothing Then Return Nothing
         Dim path = IO.Path.Combine(ZenneRixData.GetReportTempPath(), title & " " & manifestId & Elvetix.Contracts.Data.Reports.ReportHelper.GetReportFileExtension(format))

@@ -49,6 +49,28 @@ Namespace Reports
         End Sub
 
         <Fact>
+        Public Sub ManifestReportAfterSubmit_ViewReport_OpensTheViewerWithTheManifestsItems()
+            UI.StandinSession.WithMainPanel(
+                Sub(panel, session)
+                    Global.Elvetix.Core.Win.UI.ZenneRixUiHelper.ClientType = Global.Elvetix.Core.ZenneRixClientType.Speed
+                    ZenneRixData.GetClientSettingsPerScreen(DesktopClientProcessType.Receive).ManifestReportEnabled = True
+                    ZenneRixData.GetClientSettingsPerScreen(DesktopClientProcessType.Receive).ManifestReportFormat = ReportExportFormatType.None
+                    AssetManifest.Current.Status = "Received"
+                    AssetManifest.Current.AssetId = "RPT-VIEW-1"
+                    Assert.Equal(InvalidManifestAddAssetReason.None, AssetManifest.Current.AddAsset())
+
+                    Assert.Equal(SubmitErrorReason.None, AssetManifest.Current.Submit())
+
+                    Using viewer = Application.OpenForms.OfType(Of SSRS.ReportViewerForm)().Single()
+                        Dim all As Func(Of Control, IEnumerable(Of Control)) = Function(c) c.Controls.Cast(Of Control)().SelectMany(Function(x) {x}.Concat(all(x)))
+                        Dim cells = all(viewer).OfType(Of DataGridView)().SelectMany(Function(g) g.Rows.Cast(Of DataGridViewRow)()).SelectMany(Function(r) r.Cells.Cast(Of DataGridViewCell)())
+                        Assert.Contains(cells, Function(c) Equals(c.Value, "RPT-VIEW-1"))
+                        viewer.Close()
+                    End Using
+                End Sub)
+        End Sub
+
+        <Fact>
         Public Sub ParameterDialog_RefusesAMissingRequiredParameter()
             Using session As New UI.StandinSession()
                 Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, session.Props, False))
