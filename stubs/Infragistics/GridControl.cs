@@ -527,7 +527,7 @@ namespace Infragistics.Win.UltraWinGrid
                 var cols = band.Columns.Where(c => !c.Hidden).OrderBy(c => c.Header.VisiblePosition).ToList();
                 foreach (var c in cols)
                 {
-                    DataGridViewColumn vc = c.Style == ColumnStyle.Button || c.Style == ColumnStyle.EditButton ? new DataGridViewButtonColumn()
+                    DataGridViewColumn vc = c.Style == ColumnStyle.Button ? new DataGridViewButtonColumn()
                         : c.DataType == typeof(bool) || c.Style == ColumnStyle.CheckBox ? (DataGridViewColumn)new DataGridViewCheckBoxColumn() : new DataGridViewTextBoxColumn();
                     vc.Name = c.Key; vc.HeaderText = c.Header.Caption; vc.Tag = c; vc.Width = Math.Max(c.Width, 5);
                     vc.ReadOnly = ReadOnlyColumn(c) && !FilterRowShown;
@@ -648,7 +648,8 @@ namespace Infragistics.Win.UltraWinGrid
                 dd.Items.Add(new ToolStripControlHost(drop.Control) { AutoSize = false, Size = drop.Control.Size, Padding = Padding.Empty });
                 dd.Show(view, new Point(r.Left, r.Bottom));
             }
-            if (cell.Column.Style == ColumnStyle.Button || cell.Column.Style == ColumnStyle.EditButton || cell.Style == ColumnStyle.Button) ClickCellButton?.Invoke(this, new CellEventArgs(cell));
+            // A Button cell is all button; an EditButton cell has its button at its right edge, beside its text.
+            if (cell.Column.Style == ColumnStyle.Button || cell.Style == ColumnStyle.Button || EditButtonRect(cell, view.GetCellDisplayRectangle(e.ColumnIndex, e.RowIndex, false)).Contains(view.PointToClient(MousePosition))) ClickCellButton?.Invoke(this, new CellEventArgs(cell));
             if (cell.Column.DataType == typeof(bool) && cell.Activation == Activation.AllowEdit && DisplayLayout.Override.AllowUpdate != DefaultableBoolean.False)
             { cell.Value = !(cell.Value is bool && (bool)cell.Value); CellChange?.Invoke(this, new CellEventArgs(cell)); }
         }
@@ -764,17 +765,28 @@ namespace Infragistics.Win.UltraWinGrid
             return cell == null ? null : CellButtons(cell, view.GetCellDisplayRectangle(colIndex, rowIndex, false)).FirstOrDefault(b => b.Value.Contains(p)).Key;
         }
 
-        /// <summary>Draws the cell, then its editor's plain buttons over its right edge, as the editor control shows them.</summary>
+        /// <summary>The button of a cell whose style is EditButton (its own, else its column's): a square at the cell's right edge.</summary>
+        static Rectangle EditButtonRect(UltraGridCell cell, Rectangle r)
+        {
+            var style = cell == null ? ColumnStyle.Default : cell.Style == ColumnStyle.Default ? cell.Column.Style : cell.Style;
+            return style == ColumnStyle.EditButton ? new Rectangle(r.Right - r.Height, r.Top + 1, r.Height - 1, r.Height - 3) : Rectangle.Empty;
+        }
+
+        /// <summary>Draws the cell, then its editor's plain buttons (or its edit button) over its right edge, as the editor control shows them.</summary>
         void View_CellPainting(object sender, DataGridViewCellPaintingEventArgs e)
         {
-            var buttons = CellButtons(CellAt(e.RowIndex, e.ColumnIndex), e.CellBounds);
-            if (buttons.Count == 0) return;
+            var cell = CellAt(e.RowIndex, e.ColumnIndex);
+            var buttons = CellButtons(cell, e.CellBounds);
+            var edit = EditButtonRect(cell, e.CellBounds);
+            if (buttons.Count == 0 && edit.IsEmpty) return;
             e.Paint(e.ClipBounds, DataGridViewPaintParts.All);
             foreach (var b in buttons)
             {
                 ControlPaint.DrawButton(e.Graphics, b.Value, ButtonState.Normal);
                 TextRenderer.DrawText(e.Graphics, b.Key.ButtonText, view.Font, b.Value, SystemColors.ControlText);
             }
+            if (!edit.IsEmpty) ControlPaint.DrawButton(e.Graphics, edit, ButtonState.Normal);
+            if (!edit.IsEmpty && cell.ButtonAppearance.Image is Image image) e.Graphics.DrawImage(image, Rectangle.Inflate(edit, -2, -2));
             e.Handled = true;
         }
 

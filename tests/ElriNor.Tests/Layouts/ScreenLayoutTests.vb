@@ -107,5 +107,37 @@ Namespace Layouts
                 Assert.Equal({"Copy of Original", "Original"}, ZenneRixData.GetScreenLayouts().Tables(0).Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("Layout_Name"))).OrderBy(Function(n) n).ToArray())
             End Using
         End Sub
+
+        <Fact>
+        Public Sub NameCellButtonInManageLayouts_SetsTheScreensDefault_AClickOnTheNameDoesNot()
+            Using session As New UI.StandinSession()
+                session.LogIn()
+                Dim layout = ElvetixLayoutManager.CaptureLayout(ElvetixLayoutManager.GetAllCaptureSettings())
+                layout.Name = "Original"
+                Dim id = ZenneRixData.AddScreenLayout(Nothing, layout, LayoutType.Receive)
+                ZenneRixData.GetClientSettings().Receive.DefaultScreenLayout = Nothing
+                Using owner As New Form()
+                    owner.Show()
+                    Cursor.Position = Drawing.Point.Empty ' off the dialog until it has painted
+                    IntraRuntimeHelper.ShowManageScreenLayoutsDialog(owner)
+                    Application.DoEvents()
+                    Dim dlg = owner.OwnedForms.OfType(Of ManageScreenLayoutsDialog)().Single()
+                    dlg.Location = Drawing.Point.Empty ' on the screen, where the pointer can reach it
+                    Application.DoEvents()
+                    Dim view = dlg.Controls.Find("layoutsGrid", True).Single().Controls.OfType(Of DataGridView)().Single()
+                    ' A click at x of the layout's name cell (row 1, under the screen's group row), where the pointer is.
+                    Dim click = Sub(x As Func(Of Drawing.Rectangle, Integer))
+                                    Dim r = view.GetCellDisplayRectangle(0, 1, False)
+                                    Cursor.Position = view.PointToScreen(New Drawing.Point(x(r), r.Top + r.Height \ 2))
+                                    GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(view, {New DataGridViewCellEventArgs(0, 1)})
+                                End Sub
+                    click(Function(r) r.Left + 10)
+                    Assert.Null(ZenneRixData.GetClientSettings().Receive.DefaultScreenLayout)
+                    click(Function(r) r.Right - 5) ' the name cell's button
+                    Assert.Equal(id, ZenneRixData.GetClientSettings().Receive.DefaultScreenLayout)
+                    dlg.Dispose()
+                End Using
+            End Using
+        End Sub
     End Class
 End Namespace
