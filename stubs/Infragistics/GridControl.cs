@@ -325,6 +325,8 @@ namespace Infragistics.Win.UltraWinGrid
             view.DataError += (s, e) => { e.ThrowException = false; };
             view.RowHeaderMouseDoubleClick += (s, e) => { var r = RowAt(e.RowIndex); if (r != null) DoubleClickRow?.Invoke(this, new DoubleClickRowEventArgs(r)); };
             view.MouseDown += (s, e) => OnMouseDown(e);
+            // Mono's view selects the row of a clicked row selector but leaves its current cell: the grid activates the row too.
+            view.MouseDown += (s, e) => { var h = view.HitTest(e.X, e.Y); var r = e.Button == MouseButtons.Left && h.Type == DataGridViewHitTestType.RowHeader ? RowAt(h.RowIndex) : null; if (r != null && !r.IsFilterRow) ActiveRow = r; };
             view.MouseUp += (s, e) => OnMouseUp(e);
             view.MouseClick += (s, e) => OnMouseClick(e);
             view.MouseMove += (s, e) => OnMouseMove(e);
