@@ -714,6 +714,8 @@ Public Class ManageScreenLayoutsDialog
 	Private Sub layoutsGrid_AfterRowsDeleted(sender As Object, e As EventArgs) Handles layoutsGrid.AfterRowsDeleted
 		UpdateDefaultScreenLayouts()
 		UpdateDataToolsView()
+		UpdateToolsView()
+		RefreshScreenLayoutImage()
 		UpdateLayoutPropertiesLabel()
 	End Sub
 #End Region
