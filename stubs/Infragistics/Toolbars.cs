@@ -703,6 +703,9 @@ namespace Infragistics.Win.UltraWinToolbars
             if (form == null || form == keyForm) return;
             keyForm = form;
             form.KeyPreview = true;
+            // Without a window manager Mono gives the keys to no window once a modal dialog closes (it activates the owner
+            // through the window manager): when the dialog has enabled the form again, its active control takes them back.
+            form.EnabledChanged += (s, e) => { if (form.Enabled && form.IsHandleCreated) form.BeginInvoke((Action)(() => { if (!Application.OpenForms.Cast<Form>().Any(f => f.ContainsFocus)) form.ActiveControl?.Focus(); })); };
             form.KeyDown += (s, e) =>
             {
                 if (e.Handled || e.KeyData == Keys.None) return;
