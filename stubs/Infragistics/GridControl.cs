@@ -633,7 +633,7 @@ namespace Infragistics.Win.UltraWinGrid
             var g = row as UltraGridGroupByRow;
             if (g != null) { g.Expanded = !g.Expanded; RememberExpanded(g); LayoutChanged(); return; }
             var cell = CellAt(e.RowIndex, e.ColumnIndex);
-            if (row != null && row.IsFilterRow) ActiveRow = row; // a click into the filter row makes it the active row
+            if (row != null) ActiveRow = row; // a click makes its row the active row: the filter row, and the row the view already had as current
             if (cell == null || row.IsFilterRow) return;
             ClickCell?.Invoke(this, new ClickCellEventArgs(cell));
             // A plain button of the cell's editor raises the editor's EditorButtonClick, with the cell as its context.
