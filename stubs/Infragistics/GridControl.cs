@@ -875,6 +875,8 @@ namespace Infragistics.Win.UltraWinGrid
             set { if (Equals(this.value, value)) return; this.value = value; ActiveRow = DataRows.FirstOrDefault(r => Equals(ValueOf(r), value)); SyncView(); ValueChanged?.Invoke(this, EventArgs.Empty); }
         }
         public override string Text { get => combo.Text; set => combo.Text = value; }
+        /// <summary>A text set before the combo shows stays while no value is chosen (the first SyncView cleared it).</summary>
+        protected override void OnHandleCreated(EventArgs e) { var text = combo.Text; base.OnHandleCreated(e); if (value == null && !CheckedMode && combo.SelectedIndex < 0 && combo.DropDownStyle != ComboBoxStyle.DropDownList) combo.Text = text; }
         public bool IsDroppedDown => combo.DroppedDown;
         public void PerformAction(UltraComboAction action) { combo.DroppedDown = action == UltraComboAction.Dropdown || action == UltraComboAction.ToggleDropdown && !combo.DroppedDown; }
 

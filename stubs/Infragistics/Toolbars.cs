@@ -181,13 +181,14 @@ namespace Infragistics.Win.UltraWinToolbars
         protected override void OnCloned(ToolBase source) { }
         public ValueList ValueList { get => valueList; set => valueList = value ?? new ValueList(); }
         public DropDownStyle DropDownStyle { get; set; }
-        public int SelectedIndex { get => valueList.ValueListItems.All.ToList().FindIndex(i => Equals(i.DataValue, value)); set { Value = value >= 0 && value < valueList.ItemCount ? valueList.ValueListItems[value].DataValue : null; } }
-        public object Value { get => value; set { this.value = value; Manager?.SyncTool(Key); } }
-        public string Text => valueList.GetText(value) ?? Convert.ToString(value);
+        public int SelectedIndex { get => valueList.ValueListItems.All.ToList().FindIndex(i => Equals(i.DataValue, Value)); set { Value = value >= 0 && value < valueList.ItemCount ? valueList.ValueListItems[value].DataValue : null; } }
+        /// <summary>As in Infragistics, one value for the tool and all its instances (the root tool reads what a toolbar's instance chose).</summary>
+        public object Value { get => ((ComboBoxTool)Root).value; set { ((ComboBoxTool)Root).value = value; Manager?.SyncTool(Key); } }
+        public string Text => valueList.GetText(Value) ?? Convert.ToString(Value);
         internal override ToolStripItem CreateItem(bool inMenu)
         {
             var cb = new ToolStripComboBox();
-            cb.SelectedIndexChanged += (s, e) => { var i = cb.SelectedItem as ValueListItem; if (i != null && !Equals(i.DataValue, value)) { value = i.DataValue; Manager?.OnToolValueChanged(this); } };
+            cb.SelectedIndexChanged += (s, e) => { var i = cb.SelectedItem as ValueListItem; if (i != null && !Equals(i.DataValue, Value)) { ((ComboBoxTool)Root).value = i.DataValue; Manager?.OnToolValueChanged(this); } };
             return cb;
         }
         internal override void Apply(ToolStripItem item)
@@ -198,7 +199,7 @@ namespace Infragistics.Win.UltraWinToolbars
             if (SharedProps.Width > 0) cb.Width = SharedProps.Width;
             cb.Items.Clear();
             foreach (var i in valueList.ValueListItems) cb.Items.Add(i);
-            cb.SelectedItem = valueList.ValueListItems.FirstOrDefault(i => Equals(i.DataValue, value));
+            cb.SelectedItem = valueList.ValueListItems.FirstOrDefault(i => Equals(i.DataValue, Value));
         }
     }
 
