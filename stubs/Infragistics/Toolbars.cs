@@ -145,7 +145,8 @@ namespace Infragistics.Win.UltraWinToolbars
             item.ToolTipText = sp.ToolTipText;
             item.Image = sp.Image;
             var mi = item as ToolStripMenuItem;
-            if (mi != null && sp.Shortcut != Shortcut.None) { try { mi.ShortcutKeys = (Keys)(int)sp.Shortcut; } catch (InvalidEnumArgumentException) { } }
+            // The menu shows the shortcut; the manager's form raises it for the tool itself (HookShortcuts), not for this menu instance.
+            if (mi != null && sp.Shortcut != Shortcut.None) mi.ShortcutKeyDisplayString = new KeysConverter().ConvertToString((Keys)(int)sp.Shortcut);
         }
     }
 
