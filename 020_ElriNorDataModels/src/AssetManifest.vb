@@ -426,7 +426,11 @@ Public Class AssetManifest
                 added.State = AssetState.InManifest
                 ' The status chosen on the screen is the item's new status (the server sends the last one).
                 added.Status = Status
-                If String.IsNullOrEmpty(added.ExternalCarrier) Then added.ExternalCarrier = CustomCarrier
+                ' An item without a carrier of its own takes the chosen carrier and its code.
+                If String.IsNullOrEmpty(added.ExternalCarrier) Then
+                    added.ExternalCarrier = CustomCarrier
+                    added.Record.ExternalCarrierCode = _customCarrierCode
+                End If
                 For Each prop In Asset.ItemVarProperties.Values
                     If Not added.ItemVars.HasValue(prop.Id) AndAlso Not Elvetix.Core.Utilities.Convert2.IsEmpty(prop.CombinedValue) Then added.ItemVars.SetValue(prop.Id, prop.CombinedValue)
                 Next
@@ -704,7 +708,6 @@ Public Class AssetManifest
         If ParentId.HasValue Then rec.ParentID = ParentId.Value
         rec.Status = a.Status
         rec.ExternalCarrier = a.ExternalCarrier
-        If Not String.IsNullOrEmpty(CustomCarrier) AndAlso a.ExternalCarrier = CustomCarrier Then rec.ExternalCarrierCode = _customCarrierCode
         rec.ElvetixUsername = IntraUsername
         rec.ClientName = Environment.MachineName
         rec.Date = a.Date

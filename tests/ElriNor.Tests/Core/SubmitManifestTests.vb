@@ -52,12 +52,17 @@ Namespace Core
                 manifest.AssetId = "PKG-2000"
                 manifest.MultiplesCount = 2
                 Assert.Equal(InvalidManifestAddAssetReason.None, manifest.AddAsset())
+                ' A carrier chosen later goes with the items scanned after it; the earlier ones keep theirs.
+                manifest.SetCustomCarrier("DHL", ZenneRixData.GetCarrierCode("DHL"))
+                manifest.AssetId = "CAR-DHL"
+                Assert.Equal(InvalidManifestAddAssetReason.None, manifest.AddAsset())
 
                 Assert.Equal(SubmitErrorReason.None, manifest.Submit())
 
                 Dim stored = Function(id As String) session.Server.Store.Assets.Single(Function(a) a.Record.AssetID = id).Latest
                 Assert.True(String.IsNullOrEmpty(stored("CAR-NONE").ExternalCarrierCode))
                 Assert.Equal("UPS", stored("CAR-UPS").ExternalCarrierCode)
+                Assert.Equal("DHL", stored("CAR-DHL").ExternalCarrierCode)
                 Assert.Equal("FDX", stored("794611234567").ExternalCarrierCode)
                 Assert.Equal("PKG-2000", stored("PKG-2000-1").ParentID)
                 Assert.Equal("PKG-2000", stored("PKG-2000-2").ParentID)
