@@ -242,8 +242,24 @@ namespace Infragistics.Win.UltraWinEditors
 
     public class UltraTextEditor : TextEditorControlBase
     {
-        public UltraTextEditor() { }
-        public string NullText { get; set; }
+        // The null text shows greyed in the empty box while it has no focus (the add-recipient dialog's name boxes say so only by it).
+        readonly Label nullTextLabel = new Label { ForeColor = SystemColors.GrayText, Visible = false };
+        string nullText;
+        public UltraTextEditor()
+        {
+            nullTextLabel.SetBounds(1, 1, Box.ClientSize.Width - 2, Box.ClientSize.Height - 2);
+            nullTextLabel.Anchor = AnchorStyles.Top | AnchorStyles.Bottom | AnchorStyles.Left | AnchorStyles.Right;
+            Box.Controls.Add(nullTextLabel);
+            nullTextLabel.MouseDown += (s, e) => Box.Focus();
+            EventHandler show = (s, e) => ShowNullText();
+            Box.TextChanged += show; Box.GotFocus += show; Box.LostFocus += show; Box.BackColorChanged += show;
+        }
+        void ShowNullText()
+        {
+            nullTextLabel.BackColor = Box.BackColor;
+            nullTextLabel.Visible = !string.IsNullOrEmpty(nullText) && Box.TextLength == 0 && !Box.Focused;
+        }
+        public string NullText { get => nullText; set { nullText = nullTextLabel.Text = value; ShowNullText(); } }
         public bool Multiline { get => Box.Multiline; set { Box.Multiline = value; Box.ScrollBars = value ? ScrollBars.Vertical : ScrollBars.None; } }
         public char PasswordChar { get => Box.PasswordChar; set => Box.PasswordChar = value; }
         public bool ShowOverflowIndicator { get; set; }
