@@ -38,9 +38,30 @@ namespace Infragistics.Win.FormattedLinkLabel
             {
                 this.value = value;
                 var links = new List<Tuple<int, int, string>>();
-                Text = Parse(Convert.ToString(value) ?? "", links);
+                string text = Parse(Convert.ToString(value) ?? "", links);
+                while (Controls.Count > 0) Controls[0].Dispose();
+                if (links.Count > MaxLinks) { Links.Clear(); Text = ""; ShowInParts(text, links); return; }
+                Text = text;
                 Links.Clear();
                 foreach (var l in links) Links.Add(l.Item1, l.Item2, l.Item3);
+            }
+        }
+
+        // Mono's LinkLabel measures its pieces (links and the text between) as GDI+ character ranges,
+        // at most 32 (about 15 links; more throw): longer link lists show as child labels side by side.
+        const int MaxLinks = 15;
+        void ShowInParts(string text, List<Tuple<int, int, string>> links)
+        {
+            for (int i = 0, start = 0, x = 0; i < links.Count; i += MaxLinks)
+            {
+                int end = i + MaxLinks < links.Count ? links[i + MaxLinks].Item1 : text.Length;
+                var part = new LinkLabel { AutoSize = true, Text = text.Substring(start, end - start), Location = new System.Drawing.Point(x, 0) };
+                part.Links.Clear();
+                for (int j = i; j < Math.Min(i + MaxLinks, links.Count); j++) part.Links.Add(links[j].Item1 - start, links[j].Item2, links[j].Item3);
+                part.LinkClicked += (s, e) => LinkClicked?.Invoke(this, new LinkClickedEventArgs(e.Link.LinkData as string, part.Text.Substring(e.Link.Start, e.Link.Length)));
+                Controls.Add(part);
+                x += part.PreferredWidth;
+                start = end;
             }
         }
 
