@@ -485,6 +485,7 @@ namespace Infragistics.Win.UltraWinGrid
         }
 
         internal void SelectionChangedByCode() { ToViewSelection(); }
+        internal void SetEditText(string text) { if (view.EditingControl != null && view.EditingControl.Text != text) view.EditingControl.Text = text; }
         internal bool IsInEditMode(UltraGridCell cell) { return view.IsCurrentCellInEditMode && ReferenceEquals(CellAt(view.CurrentCell.RowIndex, view.CurrentCell.ColumnIndex), cell); }
         internal override void OnCellValueSet(UltraGridCell cell)
         {

@@ -327,7 +327,9 @@ namespace Infragistics.Win.UltraWinGrid
     {
         object value;
         internal UltraGridFilterCell(UltraGridRow row, UltraGridColumn column) : base(row, column) { }
-        public override object Value { get => value; set => this.value = value; }
+        // Set in edit mode (a program's link or key), the value goes to the editor and filters at once, as an edit does
+        // (FilterEvaluationTrigger OnCellValueChange, the default).
+        public override object Value { get => value; set { this.value = value; var g = Row.Band.Layout?.Grid as UltraGrid; if (g != null && g.IsInEditMode(this)) { g.SetEditText(Text); ApplyFilters(); } } }
         public override string Text => Convert.ToString(value) ?? "";
         public FilterComparisionOperator? FilterOperator { get; set; }
         public void SelectAll() { SelStart = 0; SelLength = Text.Length; }
