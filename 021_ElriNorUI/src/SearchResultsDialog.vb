@@ -16,6 +16,8 @@ Public Class SearchResultsDialog
         StartPosition = FormStartPosition.CenterParent
         Controls.Add(ResultsGrid)
         Controls.Add(CountLabel)
+        ' The results are read-only: a double-click on the active row opens its details, not an edit of its cell.
+        ResultsGrid.DisplayLayout.Override.AllowUpdate = Infragistics.Win.DefaultableBoolean.False
         ' The bulk actions of ZenneRixData on the selected rows: change their status, delete them.
         ResultsGrid.ContextMenuStrip = New ContextMenuStrip()
         ResultsGrid.ContextMenuStrip.Items.Add(ResourceValuesContext.Instance.GetString("caption_change_status") & "...", Nothing, AddressOf ChangeStatus_Click)
