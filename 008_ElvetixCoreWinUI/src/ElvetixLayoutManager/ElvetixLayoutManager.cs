@@ -247,17 +247,12 @@ namespace Elvetix.Core.Win.UI.ElvetixLayoutManager
         }
 
         /// <summary>
-        /// A copy of the layout (without its image) for another screen: it keeps the grids, tab
+        /// A copy of the layout (with its image, for the preview) for another screen: it keeps the grids, tab
         /// controls and splitters that the other screen's default layout has, when one is set.
         /// </summary>
         public static ElvetixLayout ConvertLayoutToType(ElvetixLayout layout, LayoutType type)
         {
             var converted = new ElvetixLayout(layout);
-            if (converted.LayoutImage != null)
-            {
-                converted.LayoutImage.Dispose();
-                converted.LayoutImage = null;
-            }
             converted.Type = type;
 
             ElvetixLayout target = type == LayoutType.Receive ? DefaultReceiveLayout : type == LayoutType.Sort ? DefaultSortLayout : type == LayoutType.ToDo ? DefaultToDoLayout : null;
