@@ -363,6 +363,7 @@ Public Class AssetManifest
         AllFiles.Clear()
         SelectedFiles.Clear()
         Signature = Nothing
+        CurrentPhoto = Nothing ' the held photo goes with its manifest, as the signature does
         PurchaseOrder = Nothing
         ClearRecipient()
         For Each a In removed

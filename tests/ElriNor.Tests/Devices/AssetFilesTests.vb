@@ -25,5 +25,20 @@ Namespace Devices
             End Using
         End Sub
 
+        <Fact>
+        Public Sub HeldPhoto_IsNotGivenToTheFirstItemOfTheNextManifest()
+            Using session As New UI.StandinSession()
+                session.LogIn()
+                Dim manifest As New AssetManifest With {.Mode = DesktopClientProcessType.Receive, .Status = "Received"}
+                manifest.CurrentPhoto = New AssetPhoto(New Bitmap(8, 8))
+                manifest.AssetId = "PHOTO-TEST-1"
+                Assert.Equal(InvalidManifestAddAssetReason.None, manifest.AddAsset())
+                Assert.Equal(SubmitErrorReason.None, manifest.Submit())
+                manifest.AssetId = "PHOTO-TEST-2"
+                Assert.Equal(InvalidManifestAddAssetReason.None, manifest.AddAsset())
+                Assert.Empty(manifest(0).Photos)
+            End Using
+        End Sub
+
     End Class
 End Namespace
