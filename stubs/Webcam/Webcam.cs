@@ -43,7 +43,7 @@ namespace TalriTia.Camera
 
         readonly object _sync = new object();
         WebcamConfiguration _config = WebcamConfiguration.Empty;
-        bool _endRequested;
+        bool _endRequested, _capturing;
         Action _endCallback;
         int _frame;
 
@@ -83,6 +83,7 @@ namespace TalriTia.Camera
             if (_config == WebcamConfiguration.Empty)
                 throw new InvalidOperationException("The camera is not configured.");
             Action callback;
+            lock (_sync) _capturing = true;
             do
             {
                 box.DrawFrame(DrawFrame);
@@ -94,6 +95,7 @@ namespace TalriTia.Camera
                     callback = _endCallback;
                     _endRequested = false;
                     _endCallback = null;
+                    _capturing = false;
                 }
                 break;
             } while (true);
@@ -106,14 +108,20 @@ namespace TalriTia.Camera
             TakePictureEnd(null);
         }
 
-        /// <summary>Ends a running TakePicture; the callback runs on the capture thread after its last frame.</summary>
+        /// <summary>Ends a running TakePicture; the callback runs on the capture thread after its last frame
+        /// (at once when no capture runs, so no stale request ends the next one).</summary>
         public void TakePictureEnd(Action callback)
         {
             lock (_sync)
             {
-                _endRequested = true;
-                _endCallback = callback;
+                if (_capturing)
+                {
+                    _endRequested = true;
+                    _endCallback = callback;
+                    return;
+                }
             }
+            callback?.Invoke();
         }
 
         void DrawFrame(Graphics g, Size size)
