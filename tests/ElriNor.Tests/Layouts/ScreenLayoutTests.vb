@@ -75,19 +75,29 @@ Namespace Layouts
             End Using
         End Sub
 
+        ''' <summary> A receive layout "Original" of the current screen, stored on the server. </summary>
+        Private Shared Function AddOriginalLayout() As Integer
+            Dim layout = ElvetixLayoutManager.CaptureLayout(ElvetixLayoutManager.GetAllCaptureSettings())
+            layout.Name = "Original"
+            Return ZenneRixData.AddScreenLayout(Nothing, layout, LayoutType.Receive)
+        End Function
+
+        ''' <summary> MainForm's Manage layouts, opened over owner. </summary>
+        Private Shared Function OpenManageLayouts(owner As Form) As ManageScreenLayoutsDialog
+            owner.Show()
+            Cursor.Position = Drawing.Point.Empty ' off the dialog: Mono's LinkLabel throws on a mouse move before its first paint
+            IntraRuntimeHelper.ShowManageScreenLayoutsDialog(owner)
+            Application.DoEvents()
+            Return owner.OwnedForms.OfType(Of ManageScreenLayoutsDialog)().Single()
+        End Function
+
         <Fact>
         Public Sub UnsavedCopyDeletedInManageLayouts_LeavesTheOtherChangesToSave()
             Using session As New UI.StandinSession()
                 session.LogIn()
-                Dim layout = ElvetixLayoutManager.CaptureLayout(ElvetixLayoutManager.GetAllCaptureSettings())
-                layout.Name = "Original"
-                ZenneRixData.AddScreenLayout(Nothing, layout, LayoutType.Receive)
+                AddOriginalLayout()
                 Using owner As New Form()
-                    owner.Show()
-                    Cursor.Position = Drawing.Point.Empty ' off the dialog: Mono's LinkLabel throws on a mouse move before its first paint
-                    IntraRuntimeHelper.ShowManageScreenLayoutsDialog(owner) ' MainForm's Manage layouts
-                    Application.DoEvents()
-                    Dim dlg = owner.OwnedForms.OfType(Of ManageScreenLayoutsDialog)().Single()
+                    Dim dlg = OpenManageLayouts(owner)
                     Dim grid = DirectCast(dlg.Controls.Find("layoutsGrid", True).Single(), UltraGrid)
                     grid.ActiveRow = grid.Rows.GetRowEnumerator(GridRowType.DataRow, Nothing, Nothing).Cast(Of UltraGridRow)().Single()
                     ' Copy > Receive twice (each copy becomes the active, selected row), then Delete, Yes, and Save.
@@ -112,16 +122,10 @@ Namespace Layouts
         Public Sub NameCellButtonInManageLayouts_SetsTheScreensDefault_AClickOnTheNameDoesNot()
             Using session As New UI.StandinSession()
                 session.LogIn()
-                Dim layout = ElvetixLayoutManager.CaptureLayout(ElvetixLayoutManager.GetAllCaptureSettings())
-                layout.Name = "Original"
-                Dim id = ZenneRixData.AddScreenLayout(Nothing, layout, LayoutType.Receive)
+                Dim id = AddOriginalLayout()
                 ZenneRixData.GetClientSettings().Receive.DefaultScreenLayout = Nothing
                 Using owner As New Form()
-                    owner.Show()
-                    Cursor.Position = Drawing.Point.Empty ' off the dialog until it has painted
-                    IntraRuntimeHelper.ShowManageScreenLayoutsDialog(owner)
-                    Application.DoEvents()
-                    Dim dlg = owner.OwnedForms.OfType(Of ManageScreenLayoutsDialog)().Single()
+                    Dim dlg = OpenManageLayouts(owner)
                     dlg.Location = Drawing.Point.Empty ' on the screen, where the pointer can reach it
                     Application.DoEvents()
                     Dim view = dlg.Controls.Find("layoutsGrid", True).Single().Controls.OfType(Of DataGridView)().Single()
