@@ -366,6 +366,7 @@ Public Class AssetManifest
         CurrentPhoto = Nothing ' the held photo goes with its manifest, as the signature does
         PurchaseOrder = Nothing
         ClearRecipient()
+        ManifestId = Guid.NewGuid().ToString() ' Clear All starts a new manifest, as a submit does
         For Each a In removed
             a.State = AssetState.Deleted
             RaiseEvent AssetRemoved(Me, New AssetCollectionModifiedEventArgs(a))
@@ -653,7 +654,6 @@ Public Class AssetManifest
         If submitError = SubmitErrorReason.None Then
             ToDos.ToDoItems?.AcceptChanges() ' the delivered to-dos stay processed when Clear removes their items
             Clear()
-            ManifestId = Guid.NewGuid().ToString()
         End If
         RaiseEvent ManifestSubmitted(Me, New ManifestSubmittedEventArgs(submitError))
         Return submitError

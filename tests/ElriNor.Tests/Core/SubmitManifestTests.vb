@@ -12,6 +12,9 @@ Namespace Core
             Using session As New UI.StandinSession()
                 session.LogIn()
                 Dim manifest As New AssetManifest With {.Mode = DesktopClientProcessType.Receive, .Status = "Received"}
+                manifest.AssetId = "SUB-0000"
+                Assert.Equal(InvalidManifestAddAssetReason.None, manifest.AddAsset())
+                manifest.Clear() ' Clear All: the discarded item is not in the manifest submitted next
                 For Each id In {"SUB-0001", "SUB-0002"}
                     manifest.AssetId = id
                     Assert.Equal(InvalidManifestAddAssetReason.None, manifest.AddAsset())
@@ -31,6 +34,7 @@ Namespace Core
                     Assert.Equal("Received", stored.Latest.Status)
                     Assert.Equal(manifestId, stored.Latest.ManifestID)
                 Next
+                Assert.NotEqual(manifestId, session.Server.Store.Assets.Single(Function(a) a.Record.AssetID = "SUB-0000").Latest.ManifestID)
                 Assert.Equal(0, manifest.Count)
             End Using
         End Sub
