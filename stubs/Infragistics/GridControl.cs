@@ -291,6 +291,12 @@ namespace Infragistics.Win.UltraWinGrid
             EditKeyDown(new KeyEventArgs(keyData));
             return true;
         }
+        // Mono's view selects just the row under the right button's press; Infragistics keeps the selection a right-click falls in.
+        protected override void OnMouseDown(MouseEventArgs e)
+        {
+            var h = HitTest(e.X, e.Y);
+            if (e.Button != MouseButtons.Right || h.RowIndex < 0 || !Rows[h.RowIndex].Selected) base.OnMouseDown(e);
+        }
     }
 
     /// <summary>The grid: shows the bound rows in a DataGridView and keeps the active and selected rows in step with the user.</summary>
