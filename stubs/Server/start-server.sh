@@ -5,9 +5,9 @@
 # The first time, it makes a CA and a "localhost" leaf signed by it (openssl), trusts the CA for
 # this user (cert-sync --user), and puts the leaf where Mono's HttpListener looks for the port:
 # $HOME/.config/.mono/httplistener/PORT.cer and PORT.pvk.
-# Mono's HttpListener can't load about one leaf key in thirty: one whose private numbers are not all
-# at full length (the PVK file pads them, and Mono's TLS refuses the padded number). Such a leaf, new
-# or kept from an earlier start, is made again, with a new key, until its key is at full length.
+# Mono's HttpListener can't load about one leaf key in thirty; each such key has a private number
+# shorter than full length (most such keys fail; no full-length key did). A leaf with a
+# short number, new or kept from an earlier start, is made again, with a new key, until none is short.
 set -e
 here="$(cd "$(dirname "$0")" && pwd)"
 certs_only=0
