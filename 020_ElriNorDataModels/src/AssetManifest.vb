@@ -771,12 +771,12 @@ Public Class AssetManifest
     Public Shared Function RunManifestReport(reportId As Integer?, title As String, format As ReportExportFormatType, manifestId As String, bOpen As Boolean) As String
         Dim stdParams As New IntraStandardReportParameters(ZenneRixData.ProfileId)
         Dim values = {New ReportParameterInputValue() With {.Name = "ManifestId", .Value = manifestId}}
+        Dim id = If(reportId, CInt(BuiltInReportId.Manifest))
         If format = ReportExportFormatType.None Then
-            Dim id = If(reportId, CInt(BuiltInReportId.Manifest))
             Elvetix.Reports.Win.UI.ReportRunner.RunSsrsReport(Nothing, id, ZenneRixData.GetReportParameters(id, stdParams), stdParams, values, format, True)
             Return Nothing
         End If
-        Dim file = ZenneRixData.GenerateReport(If(reportId, CInt(BuiltInReportId.Manifest)), stdParams, values, format, True)
+        Dim file = ZenneRixData.GenerateReport(id, stdParams, values, format, True)
         If file Is Nothing OrElse file.Data Is Nothing Then Return Nothing
         Dim path = IO.Path.Combine(ZenneRixData.GetReportTempPath(), title & " " & manifestId & Elvetix.Contracts.Data.Reports.ReportHelper.GetReportFileExtension(format))
         IO.File.WriteAllBytes(path, file.Data)
