@@ -29,11 +29,11 @@ namespace Elvetix.Contracts.Data.Groups
         [EnumMember]
         MinRequiredSpecialCharsNotMet = 128,
         /// <summary>
-        /// 129 is 128 | 1, so this value equals MinRequiredSpecialCharsNotMet together with
-        /// MinLengthNotMet; HasFlag checks cannot tell them apart.
+        /// 256 is a distinct bit, so this value does not overlap MinRequiredSpecialCharsNotMet
+        /// or MinLengthNotMet; HasFlag checks can tell them apart.
         /// </summary>
         [EnumMember]
-        ConsecutiveCharactersNotAllowed = 129,
+        ConsecutiveCharactersNotAllowed = 256,
         NoError = None,
     }
 }
