@@ -39,7 +39,7 @@ Namespace UI
                 .ClientType = Elvetix.Core.ZenneRixClientType.SpeedConsole,
                 .Username = "clerk", .Password = "clerk1"}
             Global.ElriNor.UI.LoginForm2.SetupProxies(Global.ElriNor.Core.BuildConfig.DefaultServerCommType, Props)
-            ' The program's main window is the rule processor's form (MainForm.2.vb) before any rule runs.
+            ' The program's main window is the rule processor's form (MainForm.Constructor.vb) before any rule runs.
             Global.ElriNor.UI.AdvRelProcessor.MainForm = New Form()
         End Sub
 
