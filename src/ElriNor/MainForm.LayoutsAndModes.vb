@@ -370,7 +370,6 @@ Partial Public Class MainForm
 
     ''' <summary> Launches the management console application. </summary>
     Private Sub mnuManagementConsole()
-        'HP-398: Clickonce app fix
         'check to see if the app is a ClickOnce deployment
         If ApplicationDeployment.IsNetworkDeployed Then
             ' ClickOnce installs locate the console by URI. An empty value ends here with a
@@ -521,7 +520,7 @@ Partial Public Class MainForm
         AddHandler AssetManifest.Current.ModeChanged, AddressOf AssetManifest_ModeChanged
         AddHandler AssetManifest.Current.ModeChangeError, AddressOf AssetManifest_ModeChangeError
 
-        'HP-292: Update sort ui when default sort mode changes in client settings.
+        'Update sort ui when default sort mode changes in client settings.
         AddHandler ElriNor.Core.ZenneRixData.GetClientSettings.SettingValueChanged, _
             AddressOf ClientSettings_ValueChanged
 

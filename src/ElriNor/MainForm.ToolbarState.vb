@@ -132,7 +132,7 @@ Partial Public Class MainForm
         IntraToolbarManager.Tools("GalnoRel").SharedProps.Enabled = p.IsInRole(CIZenneRixAccessFunctions.DesignLabels)
         IntraToolbarManager.Tools("ManagementConsole").SharedProps.Enabled = p.IsInRole(CIZenneRixAccessFunctions.ManageUsersAndCompanyInformation)
 
-        '#702 - Use security accessfunction instead of the enterprise setting
+        'Use security accessfunction instead of the enterprise setting
         If Not p.IsInRole(CIZenneRixAccessFunctions.DesignLayouts) Then
             Me.screenDesignerTool.SharedProps.Enabled = False
             ' This branch only disables. Nothing in this method re-enables these tools when the
