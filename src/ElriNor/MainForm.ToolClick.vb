@@ -151,7 +151,7 @@ Partial Public Class MainForm
             Case Else
                 ' Tools built at run time have no fixed key. They are told apart by the type of
                 ' their Tag first, and then by the key prefix.
-                Dim cmdKey = TryCast(CType(e.Tool, Infragistics.Win.UltraWinToolbars.ToolBase).SharedProps, Infragistics.Shared.SubObjectBase).Tag
+                Dim cmdKey = TryCast(e.Tool.SharedProps, Infragistics.Shared.SubObjectBase).Tag
                 ' Check if item is a Desktop Client Window (e.g. Label Print Window)
                 If TypeOf cmdKey Is SpeedConsoleWindows Then
                     ' Window tools do nothing until the main panel exists.
@@ -173,7 +173,7 @@ Partial Public Class MainForm
                     ' Integer. Unchecking clears the label for that screen.
                     Dim btn = DirectCast(e.Tool, Infragistics.Win.UltraWinToolbars.StateButtonTool)
                     If btn.Checked Then
-                        labelId = CInt(CType(e.Tool, Infragistics.Win.UltraWinToolbars.ToolBase).SharedProps.Tag)
+                        labelId = CInt(e.Tool.SharedProps.Tag)
                     Else
                         labelId = Nothing
                     End If
@@ -203,18 +203,18 @@ Partial Public Class MainForm
                     ' A layout tool with no Tag sets the default layout of the current screen back
                     ' to Nothing.
                     Dim layoutId As Integer? = Nothing
-                    If CType(e.Tool, Infragistics.Win.UltraWinToolbars.ToolBase).SharedProps.Tag IsNot Nothing Then
-                        layoutId = CInt(CType(e.Tool, Infragistics.Win.UltraWinToolbars.ToolBase).SharedProps.Tag)
+                    If e.Tool.SharedProps.Tag IsNot Nothing Then
+                        layoutId = CInt(e.Tool.SharedProps.Tag)
                     End If
                     ZenneRixData.GetClientSettingsPerScreen(AssetManifest.Current.Mode).DefaultScreenLayout = layoutId
                 ElseIf e.Tool.Key.StartsWith("ManifestReportTool.", StringComparison.OrdinalIgnoreCase) Then
                     Dim layoutId As Integer? = Nothing
-                    If CType(e.Tool, Infragistics.Win.UltraWinToolbars.ToolBase).SharedProps.Tag IsNot Nothing Then
-                        layoutId = CInt(CType(e.Tool, Infragistics.Win.UltraWinToolbars.ToolBase).SharedProps.Tag)
+                    If e.Tool.SharedProps.Tag IsNot Nothing Then
+                        layoutId = CInt(e.Tool.SharedProps.Tag)
                     End If
                     ZenneRixData.GetClientSettingsPerScreen(AssetManifest.Current.Mode).AlternateManifestReportId = layoutId
                 ElseIf e.Tool.Key.StartsWith("ManifestReportExportFormatTool.") Then
-                    Dim layoutId As Integer = Convert.ToInt32(CType(e.Tool, Infragistics.Win.UltraWinToolbars.ToolBase).SharedProps.Tag)
+                    Dim layoutId As Integer = Convert.ToInt32(e.Tool.SharedProps.Tag)
                     ZenneRixData.GetClientSettingsPerScreen(AssetManifest.Current.Mode).ManifestReportFormat = layoutId
                 End If
         End Select
