@@ -110,7 +110,7 @@ Partial Public Class MainForm
             ' because Ctrl alone was taken by the first branch.
             Select Case e.KeyCode
                 Case Keys.D0
-                    ChangeTheme(-1)
+                    ChangeTheme(ThemeColor.UseHighContrast)
                     Exit Select
                 Case Keys.D1
                     ChangeTheme(ThemeColor.Blue)
