@@ -6,5 +6,5 @@ Public Module BuildConfig
     ''' <summary>
     ''' Defaults to the enum member whose underlying value is zero.
     ''' </summary>
-    Public DefaultServerCommType As IntraServiceClientType = CType(0, IntraServiceClientType)
+    Public DefaultServerCommType As IntraServiceClientType = IntraServiceClientType.Wcf
 End Module

@@ -81,7 +81,7 @@ Public Class Main
         ZenneRixUiHelper.ClientType = ZenneRixClientType.Speed
         ' High contrast overrides the saved theme; a saved Theme of 0 means the default theme.
         If SystemInformation.HighContrast Then
-            ZenneRixUiHelper.Theme = CType(-1, Configuration.Settings.ThemeColor)
+            ZenneRixUiHelper.Theme = Configuration.Settings.ThemeColor.UseHighContrast
         ElseIf config.Theme = 0 Then
             ZenneRixUiHelper.Theme = ZenneRixUiHelper.DefaultTheme
         Else

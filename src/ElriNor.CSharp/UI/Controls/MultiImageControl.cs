@@ -195,7 +195,7 @@ namespace ElriNor.UI.Controls
 
             // Passing -1 for due time and period creates the timer disarmed. OnMouseEnter arms it
             // as a one-shot.
-            this._tooltipTimer = new System.Threading.Timer(this.ToolTipTimer_Callback, null, -1, -1);
+            this._tooltipTimer = new System.Threading.Timer(this.ToolTipTimer_Callback, null, Timeout.Infinite, Timeout.Infinite);
 
             this.lblImageNumber = new RoundLabel();
             this.lblImageNumber.Top = this.Bottom - this.lblImageNumber.Height - 2; ;
@@ -387,7 +387,7 @@ namespace ElriNor.UI.Controls
             base.OnMouseEnter(e);
 
             // start a timer after 500 ms - watch for cancellations
-            this._tooltipTimer.Change(TOOLTIP_HOVERTIME_MS, -1);
+            this._tooltipTimer.Change(TOOLTIP_HOVERTIME_MS, Timeout.Infinite);
 
             Image img = this.CurrentImage;
             if (img != null)
@@ -406,7 +406,7 @@ namespace ElriNor.UI.Controls
             base.OnMouseLeave(e);
             // Disarming the timer stops a later callback from reopening the tip after the mouse
             // has left.
-            this._tooltipTimer.Change(-1, -1);
+            this._tooltipTimer.Change(Timeout.Infinite, Timeout.Infinite);
             this._imageToolTip.Hide();
             // This releases the tooltip's reference to the image.
             this._imageToolTip.CustomToolTipImage = null;
