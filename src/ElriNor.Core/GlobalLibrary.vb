@@ -45,14 +45,14 @@ Public Class GlobalLibrary
         Try
             ' The large font setting gives Arial 10.25pt. Otherwise the font is Arial 8.25pt.
             If ZenneRixData.GetClientSettings.Main.LargeFontEnabled = True Then
-                GlobalLibrary.fontType = New System.Drawing.Font("Arial", CType(10.25!, Single))
+                GlobalLibrary.fontType = New System.Drawing.Font("Arial", 10.25!)
             Else
-                GlobalLibrary.fontType = New System.Drawing.Font("Arial", CType(8.25!, Single))
+                GlobalLibrary.fontType = New System.Drawing.Font("Arial", 8.25!)
             End If
         Catch ex As Exception
             ' Any failure reading the client settings falls back to the normal 8.25pt font instead
             ' of failing.
-            GlobalLibrary.fontType = New System.Drawing.Font("Arial", CType(8.25!, Single))
+            GlobalLibrary.fontType = New System.Drawing.Font("Arial", 8.25!)
         End Try
     End Sub
     Public Shared Sub InitializeGlobals()

@@ -183,10 +183,10 @@ Public Class Main
             ' http and https map to the same stored value 1 and tcp maps to 0. Any other text
             ' leaves the saved protocol unchanged.
             If String.Equals("http", CommandLineArgs.Protocol, StringComparison.OrdinalIgnoreCase) OrElse String.Equals("https", CommandLineArgs.Protocol, StringComparison.OrdinalIgnoreCase) Then
-                speedSettings.Protocol = Convert.ToInt32(1)
+                speedSettings.Protocol = 1
                 settingsChanged = True
             ElseIf String.Equals("tcp", CommandLineArgs.Protocol, StringComparison.OrdinalIgnoreCase) Then
-                speedSettings.Protocol = Convert.ToInt32(0)
+                speedSettings.Protocol = 0
                 settingsChanged = True
             Else
                 Console.WriteLine("'" + CommandLineArgs.Protocol + "' is an invalid communication protocol.  Valid values are 'https' or 'tcp'")

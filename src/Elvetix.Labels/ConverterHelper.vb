@@ -8,7 +8,7 @@ Public Module ConverterHelper
     ''' Convert.ToInt32 rounds to the even 508; at 300 dpi it is 750.
     ''' </summary>
     Public Function SizeToDots(value As Integer, dpi As Integer) As Integer
-        Return Convert.ToInt32(Convert.ToDouble(value / 100) * dpi)
+        Return Convert.ToInt32(value / 100 * dpi)
     End Function
 
     Public Function LocationToDots(x As Integer, y As Integer, dpi As Integer) As Point

@@ -209,65 +209,65 @@ Public Class LabelInfo
                 ly = 0
                 Select Case Rotation
                     Case 0, 180
-                        lx = (CType(Me.ClientRectangle.Width, Integer) - sz.Width)
+                        lx = (Me.ClientRectangle.Width - sz.Width)
                     Case 90, 270
                         ' Example: client width 100 with text 60x15 at 90 degrees gives lx =
                         ' 100 - 15 = 85.
-                        lx = (CType(Me.ClientRectangle.Width, Integer) - sz.Height)
+                        lx = (Me.ClientRectangle.Width - sz.Height)
                 End Select
             Case ContentAlignment.MiddleLeft
                 lx = 0
                 Select Case Rotation
                     Case 0, 180
-                        ly = (CType(Me.ClientRectangle.Height, Integer) - sz.Height) / 2
+                        ly = (Me.ClientRectangle.Height - sz.Height) / 2
                     Case 90, 270
-                        ly = (CType(Me.ClientRectangle.Height, Integer) - sz.Width) / 2
+                        ly = (Me.ClientRectangle.Height - sz.Width) / 2
                 End Select
             Case ContentAlignment.MiddleCenter
                 Select Case Rotation
                     Case 0, 180
-                        lx = (CType(Me.ClientRectangle.Width, Integer) - sz.Width) / 2
-                        ly = (CType(Me.ClientRectangle.Height, Integer) - sz.Height) / 2
+                        lx = (Me.ClientRectangle.Width - sz.Width) / 2
+                        ly = (Me.ClientRectangle.Height - sz.Height) / 2
                     Case 90, 270
                         ' Example: a 100x200 client with 60x15 text at 90 degrees gives lx =
                         ' 42.5 and ly = 70.
-                        lx = (CType(Me.ClientRectangle.Width, Integer) - sz.Height) / 2
-                        ly = (CType(Me.ClientRectangle.Height, Integer) - sz.Width) / 2
+                        lx = (Me.ClientRectangle.Width - sz.Height) / 2
+                        ly = (Me.ClientRectangle.Height - sz.Width) / 2
                 End Select
             Case ContentAlignment.MiddleRight
                 Select Case Rotation
                     Case 0, 180
-                        lx = (CType(Me.ClientRectangle.Width, Integer) - sz.Width)
-                        ly = (CType(Me.ClientRectangle.Height, Integer) - sz.Height) / 2
+                        lx = (Me.ClientRectangle.Width - sz.Width)
+                        ly = (Me.ClientRectangle.Height - sz.Height) / 2
                     Case 90, 270
-                        lx = (CType(Me.ClientRectangle.Width, Integer) - sz.Height)
-                        ly = (CType(Me.ClientRectangle.Height, Integer) - sz.Width) / 2
+                        lx = (Me.ClientRectangle.Width - sz.Height)
+                        ly = (Me.ClientRectangle.Height - sz.Width) / 2
                 End Select
             Case ContentAlignment.BottomLeft
                 lx = 0
                 Select Case Rotation
                     Case 0, 180
-                        ly = CType(Me.ClientRectangle.Height, Integer) - sz.Height
+                        ly = Me.ClientRectangle.Height - sz.Height
                     Case 90, 270
-                        ly = CType(Me.ClientRectangle.Height, Integer) - sz.Width
+                        ly = Me.ClientRectangle.Height - sz.Width
                 End Select
             Case ContentAlignment.BottomCenter
                 Select Case Rotation
                     Case 0, 180
-                        lx = (CType(Me.ClientRectangle.Width, Integer) - sz.Width) / 2
-                        ly = CType(Me.ClientRectangle.Height, Integer) - sz.Height
+                        lx = (Me.ClientRectangle.Width - sz.Width) / 2
+                        ly = Me.ClientRectangle.Height - sz.Height
                     Case 90, 270
-                        lx = (CType(Me.ClientRectangle.Width, Integer) - sz.Height) / 2
-                        ly = CType(Me.ClientRectangle.Height, Integer) - sz.Width
+                        lx = (Me.ClientRectangle.Width - sz.Height) / 2
+                        ly = Me.ClientRectangle.Height - sz.Width
                 End Select
             Case ContentAlignment.BottomRight
                 Select Case Rotation
                     Case 0, 180
-                        lx = (CType(Me.ClientRectangle.Width, Integer) - sz.Width)
-                        ly = (CType(Me.ClientRectangle.Height, Integer) - sz.Height)
+                        lx = (Me.ClientRectangle.Width - sz.Width)
+                        ly = (Me.ClientRectangle.Height - sz.Height)
                     Case 90, 270
-                        lx = (CType(Me.ClientRectangle.Width, Integer) - sz.Height)
-                        ly = (CType(Me.ClientRectangle.Height, Integer) - sz.Width)
+                        lx = (Me.ClientRectangle.Width - sz.Height)
+                        ly = (Me.ClientRectangle.Height - sz.Width)
                 End Select
         End Select
         ' Rotating about the origin pushes the text into negative coordinates. At 90 it spans

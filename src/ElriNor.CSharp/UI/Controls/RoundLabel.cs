@@ -54,7 +54,7 @@ namespace ElriNor.UI.Controls
             int CornerRadius = this.CornerRadius;
             // This 1-pixel inset keeps the right and bottom arcs, and the 1-pixel outline, inside
             // the client rectangle.
-            int Diameter = Convert.ToInt32(1);
+            int Diameter = 1;
             GraphicsPath roundedRect = new GraphicsPath();
             // Each arc's bounding box is CornerRadius square, so the visible corner radius is half
             // of it, e.g. 20 gives 10 pixels.

@@ -275,7 +275,7 @@ namespace ElriNor.UI.Signature
                 int h = Convert.ToInt32((y / x) * pbSig.Width);
                 pbSig.Height = h;
                 // This leaves 4 px between the picture and the button, and 4 px below the button.
-                this.Height = (int)(pbSig.Height + btnClear.Height + 8);
+                this.Height = pbSig.Height + btnClear.Height + 8;
                 btnClear.Location = new Point(pbSig.Right - btnClear.Width, pbSig.Bottom + 4);
                 pbSig.Clear();
             }
