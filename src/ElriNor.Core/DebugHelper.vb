@@ -25,7 +25,6 @@ Public Module DebugHelper
     Public Sub ApplyClickOnceRuntimeConfiguration(serviceProps As IntraServiceProxyProperties)
         If DebugConfig.Enabled Then
             If Not String.IsNullOrEmpty(DebugConfig.OverrideHostname) Then
-                Dim oldHostname = serviceProps.ClientName ' In case we need it in the future, can add override hostname debug config
                 serviceProps.ClientName = DebugConfig.OverrideHostname
             End If
         End If

@@ -14,8 +14,7 @@ Public Module ElvetixBinaryLabelExtensions
     Public Sub SaveEntry(ibl As IBLEntry, c As ILabelComponent, bw As IO.BinaryWriter, Optional imgLength As Integer = 0)
         If Not TypeOf c Is ILabelComponent Then Throw New ArgumentException("Must be of type ILabelComponent.", "c")
 
-        Dim i As IBLEntry = ibl
-        With i
+        With ibl
             .Type = c.Type
             .Name = c.Key
             .Template = c.IsTemplate
@@ -80,7 +79,6 @@ Public Module ElvetixBinaryLabelExtensions
             End If
         End With
 
-        i = Nothing
         ibl.Write(bw)
     End Sub
 
