@@ -54,15 +54,15 @@ namespace ElriNor.UI.Controls
             int CornerRadius = this.CornerRadius;
             // This 1-pixel inset keeps the right and bottom arcs, and the 1-pixel outline, inside
             // the client rectangle.
-            int Diameter = 1;
+            int inset = 1;
             GraphicsPath roundedRect = new GraphicsPath();
             // Each arc's bounding box is CornerRadius square, so the visible corner radius is half
             // of it, e.g. 20 gives 10 pixels.
             roundedRect.AddArc(rectangle.X, rectangle.Y, CornerRadius, CornerRadius, 180, 90);
-            roundedRect.AddArc(rectangle.X + rectangle.Width - CornerRadius - Diameter, rectangle.Y, CornerRadius, CornerRadius, 270, 90);
+            roundedRect.AddArc(rectangle.X + rectangle.Width - CornerRadius - inset, rectangle.Y, CornerRadius, CornerRadius, 270, 90);
 
-            roundedRect.AddArc(rectangle.X + rectangle.Width - CornerRadius - Diameter, rectangle.Y + rectangle.Height - CornerRadius - Diameter, CornerRadius, CornerRadius, 0, 90);
-            roundedRect.AddArc(rectangle.X, rectangle.Y + rectangle.Height - CornerRadius - Diameter, CornerRadius, CornerRadius, 90, 90);
+            roundedRect.AddArc(rectangle.X + rectangle.Width - CornerRadius - inset, rectangle.Y + rectangle.Height - CornerRadius - inset, CornerRadius, CornerRadius, 0, 90);
+            roundedRect.AddArc(rectangle.X, rectangle.Y + rectangle.Height - CornerRadius - inset, CornerRadius, CornerRadius, 90, 90);
             // Closing the figure joins the four arcs with straight edges.
             roundedRect.CloseAllFigures();
             return roundedRect;
