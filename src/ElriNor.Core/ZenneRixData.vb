@@ -1582,7 +1582,7 @@ Public Module ZenneRixData
         If dt Is Nothing Then Throw New ArgumentNullException("dt")
         If String.IsNullOrEmpty(columnName) Then Throw New ArgumentNullException("columnName")
 
-        Dim firstValue As Integer = 0
+        Dim rowValue As Integer = 0
 
         Dim maxValue As Integer = 0
 
@@ -1590,12 +1590,12 @@ Public Module ZenneRixData
             If row.RowState = DataRowState.Deleted Then
                 ' A deleted row cannot be read in its current version, so its original value is
                 ' used. For 3, 7 and a deleted row that held 9, the result is 9.
-                firstValue = Convert.ToInt32(row(columnName, DataRowVersion.Original))
+                rowValue = Convert.ToInt32(row(columnName, DataRowVersion.Original))
             Else
-                firstValue = Convert.ToInt32(row(columnName))
+                rowValue = Convert.ToInt32(row(columnName))
             End If
 
-            If firstValue > maxValue Then maxValue = firstValue
+            If rowValue > maxValue Then maxValue = rowValue
         Next
 
         Return maxValue
