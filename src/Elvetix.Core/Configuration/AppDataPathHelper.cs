@@ -27,10 +27,10 @@ namespace Elvetix.Core.Configuration
             if (!IsClickOnceApp)
             {
                 baseDirectory = GetAppDirectory(appAssembly);
-                string str2 = Path.Combine(baseDirectory, APPSETTINGS_FILENAME);
+                string settingsFilePath = Path.Combine(baseDirectory, APPSETTINGS_FILENAME);
                 // A portable install keeps appSettings.config in the app folder and uses that
                 // folder as is.
-                if (File.Exists(str2))
+                if (File.Exists(settingsFilePath))
                 {
                     return baseDirectory;
                 }
@@ -93,9 +93,9 @@ namespace Elvetix.Core.Configuration
             string appDirectory = GetAppDirectory(appAssembly);
             SHA1CryptoServiceProvider provider = new SHA1CryptoServiceProvider();
             // A 20-byte SHA1 hash gives 40 hex characters with no dashes.
-            string str2 = BitConverter.ToString(provider.ComputeHash(UTF8Encoding.UTF8.GetBytes(appDirectory))).Replace("-", "");
+            string hashText = BitConverter.ToString(provider.ComputeHash(UTF8Encoding.UTF8.GetBytes(appDirectory))).Replace("-", "");
             var assemblyDetails = GetAssemblyDetails(appAssembly);
-            return Path.Combine(Path.Combine(baseDirectory, assemblyDetails.CompanyName), assemblyDetails.ProductName) + " {" + str2 + "}";
+            return Path.Combine(Path.Combine(baseDirectory, assemblyDetails.CompanyName), assemblyDetails.ProductName) + " {" + hashText + "}";
         }
 
         private static AssemblyDetails GetAssemblyDetails(Assembly assembly)
@@ -105,13 +105,13 @@ namespace Elvetix.Core.Configuration
             if (assembly == null)
                 assembly = Assembly.GetEntryAssembly();
 
-            object[] customAttributes = assembly.GetCustomAttributes(typeof(AssemblyCompanyAttribute), false);
-            AssemblyCompanyAttribute attribute = (customAttributes != null ? customAttributes.FirstOrDefault() : null) as AssemblyCompanyAttribute;
-            result.CompanyName = attribute?.Company ?? string.Empty;
+            object[] companyAttributes = assembly.GetCustomAttributes(typeof(AssemblyCompanyAttribute), false);
+            AssemblyCompanyAttribute companyAttribute = (companyAttributes != null ? companyAttributes.FirstOrDefault() : null) as AssemblyCompanyAttribute;
+            result.CompanyName = companyAttribute?.Company ?? string.Empty;
 
-            object[] objArray2 = assembly.GetCustomAttributes(typeof(AssemblyProductAttribute), false);
-            AssemblyProductAttribute attribute2 = (objArray2 != null ? objArray2.FirstOrDefault() : null) as AssemblyProductAttribute;
-            result.ProductName = attribute2?.Product ?? string.Empty;
+            object[] productAttributes = assembly.GetCustomAttributes(typeof(AssemblyProductAttribute), false);
+            AssemblyProductAttribute productAttribute = (productAttributes != null ? productAttributes.FirstOrDefault() : null) as AssemblyProductAttribute;
+            result.ProductName = productAttribute?.Product ?? string.Empty;
 
             return result;
         }
