@@ -33,11 +33,11 @@ namespace Elvetix.Core.Scheduler
             {
                 // Only types in this assembly are scanned, so schedules defined elsewhere cannot
                 // be resolved.
-                var tthings = from t in GetType().Assembly.GetTypes() where typeof(ScheduleBase).IsAssignableFrom(t) select t;
+                var candidateTypes = from t in GetType().Assembly.GetTypes() where typeof(ScheduleBase).IsAssignableFrom(t) select t;
 
                 _scheduleTypes = new Dictionary<ScheduleType, Type>();
 
-                foreach (var item in tthings)
+                foreach (var item in candidateTypes)
                 {
                     ScheduleInfoAttribute schedInfo = ScheduleInfoAttribute.GetScheduleInfo(item);
 

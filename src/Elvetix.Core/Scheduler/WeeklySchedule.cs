@@ -301,26 +301,26 @@ namespace Elvetix.Core.Scheduler
                 return false;
             }
 
-            Match weekMathcn = Regex.Match(value, weekExp, opts);
-            MatchCollection dayMathcn = Regex.Matches(value, dayExp, opts);
+            Match weekMatch = Regex.Match(value, weekExp, opts);
+            MatchCollection dayMatches = Regex.Matches(value, dayExp, opts);
 
             int weeks;
             DaysOfWeek dow = DaysOfWeek.Unspecified;
 
-            if (weekMathcn.Success)
+            if (weekMatch.Success)
             {
-                weeks = Convert.ToInt32(weekMathcn.Groups["week"].Value);
+                weeks = Convert.ToInt32(weekMatch.Groups["week"].Value);
             }
             else
             {
                 return false;
             }
 
-            if (dayMathcn.Count > 0)
+            if (dayMatches.Count > 0)
             {
-                foreach (Match dmathc in dayMathcn)
+                foreach (Match dayMatch in dayMatches)
                 {
-                    string d = dmathc.Groups["day"].Value;
+                    string d = dayMatch.Groups["day"].Value;
                     // Days are combined with OR, so repeated days have no effect.
                     dow |= (DaysOfWeek)Enum.Parse(typeof(DaysOfWeek), d, true);
                 }
