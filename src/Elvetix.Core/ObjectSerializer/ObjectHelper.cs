@@ -200,7 +200,7 @@ namespace Elvetix.Core.ObjectSerializer
                 throw new NotSupportedException("Object of type: " + type.FullName + " is must be decorated with attribute 'SerializableObjectAttribute'");
             
             // look for each decorated property we can serialize
-            var obj2 = new SortedDictionary<string, object>(StringComparer.OrdinalIgnoreCase);
+            var serializedProperties = new SortedDictionary<string, object>(StringComparer.OrdinalIgnoreCase);
 
             // step 1: get all the properties that have attributes
             var hshSerializableProperties = GetSerializableProperties(type);
@@ -214,12 +214,12 @@ namespace Elvetix.Core.ObjectSerializer
                 if(String.IsNullOrEmpty(name))
                     name = type.Name;
 
-                obj2.Add(PROPERTY_META_NAME, name);
+                serializedProperties.Add(PROPERTY_META_NAME, name);
             }
 
             // only save the version information if a real version was supplied
             if(attObject.Version > 0)
-                obj2.Add(PROPERTY_META_VERSION, attObject.Version);
+                serializedProperties.Add(PROPERTY_META_VERSION, attObject.Version);
 
             // step 2: ok now cycle though all attributes, use their name as the key, serialize the child and assign the output to the hash
             foreach (var pair in hshSerializableProperties)
@@ -256,13 +256,13 @@ namespace Elvetix.Core.ObjectSerializer
                     var value = SerializeObject(objValue, options, serializeObjectName);
 
                     // inject into the hash
-                    obj2.Add(name, value);
+                    serializedProperties.Add(name, value);
                 }                
             }
 
             // Being a SortedDictionary, keys come out in ordinal ignore-case order, not in
             // declaration order.
-            return obj2;
+            return serializedProperties;
         }
 
         /// <summary>
