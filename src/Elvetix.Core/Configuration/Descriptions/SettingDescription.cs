@@ -373,28 +373,28 @@ namespace Elvetix.Core.Configuration.Descriptions
                     {
                         // Every array element must be a plain JSON value; a nested array or object
                         // makes the cast to JValue throw.
-                        Newtonsoft.Json.Linq.JArray temped = (Newtonsoft.Json.Linq.JArray)Newtonsoft.Json.JsonConvert.DeserializeObject(value);
-                        List<object> temp2 = new List<object>();
-                        foreach (Newtonsoft.Json.Linq.JToken tv in temped)
+                        Newtonsoft.Json.Linq.JArray jsonArray = (Newtonsoft.Json.Linq.JArray)Newtonsoft.Json.JsonConvert.DeserializeObject(value);
+                        List<object> values = new List<object>();
+                        foreach (Newtonsoft.Json.Linq.JToken token in jsonArray)
                         {
-                            Newtonsoft.Json.Linq.JValue v1 = ((Newtonsoft.Json.Linq.JValue)tv);
+                            Newtonsoft.Json.Linq.JValue jsonValue = ((Newtonsoft.Json.Linq.JValue)token);
                             switch (setting.TypeInfo.ListType.ValueType)
                             {
                                 case SettingValueType.Int32:
-                                    temp2.Add(Convert.ToInt32(v1.Value));
+                                    values.Add(Convert.ToInt32(jsonValue.Value));
                                     break;
 
                                 case SettingValueType.Boolean:
-                                    temp2.Add(Convert.ToBoolean(v1.Value));
+                                    values.Add(Convert.ToBoolean(jsonValue.Value));
                                     break;
 
                                 default:
-                                    temp2.Add(Convert.ToString(v1.Value));
+                                    values.Add(Convert.ToString(jsonValue.Value));
                                     break;
                             }
                         }
 
-                        return ConvertToArrayOfType(temp2, setting.TypeInfo.ListType.ValueType);
+                        return ConvertToArrayOfType(values, setting.TypeInfo.ListType.ValueType);
                     }
                     else
                     {
