@@ -73,7 +73,7 @@ namespace Elvetix.Core.Templates
             {
                 if (this.Conditions.Count > 0)
                 {
-                    return this.Conditions[0] as ValueConstructBase;
+                    return this.Conditions[0];
                 }
 
                 return null;
@@ -86,7 +86,7 @@ namespace Elvetix.Core.Templates
             {
                 if (this.Conditions.Count > 1)
                 {
-                    return this.Conditions[1] as ValueConstructBase;
+                    return this.Conditions[1];
                 }
 
                 return null;
