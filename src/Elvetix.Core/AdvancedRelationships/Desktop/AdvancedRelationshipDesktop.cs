@@ -41,7 +41,7 @@ namespace Elvetix.Core.AdvancedRelationships.Desktop
         public bool IsValidOnScreen(AdvRelsDesktopScreenContexts screenContext)
 		{
 			// If ScreenContext is 0, it applies to all screens.
-			if ((this.ScreenContext == 0) || ((this.ScreenContext & screenContext) == screenContext))
+			if ((this.ScreenContext == AdvRelsDesktopScreenContexts.Any) || ((this.ScreenContext & screenContext) == screenContext))
 			{
 				return true;
 			}

@@ -85,7 +85,7 @@ namespace Elvetix.Core.AdvancedRelationships.Mobile
         public bool IsValidOnScreen(AdvRelsMobileScreenContexts screenContext)
         {
             // If ScreenContext is 0, it applies to all screens.
-            if (ScreenContext == 0 || ((ScreenContext & screenContext) == screenContext))
+            if (ScreenContext == AdvRelsMobileScreenContexts.Any || ((ScreenContext & screenContext) == screenContext))
             {
                 return true;
             }
@@ -236,7 +236,7 @@ namespace Elvetix.Core.AdvancedRelationships.Mobile
         {
             string testValue = null;
 
-            if (this.ReaderSourceType != 0 && readerType != this.ReaderSourceType)
+            if (this.ReaderSourceType != ReaderSourceType.Any && readerType != this.ReaderSourceType)
             {
                 return false;
             }
@@ -253,7 +253,7 @@ namespace Elvetix.Core.AdvancedRelationships.Mobile
             testValue = data1;
             // Only magstripe input or an unspecified reader (0) combines the three parts through
             // the track layout; other readers test data1 alone.
-            if (readerType == ReaderSourceType.MagStripeReader || readerType == 0)
+            if (readerType == ReaderSourceType.MagStripeReader || readerType == ReaderSourceType.Any)
             {
                 testValue = GetTrackData(data1, data2, data3);
             }
