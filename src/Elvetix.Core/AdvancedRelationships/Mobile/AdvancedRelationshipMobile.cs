@@ -258,7 +258,7 @@ namespace Elvetix.Core.AdvancedRelationships.Mobile
                 testValue = GetTrackData(data1, data2, data3);
             }
 
-            // IOBS-20672: Remember the last data we used for matching, so that it can be
+            // Remember the last data we used for matching, so that it can be
             // used for processing parsing tokens.
             _testValue = testValue;
             // Clearing the cache makes the next GetSourceTokens parse the value stored just above.
