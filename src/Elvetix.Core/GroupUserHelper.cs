@@ -12,8 +12,8 @@ namespace Elvetix.Core
 		public static string HashPassword(string plainTextPassword)
 		{
 			SHA1CryptoServiceProvider sha1 = new SHA1CryptoServiceProvider();
-			byte[] data1 = sha1.ComputeHash(Encoding.UTF8.GetBytes(plainTextPassword));
-			string hashedPassword = Convert.ToBase64String(data1);
+			byte[] hashBytes = sha1.ComputeHash(Encoding.UTF8.GetBytes(plainTextPassword));
+			string hashedPassword = Convert.ToBase64String(hashBytes);
 			return hashedPassword;
 		}
 	}
