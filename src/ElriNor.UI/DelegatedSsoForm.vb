@@ -30,7 +30,7 @@ Public Class DelegatedSsoForm
         ' A period of -1 makes the timer fire once, 5000 ms after construction. The callback
         ' re-arms it at the end, so polls never overlap.
         loginStatusTimer = New Threading.Timer(AddressOf loginStatusTimer_Callback, Nothing,
-            CInt(POLLING_INTERVAL.TotalMilliseconds), -1)
+            CInt(POLLING_INTERVAL.TotalMilliseconds), Timeout.Infinite)
 
         AddHandler browser.DocumentCompleted, Sub()
                                               End Sub
@@ -75,7 +75,7 @@ Public Class DelegatedSsoForm
         If _closing Then
             Return
         End If
-        loginStatusTimer.Change(CInt(POLLING_INTERVAL.TotalMilliseconds), -1)
+        loginStatusTimer.Change(CInt(POLLING_INTERVAL.TotalMilliseconds), Timeout.Infinite)
     End Sub
 
     Private _RequestId As String
@@ -111,6 +111,6 @@ Public Class DelegatedSsoForm
         _closing = True
 
         MyBase.OnFormClosed(e)
-        loginStatusTimer.Change(-1, -1)
+        loginStatusTimer.Change(Timeout.Infinite, Timeout.Infinite)
     End Sub
 End Class

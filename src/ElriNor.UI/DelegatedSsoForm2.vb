@@ -32,7 +32,7 @@ Public Class DelegatedSsoForm2
         ' The timer fires once and is re-armed at the end of each callback, so polls never
         ' overlap.
         loginStatusTimer = New Threading.Timer(AddressOf loginStatusTimer_Callback, Nothing,
-            CInt(POLLING_INTERVAL.TotalMilliseconds), -1)
+            CInt(POLLING_INTERVAL.TotalMilliseconds), Timeout.Infinite)
 
         WinInetHelper.SupressCookiePersist()
         WinInetHelper.EndBrowserSession()
@@ -71,7 +71,7 @@ Public Class DelegatedSsoForm2
         If _closing Then
             Return
         End If
-        loginStatusTimer.Change(CInt(POLLING_INTERVAL.TotalMilliseconds), -1)
+        loginStatusTimer.Change(CInt(POLLING_INTERVAL.TotalMilliseconds), Timeout.Infinite)
     End Sub
 
     Private _RequestId As String
@@ -119,7 +119,7 @@ Public Class DelegatedSsoForm2
         _closing = True
 
         MyBase.OnFormClosed(e)
-        loginStatusTimer.Change(-1, -1)
+        loginStatusTimer.Change(Timeout.Infinite, Timeout.Infinite)
     End Sub
 
     Private Async Sub DelegatedSsoForm2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
