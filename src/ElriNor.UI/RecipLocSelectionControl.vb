@@ -176,10 +176,10 @@ Partial Public Class RecipLocSelectionControl
         gridColumnName = "Dynamic"
       Case Else
         ' Values outside 1 to 10 leave gridColumnName empty, so the whole action is ignored.
-        If act.GridColumn >= CType(1, ActionType.GridFilterColumn) AndAlso act.GridColumn <= CType(10, ActionType.GridFilterColumn) Then
+        If act.GridColumn >= ActionType.GridFilterColumn.Recipient_RecipVar1 AndAlso act.GridColumn <= ActionType.GridFilterColumn.Recipient_RecipVar10 Then
           ' Maps enum values 1 to 10 onto RecipVar1 to RecipVar10. For example, a GridColumn of 7
           ' gives 7 - 1 + 1 = 7, so the column is "RecipVar7".
-          Dim nVar As Int32 = Convert.ToInt32(act.GridColumn) - CType(CType(1, ActionType.GridFilterColumn), Int32) + 1
+          Dim nVar As Int32 = Convert.ToInt32(act.GridColumn) - CType(ActionType.GridFilterColumn.Recipient_RecipVar1, Int32) + 1
           gridColumnName = "RecipVar" & nVar.ToString
         End If
     End Select
@@ -207,7 +207,7 @@ Partial Public Class RecipLocSelectionControl
 
       ' -1 means the current operator is kept. Other values are cast by number, so they apply only
       ' when FilterComparisionOperator defines that number.
-      If (Not act.FilterComparisonType = CType(-1, ActionType.GridFilterType)) AndAlso (System.Enum.IsDefined(GetType(FilterComparisionOperator), Convert.ToInt32(CType(act.FilterComparisonType, Integer)))) Then
+      If (Not act.FilterComparisonType = ActionType.GridFilterType.Default) AndAlso (System.Enum.IsDefined(GetType(FilterComparisionOperator), Convert.ToInt32(CType(act.FilterComparisonType, Integer)))) Then
         Dim cfgFilterComparisonType As Infragistics.Win.UltraWinGrid.FilterComparisionOperator = CType(Convert.ToInt32(act.FilterComparisonType), Infragistics.Win.UltraWinGrid.FilterComparisionOperator)
         CType(RecipLocGrid.Rows.FilterRow.Cells(gridColumnName), UltraGridFilterCell).FilterOperator = cfgFilterComparisonType
       End If
