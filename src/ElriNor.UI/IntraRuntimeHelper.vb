@@ -366,15 +366,15 @@ Public Module IntraRuntimeHelper
             If report Is Nothing Then
                 ' A report id that GetReportDetails cannot find falls back to the built-in
                 ' report instead of failing.
-                internalReportId = -2
+                internalReportId = BuiltInReportId.Asset
             End If
         Else
-            internalReportId = -2
+            internalReportId = BuiltInReportId.Asset
         End If
 
         ' -2 is set in both branches above when no usable report id exists, and selects the
         ' built-in report path. Any other value is treated as a user report id.
-        If (internalReportId = -2) Then
+        If (internalReportId = BuiltInReportId.Asset) Then
             bUseIntraReport = True
         End If
 
