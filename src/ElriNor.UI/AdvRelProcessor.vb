@@ -1526,7 +1526,7 @@ Public Module AdvRelProcessor
     processAssetInput.DecodePurolator = False
 
     ' A non-zero result from AddAsset or Submit counts as failure.
-    If manifest.AddAsset(processAssetInput, True) <> 0 Then
+    If manifest.AddAsset(processAssetInput, True) <> InvalidManifestAddAssetReason.None Then
       Return False
     End If
 
@@ -1551,7 +1551,7 @@ Public Module AdvRelProcessor
     Next
 
     'Do submission
-    If manifest.Submit() <> 0 Then
+    If manifest.Submit() <> SubmitErrorReason.NoError Then
       Return False
     End If
 
