@@ -1266,7 +1266,7 @@ Partial Public Class RecipLocSelectionControl
   Private Sub RecipLocSelectionControl_Leave(sender As Object, e As EventArgs) Handles Me.Leave
     ' FocusNextControl is raised only when GetKeyState reports a nonzero state for key code 9 as
     ' focus leaves.
-    If (Win32Api.User32.GetKeyState(9) <> 0) Then
+    If (Win32Api.User32.GetKeyState(Keys.Tab) <> 0) Then
       OnFocusNextControl()
 
     End If
