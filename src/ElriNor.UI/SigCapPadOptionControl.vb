@@ -43,7 +43,7 @@ Public Class SigCapPadOptionControl
         Try
             SignatureCaptureControl1.SetTabletState(False)
             SignatureCaptureControl1.SetTabletState(True)
-            Dim enabl = CType(SignatureCaptureControl1.SigCapPadEnabled, Boolean)
+            Dim enabl = SignatureCaptureControl1.SigCapPadEnabled
         Catch ex As Exception
             LoggingHandler.HandleError(ex)
         End Try
