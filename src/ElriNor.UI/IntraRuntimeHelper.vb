@@ -165,8 +165,7 @@ Public Module IntraRuntimeHelper
     Public Function ShowAddRecipientAlertDialog(ByVal owner As IWin32Window) As Boolean
         ' Passes a Nothing id, so the new alert has no RefId and the recipient id stays
         ' editable.
-        Dim alert As String = Nothing
-        Return ShowAddRecipientAlertDialog(owner, alert)
+        Return ShowAddRecipientAlertDialog(owner, Nothing)
     End Function
 
     Public Function ShowAddRecipientAlertDialog(ByVal owner As IWin32Window, ByVal empId As String) As Boolean
