@@ -1925,7 +1925,7 @@ Partial Public Class AssetDetailsControl
     ''' <summary>
     ''' Captures the designer size before any signature image resizes the box.
     ''' </summary>
-    Private Sub AssetDetailsDialog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub AssetDetailsControl_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         MaxSignatureDimensions = SignaturePictureBox.Size
     End Sub
 #End Region
