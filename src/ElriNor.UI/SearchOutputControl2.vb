@@ -623,7 +623,7 @@ Public Class SearchOutputControl2
         RemoveSelectedOutputFields()
     End Sub
 
-    Private Sub gridValueListValues_SelectionDrag(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles gridOutputFields.SelectionDrag
+    Private Sub gridOutputFields_SelectionDrag(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles gridOutputFields.SelectionDrag
         With CType(sender, UltraGrid)
             ' The selected rows collection is the drag payload, which DragDrop reads back by its
             ' type.
@@ -631,7 +631,7 @@ Public Class SearchOutputControl2
         End With
     End Sub
 
-    Private Sub gridValueListValues_DragOver(sender As Object, e As DragEventArgs) Handles gridOutputFields.DragOver
+    Private Sub gridOutputFields_DragOver(sender As Object, e As DragEventArgs) Handles gridOutputFields.DragOver
         e.Effect = DragDropEffects.Move
 
         With CType(sender, UltraGrid)
@@ -649,7 +649,7 @@ Public Class SearchOutputControl2
         End With
     End Sub
 
-    Private Sub gridValueListValues_DragDrop(sender As Object, e As DragEventArgs) Handles gridOutputFields.DragDrop
+    Private Sub gridOutputFields_DragDrop(sender As Object, e As DragEventArgs) Handles gridOutputFields.DragDrop
         With CType(sender, UltraGrid)
             ' Finds the row under the drop point. A drop onto a header or an empty area gives
             ' Nothing, and no rows move.
