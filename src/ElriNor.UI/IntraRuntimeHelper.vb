@@ -165,8 +165,7 @@ Public Module IntraRuntimeHelper
     Public Function ShowAddRecipientAlertDialog(ByVal owner As IWin32Window) As Boolean
         ' Passes a Nothing id, so the new alert has no RefId and the recipient id stays
         ' editable.
-        Dim alert As String = Nothing
-        Return ShowAddRecipientAlertDialog(owner, alert)
+        Return ShowAddRecipientAlertDialog(owner, Nothing)
     End Function
 
     Public Function ShowAddRecipientAlertDialog(ByVal owner As IWin32Window, ByVal empId As String) As Boolean
@@ -366,15 +365,15 @@ Public Module IntraRuntimeHelper
             If report Is Nothing Then
                 ' A report id that GetReportDetails cannot find falls back to the built-in
                 ' report instead of failing.
-                internalReportId = -2
+                internalReportId = BuiltInReportId.Asset
             End If
         Else
-            internalReportId = -2
+            internalReportId = BuiltInReportId.Asset
         End If
 
         ' -2 is set in both branches above when no usable report id exists, and selects the
         ' built-in report path. Any other value is treated as a user report id.
-        If (internalReportId = -2) Then
+        If (internalReportId = BuiltInReportId.Asset) Then
             bUseIntraReport = True
         End If
 
