@@ -236,10 +236,10 @@ namespace Elvetix.Core.Win.UI.HighlightRules
             UltraGridRow[] selectedRows = UltraGridHelper.GetActiveAndSelectedDataRows(conditionsGrid, true);
             // Edit and Delete are enabled only when at least one active or selected data row
             // exists.
-            bool bHasYeah = selectedRows != null && selectedRows.Length > 0;
+            bool bHasSelection = selectedRows != null && selectedRows.Length > 0;
 
-            this.btnEditCondition.Enabled = bHasYeah;
-            this.btnDeleteCondition.Enabled = bHasYeah;
+            this.btnEditCondition.Enabled = bHasSelection;
+            this.btnDeleteCondition.Enabled = bHasSelection;
         }
         #endregion
 
