@@ -22,9 +22,9 @@ namespace Elvetix.Core.Win.UI.FontIcons {
 				// Starts at the image size in pixels and steps down one pixel until the glyph's
 				// measured box fits both width and height.
 				for(int fontSize = size; ; ) {
-					using(Font int2Char = new Font(fontFamily, fontSize, GraphicsUnit.Pixel))
+					using(Font font = new Font(fontFamily, fontSize, GraphicsUnit.Pixel))
 					using(Brush textBrush = new SolidBrush(foreColor)) {
-						SizeF size2 = g.MeasureString(text, int2Char);
+						SizeF size2 = g.MeasureString(text, font);
 						if(size2.Width > size || size2.Height > size) {
 							fontSize--;
 							// If nothing fits even at one pixel, the loop ends and the bitmap
@@ -37,7 +37,7 @@ namespace Elvetix.Core.Win.UI.FontIcons {
 						// at 6.
 						float x = ((float)size - size2.Width) / 2;
 						float y = ((float)size - size2.Height) / 2;
-						g.DrawString(text, int2Char, textBrush, new PointF(x, y));
+						g.DrawString(text, font, textBrush, new PointF(x, y));
 					}
 					break;
 				}
