@@ -711,7 +711,7 @@ namespace Elvetix.Reports.Win.UI
         /// </summary>
         public static DataTable GetData(string query)
         {
-            var dataTable = new DataSet();
+            var dataSet = new DataSet();
 
             using (SqlConnection cnn = new SqlConnection(DbConnectionString))
             {
@@ -721,12 +721,12 @@ namespace Elvetix.Reports.Win.UI
                 {
                     using (SqlDataAdapter sdaAdapter = new SqlDataAdapter(command))
                     {
-                        sdaAdapter.Fill(dataTable);
+                        sdaAdapter.Fill(dataSet);
                         cnn.Close();
                     }
                 }
             }
-            return dataTable.Tables[0];
+            return dataSet.Tables[0];
         }
 
         private static string DbConnectionString { get { return ConfigurationManager.ConnectionStrings["reader"].ConnectionString; } }
