@@ -996,8 +996,8 @@ namespace Elvetix.Reports.Win.UI
             {
                 // Each dependent's definition is rebuilt from the report. Its current value is
                 // kept when still valid.
-                ReportParameterFieldDefinition pingPong = this.SsrsReport.CreateReportParameterDefinition( parameterName );
-                this.UpdateReportParameterDefinition( pingPong ); 
+                ReportParameterFieldDefinition dependentDefinition = this.SsrsReport.CreateReportParameterDefinition( parameterName );
+                this.UpdateReportParameterDefinition( dependentDefinition ); 
             }
 
 
