@@ -381,9 +381,9 @@ namespace TalriTia.Infragistics.Win.UltraWinGrid
                 return null;
             }
 
-            ColumnHeader cell = (ColumnHeader)(lastEnteredElement.GetContext(typeof(ColumnHeader)));
+            ColumnHeader header = (ColumnHeader)(lastEnteredElement.GetContext(typeof(ColumnHeader)));
 
-            return cell;
+            return header;
         }
 
         public static UltraGridRow GetLastEnteredRow(UltraGrid grid)
