@@ -87,11 +87,11 @@ namespace Elvetix.Core.Win.UI
 							switch (ElvetixServiceProxyProperties.Instance.ClientType)
 							{
 								case ZenneRixClientType.SpeedConsole:
-									passwordReqs = (PasswordChangeAdditionalData)ElvetixDesktopServiceProxy.Instance.Service.GetPasswordRequirements();
+									passwordReqs = ElvetixDesktopServiceProxy.Instance.Service.GetPasswordRequirements();
 									break;
 
 								case ZenneRixClientType.ManagementConsole:
-									passwordReqs = (PasswordChangeAdditionalData)ElvetixManagementServiceProxy.Instance.Service.GetPasswordRequirements();
+									passwordReqs = ElvetixManagementServiceProxy.Instance.Service.GetPasswordRequirements();
 									break;
 
 								default:

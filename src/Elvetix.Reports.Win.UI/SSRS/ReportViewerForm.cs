@@ -46,7 +46,7 @@ namespace Elvetix.Reports.Win.UI.SSRS
             pnlReportViewer.BackColor = System.Drawing.Color.White;
 
             this.reportViewer1 = new Microsoft.Reporting.WinForms.ReportViewer();
-			this.reportViewer1.Anchor = (AnchorStyles)(AnchorStyles.Top | AnchorStyles.Bottom | AnchorStyles.Left | AnchorStyles.Right);
+			this.reportViewer1.Anchor = AnchorStyles.Top | AnchorStyles.Bottom | AnchorStyles.Left | AnchorStyles.Right;
 			// Starts at the panel's full client area; the LeftMargin setter later shifts the left
 			// edge inward and narrows the width to match. The four-side anchor keeps those edges
 			// tracking the panel when the window resizes.
