@@ -848,8 +848,7 @@ namespace Elvetix.Core.Win.UI
                         // Inset keeps the pen inside the rectangle, so the border does not spill
                         // into the margin.
                         p.Alignment = PenAlignment.Inset;
-                        Rectangle rect2 = rect;
-                        g.DrawRectangle(p, rect2);
+                        g.DrawRectangle(p, rect);
                     }
                 }
             }
@@ -890,8 +889,7 @@ namespace Elvetix.Core.Win.UI
                     using (System.Drawing.Pen p = new Pen(borderColor, borderWidth))
                     {
                         p.Alignment = PenAlignment.Inset;
-                        Rectangle rect2 = rect;
-                        g.DrawEllipse(p, rect2);
+                        g.DrawEllipse(p, rect);
                     }
                 }
             }
