@@ -162,7 +162,7 @@ namespace Elvetix.Core.Win.UI
 							// throws. For example "RecipVar3" gives 3, so the field value is 11 +
 							// 3 - 1 = 13, and "RecipVar1" maps to 11.
 							int iColPos = Convert.ToInt32(strColumnKey.Substring("RecipVar".Length));
-							filterField = (RecipientFilterField)(11 + iColPos - 1);
+							filterField = (RecipientFilterField)((int)RecipientFilterField.RecipVar1 + iColPos - 1);
 						}
 						if (filterField != RecipientFilterField.None)
 						{
