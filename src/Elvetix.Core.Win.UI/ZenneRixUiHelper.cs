@@ -329,7 +329,7 @@ namespace Elvetix.Core.Win.UI
                 // Same back colour as ErrorColor, but this appearance is keyed "ErrorAppearance",
                 // not "ErrorAppearanceBase".
                 Infragistics.Win.Appearance a = new Infragistics.Win.Appearance("ErrorAppearance");
-                a.BackColor = Color.FromArgb(255, 174, 158);
+                a.BackColor = ErrorColor;
                 a.BorderColor = Color.FromArgb(209, 0, 0);
                 return a;
             }
