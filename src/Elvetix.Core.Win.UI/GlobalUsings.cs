@@ -1,4 +1,4 @@
-// Names 008 uses for classes that exist under the other prefix (see shared/CONVENTIONS.md, "Names that differ").
+// Names this part uses for classes that exist under the other prefix.
 global using ElvetixServiceProxyProperties = Elvetix.Desktop.Core.Legacy.IntraServiceProxyProperties;
 global using ElvetixAuthenticationStatus = Elvetix.Contracts.Data.Security.IntraAuthenticationStatus;
 global using ElvetixAuthorizationFailureReason = Elvetix.Contracts.Data.Security.IntraAuthorizationFailureReason;
