@@ -329,7 +329,7 @@ namespace Elvetix.Core.Win.UI
                 // Same back colour as ErrorColor, but this appearance is keyed "ErrorAppearance",
                 // not "ErrorAppearanceBase".
                 Infragistics.Win.Appearance a = new Infragistics.Win.Appearance("ErrorAppearance");
-                a.BackColor = Color.FromArgb(255, 174, 158);
+                a.BackColor = ErrorColor;
                 a.BorderColor = Color.FromArgb(209, 0, 0);
                 return a;
             }
@@ -848,8 +848,7 @@ namespace Elvetix.Core.Win.UI
                         // Inset keeps the pen inside the rectangle, so the border does not spill
                         // into the margin.
                         p.Alignment = PenAlignment.Inset;
-                        Rectangle rect2 = rect;
-                        g.DrawRectangle(p, rect2);
+                        g.DrawRectangle(p, rect);
                     }
                 }
             }
@@ -890,8 +889,7 @@ namespace Elvetix.Core.Win.UI
                     using (System.Drawing.Pen p = new Pen(borderColor, borderWidth))
                     {
                         p.Alignment = PenAlignment.Inset;
-                        Rectangle rect2 = rect;
-                        g.DrawEllipse(p, rect2);
+                        g.DrawEllipse(p, rect);
                     }
                 }
             }
