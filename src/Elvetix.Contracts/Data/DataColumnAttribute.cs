@@ -144,7 +144,7 @@ namespace Elvetix.Contracts.Data
         /// </summary>
         public static TObj SetObject<TObj>(DataRow drSource)
         {
-            TObj objDest = (TObj)System.Activator.CreateInstance<TObj>();
+            TObj objDest = System.Activator.CreateInstance<TObj>();
             SetObject(objDest, drSource);
             return objDest;
         }

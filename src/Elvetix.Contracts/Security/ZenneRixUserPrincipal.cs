@@ -165,7 +165,7 @@ namespace Elvetix.Contracts.Security
         {
             get
             {
-                return (ZenneRixUserIdentity)_identity;
+                return _identity;
             }
         }
 

@@ -160,7 +160,7 @@ namespace TalriTia.Windows.Security.Cryptography
             // deleting old contents.
             SafeLocalAllocHandle ppvProvInfo = new SafeLocalAllocHandle(
                 Kernel32.LocalAlloc(
-                    (uint)(Win32Api.Kernel32.GPTR), // 64 
+                    Win32Api.Kernel32.GPTR, // 64 
                     (uint)Marshal.SizeOf(typeof(CRYPT_KEY_PROV_INFO))));
             Marshal.StructureToPtr(pKeyProvInfo, ppvProvInfo.DangerousGetHandle(), false);
 
@@ -169,7 +169,7 @@ namespace TalriTia.Windows.Security.Cryptography
 
             SafeLocalAllocHandle ppvSigAlgInfo = new SafeLocalAllocHandle(
                 Kernel32.LocalAlloc(
-                    (uint)(Win32Api.Kernel32.GPTR), // 64 
+                    Win32Api.Kernel32.GPTR, // 64 
                     (uint)Marshal.SizeOf(typeof(CRYPT_ALGORITHM_IDENTIFIER))));
             Marshal.StructureToPtr(pSign, ppvSigAlgInfo.DangerousGetHandle(), false);
 
@@ -236,7 +236,7 @@ namespace TalriTia.Windows.Security.Cryptography
             // them allocated.
             Marshal.FreeHGlobal(pst);
             Marshal.FreeHGlobal(pexts);
-            Marshal.FreeHGlobal((IntPtr)pext);
+            Marshal.FreeHGlobal(pext);
             Marshal.FreeHGlobal(ext.Value.pbData);
 
             // DestroyStructure frees the strings marshaled into the block, and it must run before
