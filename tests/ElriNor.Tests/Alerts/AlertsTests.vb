@@ -5,7 +5,7 @@ Imports Xunit
 
 Namespace Alerts
     ''' <summary>
-    ''' Job 4: a recipient alert added and then edited through the program's dialog
+    ''' A recipient alert added and then edited through the program's dialog
     ''' (IntraRuntimeHelper -> AddRecipientFlagDialog) on the scan screen, against the stand-in server.
     ''' </summary>
     <Collection("Client")>

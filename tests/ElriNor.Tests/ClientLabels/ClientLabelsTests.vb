@@ -13,7 +13,7 @@ Namespace ClientLabels
     <Collection("Client")>
     Public Class ClientLabelsTests
 
-        ' Job 7: with label printing on, submitting prints the screen's label; ZPL direct sends it to the
+        ' With label printing on, submitting prints the screen's label; ZPL direct sends it to the
         ' queue with the template field holding the submitted item's id.
         <Fact>
         Public Sub SubmitPrintsZplLabelWithTheItemsId()

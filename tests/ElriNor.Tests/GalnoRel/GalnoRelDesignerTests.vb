@@ -3,10 +3,10 @@ Imports Xunit
 
 Namespace GalnoRel
 
-    ''' <summary>Faults met running the designer's jobs (15, 17) under Mono.</summary>
+    ''' <summary>Faults met running the designer under Mono.</summary>
     Public Class GalnoRelDesignerTests
 
-        ' Job 15: the text properties dialog opens for a label whose alignment is not the default.
+        ' The text properties dialog opens for a label whose alignment is not the default.
         <Fact>
         Public Sub TextPropertiesOpenForACentredLabel()
             Dim text As New LabelInfo With {.Text = "Mail room", .TextAlign = ContentAlignment.MiddleCenter}
@@ -15,7 +15,7 @@ Namespace GalnoRel
             End Using
         End Sub
 
-        ' Job 15: QR and Aztec previews are drawn at the scale factor, with dark modules.
+        ' QR and Aztec previews are drawn at the scale factor, with dark modules.
         <Theory>
         <InlineData(BarcodeType.QrCode)>
         <InlineData(BarcodeType.Aztec)>
@@ -31,7 +31,7 @@ Namespace GalnoRel
             Assert.Contains(Enumerable.Range(0, bmp.Width * bmp.Height), Function(i) bmp.GetPixel(i Mod bmp.Width, i \ bmp.Width).R < 128)
         End Sub
 
-        ' Job 15: a PDF417 barcode at scale 2 turned by 90 degrees is drawn on its side (libgdiplus
+        ' A PDF417 barcode at scale 2 turned by 90 degrees is drawn on its side (libgdiplus
         ' crashed the designer rotating the enlarged bitmap).
         <Fact>
         Public Sub TwoDimensionalBarcodeIsDrawnRotated()
@@ -44,7 +44,7 @@ Namespace GalnoRel
             Assert.Equal(New Size(upright.Height, upright.Width), barcode.Image.Size)
         End Sub
 
-        ' Job 17: a circle drawn left to right prints as a ^GE from its top-left corner with a positive size.
+        ' A circle drawn left to right prints as a ^GE from its top-left corner with a positive size.
         <Fact>
         Public Sub ZplCircleStartsAtItsTopLeftCorner()
             Dim builder As New ElvetixLabelBuilder(400, 300)

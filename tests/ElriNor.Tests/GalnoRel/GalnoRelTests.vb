@@ -39,7 +39,7 @@ Namespace GalnoRel
             Return builder.Label
         End Function
 
-        ' Job 15: the size dialog of New and Resize works in hundredths of an inch.
+        ' The size dialog of New and Resize works in hundredths of an inch.
         <Fact>
         Public Sub LabelSizeDialogKeepsStandardAndCustomSizes()
             Using dlg As New Global.GalnoRel.LabelSizeDialog()
@@ -52,7 +52,7 @@ Namespace GalnoRel
             End Using
         End Sub
 
-        ' Job 16: Export writes the label as .ibl bytes, Import reads the same components back.
+        ' Export writes the label as .ibl bytes, Import reads the same components back.
         <Fact>
         Public Sub ExportedLabelImportsWithTheSameComponents()
             Dim path As String = IO.Path.Combine(IO.Path.GetTempPath(), "galnorel-test.ibl")
@@ -75,7 +75,7 @@ Namespace GalnoRel
             Assert.Equal(New Point(390, 150), New Point(line.EndX, line.EndY))
         End Sub
 
-        ' Job 16: after FILE > New, Save... asks for a name; choosing a stored label there and answering
+        ' After FILE > New, Save... asks for a name; choosing a stored label there and answering
         ' Cancel to its overwrite question keeps the dialog open and the stored label as it was.
         <Fact>
         Public Sub SaveOfANewLabelOverAStoredOneCanBeCancelled()
@@ -126,7 +126,7 @@ Namespace GalnoRel
             file.DropDownItems.Cast(Of ToolStripItem)().Single(Function(i) TryCast(i.Tag, Infragistics.Win.UltraWinToolbars.ToolBase)?.Key = key).PerformClick()
         End Sub
 
-        ' Job 17: ZPL direct printing sends what ZplLabelConverter makes to the printer queue.
+        ' ZPL direct printing sends what ZplLabelConverter makes to the printer queue.
         <Fact>
         Public Sub ZplPrintDeliversTheConvertedLabelToTheQueue()
             If File.Exists(QueueFile) Then File.Delete(QueueFile)

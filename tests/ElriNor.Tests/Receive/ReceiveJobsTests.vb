@@ -8,7 +8,7 @@ Imports Xunit
 
 Namespace Receive
     ''' <summary>
-    ''' Jobs 2, 3 and 4 on the scan screen (021 MainPanel) as 018's MainForm.AddMainPanel builds it,
+    ''' The scan screen (021 MainPanel) as 018's MainForm.AddMainPanel builds it,
     ''' after a login and LoadAllData against the stand-in server.
     ''' </summary>
     <Collection("Client")>

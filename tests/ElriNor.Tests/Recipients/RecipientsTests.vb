@@ -8,7 +8,7 @@ Namespace Recipients
     <Collection("Client")>
     Public Class RecipientsTests
 
-        ' Job 5: a recipient added the way both add dialogs do (names only, no full name) is stored and
+        ' A recipient added the way both add dialogs do (names only, no full name) is stored and
         ' found again by the server query GetFilteredRecipients, as the lazy-load grid asks it.
         <Fact>
         Public Sub AddedRecipientIsFoundByGetFilteredRecipients()
@@ -25,7 +25,7 @@ Namespace Recipients
             End Using
         End Sub
 
-        ' Job 5: 021's add-recipient dialog refuses OK with the name left empty and stays open, as its
+        ' 021's add-recipient dialog refuses OK with the name left empty and stays open, as its
         ' validator is set up (the name is required; only a null value counts as empty).
         <Fact>
         Public Sub AddNewRecipientDialog_WithEmptyName_StaysOpen()
