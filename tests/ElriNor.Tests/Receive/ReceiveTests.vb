@@ -12,7 +12,7 @@ Namespace Receive
     ''' after a login and LoadAllData against the stand-in server.
     ''' </summary>
     <Collection("Client")>
-    Public Class ReceiveJobsTests
+    Public Class ReceiveTests
 
         Private Shared Sub WithMainPanel(test As Action(Of Global.ElriNor.UI.MainPanel, UI.StandinSession))
             UI.StandinSession.WithMainPanel(
