@@ -146,13 +146,14 @@ namespace TalriTia.Camera.Win.Controls
                 return false;
             }
             WebcamDirectShow oldCam = Camera;
-            Camera = (WebcamDirectShow)cams[idx];
+            WebcamDirectShow newCam = (WebcamDirectShow)cams[idx];
             //
-            WebcamConfiguration c = FindResolutionByMaxBpp(Camera.QueryFormats(), new Size(640, 480));
+            WebcamConfiguration c = FindResolutionByMaxBpp(newCam.QueryFormats(), new Size(640, 480));
             if (c == WebcamConfiguration.Empty)
             {
-                throw new Exception("Could not find a valid configuration for this webcam: " + Camera.Name);
+                throw new Exception("Could not find a valid configuration for this webcam: " + newCam.Name);
             }
+            Camera = newCam;
             _config = c;
             Camera.Config(c);
             //if there is a preview going on, stop it and start a new one for the new camera
@@ -343,7 +344,8 @@ namespace TalriTia.Camera.Win.Controls
             synchronizedPictureBox1.DisplayBitmap = new Bitmap(Config.Size.Width, Config.Size.Height, Config.PixelFormat);
             try
             {
-                btmp?.Dispose();
+                if (btmp != _acquiredPhoto)
+                    btmp?.Dispose();
             }
             catch (Exception) { } //ignored
         }
