@@ -130,12 +130,10 @@ namespace TalriTia.Infragistics.Win
         ///</summary>
         public void SaveChanges()
         {
-            // Only edited controls get a new baseline; the others keep the one they already had.
-            foreach (var pair in _hshControlsWithChangedValue)
+            // Every registered control gets a new baseline, including values set while paused.
+            foreach (Control ctl in new List<Control>(_hshControls.Keys))
             {
-                Control ctl = pair.Key;
-                if (_hshControls.ContainsKey(ctl))
-                    _hshControls[ctl] = GetControlValue(ctl);
+                SaveInitialControlText(ctl);
             }
 
             _hshControlsWithChangedValue.Clear();
@@ -164,12 +162,15 @@ namespace TalriTia.Infragistics.Win
 
         private string GetControlValuePropertyName(Control ctl)
         {
-            // The first two checks follow the same order as AddValueChangedHandler: Value if the
-            // type has ValueChanged, CheckState if it has CheckStateChanged, otherwise Text.
+            // The checks follow the same order as AddValueChangedHandler: Value if the type has
+            // ValueChanged, CheckState if it has CheckStateChanged, Checked if it has
+            // CheckedChanged, otherwise Text.
             if (this.GetValueChangedEvent(ctl) != null)
                 return "Value";
             else if (this.GetCheckStateChangedEvent(ctl) != null)
                 return "CheckState";
+            else if (this.GetCheckedChangedEvent(ctl) != null)
+                return "Checked";
             else
                 return "Text";
         }
