@@ -68,14 +68,11 @@ namespace TalriTia.Infragistics.Win.Editors
             try
             {
                 _bCheckStateChanging = true;
-                // Raised before the exclusivity fix-up, so handlers may see both the clear row and
-                // other flags checked at once.
-                OnValueChanged();
                 var row = (UltraGridRow)e.Item;
                 var dr = (DataRowView)row.ListObject;
 
                 // Ticking the value-0 row unchecks all other flags; ticking any other row unchecks
-                // row index 0, which assumes the clear entry is listed first.
+                // the value-0 row, if the enum has one.
                 if (IsClearStateSet(row))
                 {
                     this.SetClearState2();
@@ -83,8 +80,10 @@ namespace TalriTia.Infragistics.Win.Editors
                 else 
 
                 {
-                    SetCheckState2(0, false);
+                    SetCheckState2(FindUltraGridRow(0), false);
                 }
+                // Raised after the exclusivity fix-up, so handlers see the final checks.
+                OnValueChanged();
 
 
             }
@@ -213,9 +212,9 @@ namespace TalriTia.Infragistics.Win.Editors
 							// ArgumentException below.
 							foreach (int iVal in EnumEx.GetEnabledFlags((TEnum)Enum.ToObject(typeof(TEnum), value)))
 							{
-								// Checks by DataTable row index, not by flag value, so each
-								// enabled flag lands on the row at that position.
-								bChanged |= SetCheckState(iVal, true);
+								// Checks by flag value, so each enabled flag lands on the row
+								// holding that value.
+								bChanged |= SetCheckStateByValue(iVal, true);
 							}
 						}
 					}
