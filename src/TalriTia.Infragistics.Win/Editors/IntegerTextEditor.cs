@@ -50,7 +50,7 @@ namespace TalriTia.Infragistics.Win.Editors
             }
         }
 
-        private int _minValue;
+        private int _minValue = Int32.MinValue;
 
         /// <summary> Gets or sets the minimum value which the entered number can have. </summary>
         /// <value> The minimum value. </value>
@@ -176,7 +176,8 @@ namespace TalriTia.Infragistics.Win.Editors
                 }
                 else
                 {
-                    return Convert.ToInt32(Text);
+                    int result;
+                    return Int32.TryParse(Text, out result) ? result : (int?)null;
                 }
             }
             set
@@ -216,7 +217,7 @@ namespace TalriTia.Infragistics.Win.Editors
         private void IntegerTextEditor_KeyDown(object sender, KeyEventArgs e)
         {
             // Handle numbers
-            if ((e.KeyCode >= Keys.D0 && e.KeyCode <= Keys.D9)
+            if ((e.KeyCode >= Keys.D0 && e.KeyCode <= Keys.D9 && !e.Shift)
                 || (e.KeyCode >= Keys.NumPad0 && e.KeyCode <= Keys.NumPad9)
                 || (e.KeyCode == Keys.Delete || e.KeyCode == Keys.Back)
                 || (e.KeyCode == Keys.Left || e.KeyCode == Keys.Right))
@@ -353,11 +354,16 @@ namespace TalriTia.Infragistics.Win.Editors
                 {
                     Value = newValue;
                 }
+                else if (WrapValuesAround)
+                {
+                    // A value already at the minimum wraps to the maximum.
+                    Value = MaxValue;
+                }
             }
             else
             {
                 // Stepping down from empty jumps to the maximum only when wrapping is on. Without
-                // wrapping it stays empty. A value already at the minimum does not wrap.
+                // wrapping it stays empty.
                 if (WrapValuesAround)
                 {
                     currentValue = MaxValue;

@@ -18,6 +18,10 @@ namespace Elvetix.Tests.InfragisticsWin
 
                 editor.MaxValue = 10;
                 Assert.Equal(10, editor.Value);
+
+                // More digits than an int holds: reading Value must not throw.
+                editor.Text = "99999999999";
+                Assert.Null(editor.Value);
             }
         }
     }
