@@ -128,7 +128,7 @@ namespace TalriTia.Infragistics.Win.PopupControl
         private void SetPopupLocation(Form popup)
         {
             // Bounds is in the parent's coordinates, not the owner's own.
-            var ownerBounds = PopupOwner.RectangleToScreen(PopupOwner.Bounds);
+            var ownerBounds = PopupOwner.RectangleToScreen(new System.Drawing.Rectangle(System.Drawing.Point.Empty, PopupOwner.Size));
 
             int screenHeight = Screen.FromControl(PopupOwner).Bounds.Height;
 
@@ -213,9 +213,9 @@ namespace TalriTia.Infragistics.Win.PopupControl
             band.ColHeadersVisible = false;
             var col = band.Columns[DisplayMember];
             col.Hidden = false;
-            // Disabled activation keeps display cells read-only, so a click reaches ClickCell and
+            // NoEdit activation keeps display cells read-only, so a click reaches ClickCell and
             // closes the popup rather than starting an edit.
-            col.CellActivation = Activation.Disabled;
+            col.CellActivation = Activation.NoEdit;
             col.CellClickAction = CellClickAction.EditAndSelectText;
         }
 
