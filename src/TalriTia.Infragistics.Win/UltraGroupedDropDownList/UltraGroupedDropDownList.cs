@@ -268,10 +268,13 @@ namespace TalriTia.Infragistics.Win.UltraGroupedDropDownList
             column.CellActivation = Activation.ActivateOnly;
             column.CellClickAction = CellClickAction.RowSelect;
 
-            column = band.Columns[this.GroupByMember];
-            column.Hidden = true;
-            // Groups the rows by GroupByMember, ascending, as an OutlookGroupBy band.
-            band.SortedColumns.Add(column.Key, false, true);
+            if (!String.IsNullOrEmpty(this.GroupByMember))
+            {
+                column = band.Columns[this.GroupByMember];
+                column.Hidden = true;
+                // Groups the rows by GroupByMember, ascending, as an OutlookGroupBy band.
+                band.SortedColumns.Add(column.Key, false, true);
+            }
 
             // Expands every group, so all items are visible when the popup opens.
             grid.Rows.ExpandAll(true);
