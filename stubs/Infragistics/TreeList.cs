@@ -145,6 +145,9 @@ namespace Infragistics.Win.UltraWinListView
     public delegate void ItemActivatingEventHandler(object sender, ItemActivatingEventArgs e);
     public delegate void ToolTipDisplayingEventHandler(object sender, ToolTipDisplayingEventArgs e);
 
+    /// <summary>The check box of an item.</summary>
+    public class UltraListViewItemCheckBoxUIElement : UIElement { public UltraListViewItemCheckBoxUIElement(UIElement parent) : base(parent) { } }
+
     /// <summary>A list of items with check boxes; tips come from ToolTipDisplaying.</summary>
     public class UltraListView : ListView, ISupportInitialize
     {
@@ -153,7 +156,7 @@ namespace Infragistics.Win.UltraWinListView
         {
             ViewSettingsList = new ViewSettingsList(this);
             Items = new UltraListViewItemsCollection(this);
-            UIElement = new UIElement(this, p => { var i = GetItemAt(p.X, p.Y); return i == null ? null : new UIElement(UIElement, i); });
+            UIElement = new UIElement(this, p => { var h = HitTest(p); if (h.Item == null) return null; var row = new UIElement(UIElement, h.Item); return h.Location == ListViewHitTestLocations.StateImage ? new UltraListViewItemCheckBoxUIElement(row) : row; });
             base.View = System.Windows.Forms.View.Details;
             HeaderStyle = ColumnHeaderStyle.None;
             Columns.Add("", -2);

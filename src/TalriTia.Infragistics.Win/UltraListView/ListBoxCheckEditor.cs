@@ -124,8 +124,9 @@ namespace TalriTia.Infragistics.Win.UltraListView
         }
 
         /// <summary>
-        /// A click anywhere on an item's row toggles it, and Indeterminate goes to Unchecked. The
-        /// item is found from the last element entered, not from e.Location.
+        /// A click anywhere on an item's row but its check box (which toggles itself) toggles it,
+        /// and Indeterminate goes to Unchecked. The item is found from the last element entered,
+        /// not from e.Location.
         /// </summary>
         private void ultraListView1_MouseClick(object sender, MouseEventArgs e)
         {
@@ -136,7 +137,9 @@ namespace TalriTia.Infragistics.Win.UltraListView
 
             UIElement lastEnteredElem = ultraListView1.UIElement.LastElementEntered;
 
-            if (lastEnteredElem == null)
+            if (lastEnteredElem == null
+                || lastEnteredElem is UltraListViewItemCheckBoxUIElement
+                || lastEnteredElem.GetAncestor(typeof(UltraListViewItemCheckBoxUIElement)) != null)
             {
                 return;
             }
