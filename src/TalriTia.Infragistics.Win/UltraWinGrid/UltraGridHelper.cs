@@ -246,8 +246,8 @@ namespace TalriTia.Infragistics.Win.UltraWinGrid
         }
 
         /// <summary>
-        /// Searches top-level rows, and under group-by rows only the first child band one level
-        /// down. Each list object is cast to DataRowView. Returns null when no row wraps dr.
+        /// Searches top-level rows, and under group-by rows every data row below the first child
+        /// band. Each list object is cast to DataRowView. Returns null when no row wraps dr.
         /// </summary>
         public static UltraGridRow GetBoundDataRow(this UltraGrid ultraGrid, System.Data.DataRow dr)
         {
@@ -255,7 +255,7 @@ namespace TalriTia.Infragistics.Win.UltraWinGrid
             {
                 if (row is UltraGridGroupByRow)
                 {
-                    foreach (UltraGridRow childRow in row.ChildBands[0].Rows)
+                    foreach (UltraGridRow childRow in GetGroupByChildDataRows(row.ChildBands[0].Rows))
                     {
                         if (((System.Data.DataRowView)childRow.ListObject).Row == dr)
                         {
@@ -548,7 +548,7 @@ namespace TalriTia.Infragistics.Win.UltraWinGrid
                 return;
             }
 
-            int currIdx = row.VisibleIndex;
+            int currIdx = row.Index;
 
             int moveToIdx = -1;
 
