@@ -194,7 +194,7 @@ namespace Elvetix.Desktop.WebClient.Legacy
 							, scontent.ContentType != null ? scontent.ContentType : "application/octet-stream");
 						foreach (var kv in part.Headers)
 						{
-							headerContent += kv.Key + "=" + kv.Value + "\r\n";
+							headerContent += kv.Key + ": " + kv.Value + "\r\n";
 						}
 						headerContent += "\r\n";
 						byte[] headerBytes = penc.GetBytes(headerContent);
@@ -211,7 +211,7 @@ namespace Elvetix.Desktop.WebClient.Legacy
 							, part.Name); // 1
 						foreach (var kv in part.Headers)
 						{
-							headerContent += kv.Key + "=" + kv.Value + "\r\n";
+							headerContent += kv.Key + ": " + kv.Value + "\r\n";
 						}
 						headerContent += "\r\n";
 						headerContent += scontent.Content;
@@ -368,6 +368,7 @@ namespace Elvetix.Desktop.WebClient.Legacy
 			T ret;
 			if (typeof(T) == typeof(object))
 			{
+				response.Close();
 				ret = default(T);
 				return ret;
 			}
@@ -400,7 +401,10 @@ namespace Elvetix.Desktop.WebClient.Legacy
 		private static T ParseXmlResponse<T>(HttpWebResponse response)
 		{
 			var serializer = new DataContractSerializer(typeof(T));
-			return (T)serializer.ReadObject(response.GetResponseStream());
+			using (var responseStream = response.GetResponseStream())
+			{
+				return (T)serializer.ReadObject(responseStream);
+			}
 		}
 
 		private static T ParseJsonResponse<T>(HttpWebResponse response, params JsonConverter[] converters)
