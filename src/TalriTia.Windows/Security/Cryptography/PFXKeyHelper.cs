@@ -124,7 +124,7 @@ namespace TalriTia.Windows.Security.Cryptography
                 ret = CryptAcquireContext(ref hProv, 
                     parameters.KeyContainerName, parameters.ProviderName,
                     (TalriTia.Windows.Win32Api.CryptProviderType)parameters.ProviderType,
-                    providerFlags | CspProviderFlags.UseExistingKey);
+                    providerFlags);
 
                 if (!ret)
                 {
