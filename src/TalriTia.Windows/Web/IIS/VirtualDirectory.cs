@@ -301,17 +301,18 @@ namespace TalriTia.Windows.Web.IIS
         }
 
         /// <summary>
-        /// Binds to the directory's own entry, then looks up a child with the same name and class
-        /// under it and removes that child. Returns true whenever no exception is thrown.
+        /// Binds to the directory's own entry, then looks up that entry by name and class under its
+        /// parent and removes it. Returns true whenever no exception is thrown.
         /// </summary>
         public static bool Delete(uint siteID, string virtualPath)
         {
             string path = GetDirectoryEntryPath(siteID, virtualPath);
 
 
-            DirectoryEntry d = new DirectoryEntry(path);
+            DirectoryEntry self = new DirectoryEntry(path);
+            DirectoryEntry d = self.Parent;
             DirectoryEntries entries = d.Children;
-            DirectoryEntry vDir = entries.Find(virtualPath, d.SchemaClassName.ToString());
+            DirectoryEntry vDir = entries.Find(self.Name, self.SchemaClassName.ToString());
             entries.Remove(vDir);
             d.CommitChanges();
             return true;
@@ -648,10 +649,10 @@ namespace TalriTia.Windows.Web.IIS
                 proc.StartInfo.Arguments = "-lk";
 
                 proc.Start();
-                // Waiting for exit before reading stdout can hang if the output fills the pipe
-                // buffer.
-                proc.WaitForExit();
+                // Stdout is read to the end before waiting for exit, so a full pipe buffer cannot
+                // hang the child.
                 string text = proc.StandardOutput.ReadToEnd();
+                proc.WaitForExit();
 
                 // Parse out the version
                 string pattern = string.Format(@"^W3SVC/{0}/ROOT/{1}/\t(?<version>[0-9\.]+)$", WebSite.Id, Name);
@@ -819,9 +820,9 @@ namespace TalriTia.Windows.Web.IIS
             {
                 foreach (VirtualDirectory vd in GetVirtualPaths(site.Id))
                 {
-                    // Unlike FromPhysicalPath, this does not check for null, so any entry whose
-                    // PhysicalPath is null throws. Trailing backslashes must also match exactly.
-                    if (vd.PhysicalPath.Equals(filepath, StringComparison.InvariantCultureIgnoreCase))
+                    // Entries whose PhysicalPath is null are skipped. Unlike FromPhysicalPath,
+                    // trailing backslashes must match exactly.
+                    if (null != vd.PhysicalPath && vd.PhysicalPath.Equals(filepath, StringComparison.InvariantCultureIgnoreCase))
                     {
                         return vd.Name;
                     }
@@ -855,7 +856,7 @@ namespace TalriTia.Windows.Web.IIS
         public static string GetPhysicalPathOfVDir(string siteName, string vDirName)
         {
             var vd = FromSiteNameAndVDirName(siteName, vDirName);
-            return vd.PhysicalPath;
+            return vd?.PhysicalPath;
         }
         #endregion
 
@@ -918,8 +919,12 @@ namespace TalriTia.Windows.Web.IIS
                 fullmetabasepath.Substring(idx + 1, metaBaseServer.Length).Equals(metaBaseServer))
                 return fullmetabasepath;
 
-            // idx is -1 when no "/" follows the server; Substring(0) then returns the whole input.
-            return fullmetabasepath.Substring(idx + 1);
+            // idx is -1 when no "/" follows the server; Substring(0) then takes the whole input.
+            string shortPath = fullmetabasepath.Substring(idx + 1);
+            string[] parts = shortPath.Split('/');
+            if (parts.Length > 4)
+                shortPath = string.Join("/", parts, 0, 4);
+            return "/LM/" + shortPath;
         }
 
         #region Urls
