@@ -354,8 +354,8 @@ namespace TalriTia.Windows.Web.IIS
         {
             if(null != _lsVDirs)
             {
-                // Disposes each cached directory and nulls its slot. The list itself stays
-                // assigned, so VirtualDirectories would then return null items.
+                // Disposes each cached directory and nulls its slot, then drops the list so
+                // VirtualDirectories reloads it on next use.
                 for(int i = 0; i < _lsVDirs.Count; i++)
                 {
                     try
@@ -367,6 +367,7 @@ namespace TalriTia.Windows.Web.IIS
                     {
                     }
                 }
+                _lsVDirs = null;
             }
         }
 
