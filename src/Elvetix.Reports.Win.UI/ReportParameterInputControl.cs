@@ -767,7 +767,7 @@ namespace Elvetix.Reports.Win.UI
                         break;
 
                     case ReportParameterValueType.File:
-                        colValue.Style = ColumnStyle.Currency;
+                        colValue.Style = ColumnStyle.Edit;
                         break;
 
                     case ReportParameterValueType.String:
