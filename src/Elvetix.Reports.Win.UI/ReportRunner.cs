@@ -115,16 +115,10 @@ namespace Elvetix.Reports.Win.UI
                 {
                     ssrsReport.Dispose();
                 }
-                // A local processing error with no inner exception is swallowed and the partly
-                // built form is still returned, with its Report already disposed.
-                if (lpex.InnerException != null)
-                {
-                    if (lpex.InnerException != null)
-                    {
-                        ErrorHandler.DisplayAndHandleError(lpex, "Local Processing Error");
-                    }
-                    return null;
-                }
+                // A local processing error is shown and no form is returned, since its Report is
+                // already disposed.
+                ErrorHandler.DisplayAndHandleError(lpex, "Local Processing Error");
+                return null;
             }
             catch (Exception ex)
             {
@@ -143,6 +137,7 @@ namespace Elvetix.Reports.Win.UI
         public static IntraStandardReportParameters CreateStandardParameters(int profileId)
         {
             var returnValue = new IntraStandardReportParameters();
+            returnValue.ProfileID = profileId;
 
             if (ZenneRixUserPrincipal.Current != null)
             {
