@@ -1178,7 +1178,9 @@ namespace Elvetix.Reports.Win.UI.SSRS {
                 }
                 // Edit, Save and Run are hidden when the click is not on a data row.
                 _contextMenu.Tools[EditTool.Key].InstanceProps.Visible = isDataRow ? DefaultableBoolean.True : DefaultableBoolean.False;
-                _contextMenu.Tools[SaveTool.Key].InstanceProps.Visible = isDataRow ? DefaultableBoolean.True : DefaultableBoolean.False;
+                if (_contextMenu.Tools.Exists(SaveTool.Key)) {
+                    _contextMenu.Tools[SaveTool.Key].InstanceProps.Visible = isDataRow ? DefaultableBoolean.True : DefaultableBoolean.False;
+                }
                 _contextMenu.Tools[RunTool.Key].InstanceProps.Visible = isDataRow ? DefaultableBoolean.True : DefaultableBoolean.False;
 
                 _contextMenu.ShowPopup(actGrid.PointToScreen(e.Location), actGrid);
