@@ -124,7 +124,7 @@ namespace Elvetix.Core.Win.UI.Controls {
                     // The next row starts 8 px below this box.
                     yStart = txt.Bottom + controlSpacing;
 
-                    if (txt.Bottom >= pnlRecipVars.Bottom) {
+                    if (txt.Bottom >= pnlRecipVars.Height) {
                         pnlRecipVars.Height = txt.Bottom + controlSpacing;
                     }
                 }
