@@ -140,7 +140,7 @@ namespace Elvetix.Core.Win.UI.Controls
 		{
 			int height = this.ClientRectangle.Height;
 			int width = this.ClientRectangle.Width;
-			screenBitmap = new Bitmap(width, height);
+			screenBitmap = new Bitmap(Math.Max(1, width), Math.Max(1, height));
 			_gx = Graphics.FromImage(screenBitmap);
 			using (SolidBrush backBrush = new SolidBrush(this.BackColor))
 				_gx.FillRectangle(backBrush, 0, 0, width, height);
@@ -232,8 +232,8 @@ namespace Elvetix.Core.Win.UI.Controls
 				this.Invalidate(new Rectangle(Math.Min(e.X, _previousPoint.X), Math.Min(e.Y, _previousPoint.Y),
 					Math.Abs(_previousPoint.X - e.X) + 1, Math.Abs(_previousPoint.Y - e.Y) + (int)PenWidth));
 
-				_previousPoint = _currentPoint;
 				_currentPoint = e.Location;
+				_previousPoint = _currentPoint;
 
 				_currentTouchPoints.AddLast(_currentPoint);
 			}
@@ -241,6 +241,9 @@ namespace Elvetix.Core.Win.UI.Controls
 
 		private void TouchSignatureControl_MouseDown(object sender, MouseEventArgs e)
 		{
+			if (!AcquireSigEnabled)
+				return;
+
 			OnSigCaptureStarted();
 			_bMouseDown = true;
 			_currentTouchPoints = new LinkedList<System.Drawing.Point>();
