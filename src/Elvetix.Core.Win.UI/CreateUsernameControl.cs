@@ -252,9 +252,8 @@ namespace Elvetix.Core.Win.UI {
                 // If this is the username, check that there is not a duplicate
                 if (e.Status == ValidationStatus.EmptyValue) {
                     e.ValidationSettings.NotificationSettings.Text = "You must specify a Username.";
-                }
-
-                if (DuplicateUsernameCheck != null) {
+                    e.IsValid = false;
+                } else if (DuplicateUsernameCheck != null) {
                     // The callback receives the entered text and ProfileId and returns true when
                     // the name is taken. A null callback skips the check.
                     var isDuplicate = DuplicateUsernameCheck(txtUsername.Text, ProfileId);
