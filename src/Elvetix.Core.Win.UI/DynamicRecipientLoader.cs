@@ -344,7 +344,7 @@ namespace Elvetix.Core.Win.UI
 						col = ctlParent.Controls;
 					}
 					col.Add(pb);
-					_hshControlWaitImages.Add(ctl, pb);
+					_hshControlWaitImages[ctl] = pb;
 				}
 				else
 				{
