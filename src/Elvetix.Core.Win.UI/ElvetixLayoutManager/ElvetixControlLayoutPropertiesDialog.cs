@@ -132,8 +132,13 @@ namespace Elvetix.Core.Win.UI.ElvetixLayoutManager
         /// <param name="e">The <see cref="System.EventArgs"/> instance containing the event data.</param>
         private void cboAllControls_ValueChanged(object sender, EventArgs e)
         {
-            // The cast throws if the combo holds text that is not a list item; with DropDown style
+            // Text that is not a list item leaves the current selection as it is; with DropDown style
             // the user can type.
+            if (this.cboAllControls.Value != null && !(this.cboAllControls.Value is ElvetixControlBase))
+            {
+                return;
+            }
+
             ElvetixControlBase control = (ElvetixControlBase)this.cboAllControls.Value;
 
             // Update dummy control panel.

@@ -1,5 +1,6 @@
 using System.Data;
 using System.IO;
+using System.Linq;
 using System.Windows.Forms;
 using Elvetix.Core.Win.UI.ElvetixLayoutManager;
 using Infragistics.Win.UltraWinGrid;
@@ -64,6 +65,25 @@ namespace Elvetix.Tests.CoreWinUI
                 Assert.Equal(2, band.Columns["Status"].Header.VisiblePosition);
                 Assert.Equal(140, band.Columns["TrackingNumber"].Width);
                 Assert.Equal(210, band.Columns["Recipient"].Width);
+                LayoutManager.Clear();
+            }
+        }
+
+        [Fact]
+        public void ScreenDesignerControlComboTakesTypedTextThatNamesNoControl()
+        {
+            LayoutManager.Clear();
+            LayoutManager.UnlockLayout();
+            try
+            {
+                Form dialog = Application.OpenForms.OfType<ElvetixControlLayoutPropertiesDialog>().Single();
+                var combo = (Infragistics.Win.UltraWinEditors.UltraComboEditor)dialog.Controls.Find("cboAllControls", true).Single();
+                combo.Text = "no such control";
+                Assert.Equal("no such control", combo.Text);
+            }
+            finally
+            {
+                LayoutManager.LockLayout(false);
                 LayoutManager.Clear();
             }
         }
