@@ -80,7 +80,7 @@ namespace Elvetix.Core.Win.UI
             using (var dlg = new CommonOpenFileDialog())
             {
                 dlg.IsFolderPicker = true;
-                dlg.Multiselect = true;
+                dlg.Multiselect = false;
                 dlg.AllowNonFileSystemItems = true;
                 // The title is assigned even when it is null or empty, unlike the
                 // FolderBrowserDialog path.
