@@ -111,10 +111,12 @@ namespace Elvetix.Core.Win.UI.FontIcons {
 			IntPtr ptrData = Marshal.AllocCoTaskMem(fontData.Length);
 			_lsBuffers.Add(ptrData);
 			Marshal.Copy(fontData, 0, ptrData, fontData.Length);
+			List<string> namesBefore = pfc.Families.Select(f => f.Name).ToList();
 			pfc.AddMemoryFont(ptrData, fontData.Length);
-			// Assumes the font just added is the last family; a font whose family is already in
-			// the collection would break this.
-			return pfc.Families.Last();
+			// Picks the family that was not in the collection before the add; a font whose family
+			// is already in the collection falls back to the last family.
+			FontFamily[] families = pfc.Families;
+			return families.FirstOrDefault(f => !namesBefore.Contains(f.Name)) ?? families.Last();
 		}
 
 		/// <summary>
