@@ -26,8 +26,10 @@ namespace Elvetix.Core.Win.UI.Updates
             Owner = owner;
             State = ClickOnceUpdaterState.BeforeUpdating;
             var ap = ApplicationDeployment.CurrentDeployment;
-            // The handlers are attached on every call and never removed, so each call to
-            // StartUpdate adds another pair to the same deployment.
+            // Any pair attached by an earlier call is removed first, so the deployment holds
+            // only one pair of handlers.
+            ap.UpdateCompleted -= Ad_UpdateCompleted;
+            ap.UpdateProgressChanged -= Ad_UpdateProgressChanged;
             ap.UpdateCompleted += Ad_UpdateCompleted;
             ap.UpdateProgressChanged += Ad_UpdateProgressChanged;
             _updateProgressForm = new ClickOnceUpdateProgressForm();
