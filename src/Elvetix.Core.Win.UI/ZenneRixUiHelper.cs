@@ -228,7 +228,7 @@ namespace Elvetix.Core.Win.UI
             /// Mutable on purpose: the Theme setter swaps it. The appearances built below read it
             /// at the time they are created.
             /// </summary>
-            public static Color PrimaryColor = Red;
+            public static Color PrimaryColor = Color.FromArgb(233, 65, 53);
             public static readonly Color ContentAreaColor = Color.White;
             #region New Theme
             public static readonly Color Red = Color.FromArgb(233, 65, 53);
