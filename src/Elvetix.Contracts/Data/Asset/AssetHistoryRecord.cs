@@ -445,7 +445,7 @@ namespace Elvetix.Contracts.Data.Asset
             public const string ImageID = "ImageID";
             public const string ManifestID = "ManifestID";
             public const string HistoryVars = "HistoryVars";
-            public const string OriginalAssetID = "OriginalAssetID";
+            public const string OriginalAssetID = "OriginalAssetId";
         }
     }
 }
