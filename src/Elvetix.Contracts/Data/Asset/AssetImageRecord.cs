@@ -3,13 +3,15 @@ using System.Runtime.Serialization;
 namespace Elvetix.Contracts.Data.Asset
 {
     /// <summary>
-    /// Neither property carries [DataMember], so DataContractSerializer writes this type with no
-    /// members.
+    /// Both properties carry [DataMember], so DataContractSerializer writes the id and the image
+    /// bytes.
     /// </summary>
     [DataContract]
     public class AssetImageRecord
     {
+        [DataMember]
         public string Id { get; set; }
+        [DataMember]
         public byte[] Data { get; set; }
     }
 }
