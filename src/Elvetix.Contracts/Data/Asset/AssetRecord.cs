@@ -17,9 +17,10 @@ namespace Elvetix.Contracts.Data.Asset
         #region Private Fields
 
         /// <summary>
-        /// Not a data member itself; it travels only through the ID property's DataMember-less
-        /// DataColumn mapping and the binary clone.
+        /// A data member on the field, so the ID setter is not run on deserialization; it also
+        /// travels through the ID property's DataColumn mapping and the binary clone.
         /// </summary>
+        [DataMember(Name = "ID")]
         internal int _id;
         internal string _assetID;
         [DataMember(Name = "CurrentDate")]
