@@ -329,6 +329,15 @@ namespace Elvetix.Contracts.Data.Carrier
             }
 
 
+            if (x.IsAnyLocation && y.IsAnyLocation)
+            {
+                if (IsSubset(x.Value, y.Value) || HasOverlap(x.Value, y.Value))
+                {
+                    return CarrierRelConflictReason.ServicePatternIsSubset;
+                }
+                return CarrierRelConflictReason.None;
+            }
+
             // Interval tests on each pattern's Start..End. Whole containment is checked before
             // partial overlap.
             bool bIsXInY = (x.Start.Value >= y.Start.Value && x.Start.Value <= y.End.Value);
@@ -367,11 +376,11 @@ namespace Elvetix.Contracts.Data.Carrier
             }
             else if (bIsXInY)
             {
-                int length = x.Start.Value - y.End.Value + 1;
+                int length = y.End.Value - x.Start.Value;
                 string tail = x.Value.Substring(
                                         0, length);
 
-                if (y.Value.EndsWith(tail, StringComparison.OrdinalIgnoreCase))
+                if (length > 0 && y.Value.EndsWith(tail, StringComparison.OrdinalIgnoreCase))
                 {
                     return CarrierRelConflictReason.ServicePatternsNotMutuallyExclusive;
                 }
@@ -382,10 +391,10 @@ namespace Elvetix.Contracts.Data.Carrier
             }
             else if (bIsXEndInY)
             {
-                int head_length = x.End.Value - y.Start.Value + 1;
+                int head_length = x.End.Value - y.Start.Value;
 
                 var tail = x.Value.Substring(x.ValueLength - head_length, head_length);
-                if (y.Value.StartsWith(tail, StringComparison.OrdinalIgnoreCase))
+                if (head_length > 0 && y.Value.StartsWith(tail, StringComparison.OrdinalIgnoreCase))
                 {
                     return CarrierRelConflictReason.ServicePatternsNotMutuallyExclusive;
                 }
