@@ -302,13 +302,18 @@ namespace Elvetix.Contracts.Data.Carrier
                 return string.Empty;
             }
 
+            if (!IsValidTruncation)
+            {
+                return value;
+            }
+
             // With 1-based inclusive bounds, Start 3 and End 5 give index 2 and length 3.
             int length = End.Value - Start.Value + 1;
             int index = Start.Value - 1;
 
-            // An ID of any size may be shorter than Start, and such an ID becomes empty instead of
+            // A trimmed ID may be shorter than Start, and such an ID becomes empty instead of
             // throwing.
-            if (Relationship.IsAnyIdSize && index >= value.Length)
+            if (index >= value.Length)
             {
                 return string.Empty;
             }
