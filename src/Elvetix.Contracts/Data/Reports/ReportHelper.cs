@@ -1,4 +1,5 @@
 using System;
+using System.Globalization;
 
 namespace Elvetix.Contracts.Data.Reports
 {
@@ -125,9 +126,9 @@ namespace Elvetix.Contracts.Data.Reports
                     // throw OverflowException.
                     return Convert.ToInt32(value).ToString();
                 case ReportParameterValueType.Float:
-                    // Uses the current culture, so 1.5 prints as "1,5" under a culture with a
-                    // comma decimal separator.
-                    return Convert.ToSingle(value).ToString();
+                    // Uses the invariant culture, so 1.5 prints as "1.5" under any culture,
+                    // including one with a comma decimal separator.
+                    return Convert.ToDouble(value).ToString("R", CultureInfo.InvariantCulture);
                 default:
                     // Always return the value as a string, and let the host sort out type conversions
                     return Convert.ToString(value);
