@@ -30,7 +30,7 @@ namespace Elvetix.Contracts.Data.Search
                 Value = searchClause.Value;
             }
             
-            // ColumnFilter is not copied, so a copy always has it set to false.
+            ColumnFilter = searchClause.ColumnFilter;
             ComparisonType = searchClause.ComparisonType;
             LogicalOperator = searchClause.LogicalOperator;
         }
