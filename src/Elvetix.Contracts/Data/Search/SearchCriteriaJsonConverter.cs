@@ -30,6 +30,8 @@ namespace Elvetix.Contracts.Data.Search
     public override Object ReadJson(Newtonsoft.Json.JsonReader reader, Type objectType, Object existingValue, JsonSerializer serializer)
     {
       // The whole token is read first so $type can be found wherever it appears in the object.
+      if (reader.TokenType == JsonToken.Null)
+        return null;
       JToken tObject = JToken.ReadFrom(reader);
       String strSearchCriteriaType = null;
       if (tObject["$type"] != null)
