@@ -20,9 +20,10 @@ namespace Elvetix.Contracts.Services
         string Login();
 
         /// <summary>
-        /// Without OperationContract this member is not exposed by the WCF contract, so clients
-        /// generated from it cannot call it and the fault contracts have no effect.
+        /// This member is exposed by the WCF contract, so clients generated from it can call it
+        /// and receive the declared faults.
         /// </summary>
+        [OperationContract]
         [FaultContract(typeof(ServerAuthenticationException))]
         [FaultContract(typeof(ServerAuthorizationException))]
         [FaultContract(typeof(ZenneRixLicenseException))]

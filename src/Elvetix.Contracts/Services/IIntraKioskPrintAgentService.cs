@@ -18,8 +18,8 @@ namespace Elvetix.Contracts.Services
         string Login();
 
         /// <summary>
-        /// Unlike the e-mail service, TestConnection here is an operation contract, and neither it
-        /// nor Login declares LocalRequestException.
+        /// As in the e-mail service, TestConnection here is an operation contract, but unlike there
+        /// neither it nor Login declares LocalRequestException.
         /// </summary>
         [OperationContract]
         [FaultContract(typeof(ServerAuthenticationException))]
