@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.IO;
+using System.Globalization;
 using System.Net;
 using System.Text.RegularExpressions;
 
@@ -141,7 +142,7 @@ namespace TalriTia.Core.Net
                 FtpWebRequest ftp = CreateFtpRequest( request, WebRequestMethods.Ftp.DownloadFile );
 
                 // Save file from FTP to local file system
-                FileStream outStream = File.OpenWrite( destinationFilepath );
+                FileStream outStream = File.Create( destinationFilepath );
 
                 // Download file
                 WebResponse response = ftp.GetResponse( );
@@ -200,7 +201,7 @@ namespace TalriTia.Core.Net
             string[] dataRecords = datastring.Split( '\n' );
 
             // The style is guessed once from the first recognizable line and applied to every
-            // line. Unknown yields an empty array.
+            // line but a Unix summary line such as "total 12". Unknown yields an empty array.
             FileListStyle thisRecordStyle = GuessFileListStyle( dataRecords );
 
             foreach ( string s in dataRecords )
@@ -210,6 +211,9 @@ namespace TalriTia.Core.Net
 
                 // Blank lines, such as the one after the final newline, are skipped.
                 if ( s == "" )
+                    continue;
+
+                if ( thisRecordStyle == FileListStyle.UnixStyle && s.StartsWith( "total " ) )
                     continue;
 
                 FtpFileStruct oneFtpFileStruct;
@@ -249,9 +253,8 @@ namespace TalriTia.Core.Net
             processstr = processstr.Substring( 8, processstr.Length - 8 ).Trim( );
             string timeStr = processstr.Substring( 0, 7 );
             processstr = processstr.Substring( 7, processstr.Length - 7 ).Trim( );
-            // DateTime.Parse uses the current culture, so that culture decides the order of month
-            // and day.
-            f.CreateTime = DateTime.Parse( dateStr + " " + timeStr );
+            // DateTime.Parse uses the invariant culture, so the month comes before the day.
+            f.CreateTime = DateTime.Parse( dateStr + " " + timeStr, CultureInfo.InvariantCulture );
             if ( processstr.Substring( 0, 5 ) == "<DIR>" )
             {
                 f.IsDirectory = true;
@@ -261,7 +264,7 @@ namespace TalriTia.Core.Net
             {
                 // For files, the remainder is size then name, so element 1 is taken. For example,
                 // "1024 a.txt" gives "a.txt".
-                string[] strremaining = processstr.Split( new[] { ' ' }, StringSplitOptions.RemoveEmptyEntries );
+                string[] strremaining = processstr.Split( new[] { ' ' }, 2, StringSplitOptions.RemoveEmptyEntries );
 
                 processstr = strremaining[ 1 ].Trim( );
                 f.IsDirectory = false;
@@ -318,7 +321,7 @@ namespace TalriTia.Core.Net
             _cutSubstringFromStringWithTrim( ref processstr, ' ', 0 );   //skip one part
             // Searching from index 8 skips the spaces inside the date, so "Jan 10 12:00 docs"
             // yields "Jan 10 12:00", leaving "docs" as the name.
-            f.CreateTime = DateTime.Parse( _cutSubstringFromStringWithTrim( ref processstr, ' ', 8 ) );
+            f.CreateTime = DateTime.Parse( _cutSubstringFromStringWithTrim( ref processstr, ' ', 8 ), CultureInfo.InvariantCulture );
             f.Name = processstr;    //Rest of the part is name
             return f;
         }

@@ -45,6 +45,9 @@ namespace Elvetix.Tests.TalriTiaCore
                 string download = Path.Combine(local, "copy.bin");
                 client.DownloadFile("docs/report.bin", download);
                 Assert.Equal(data, File.ReadAllBytes(download));
+                File.WriteAllBytes(download, new byte[data.Length + 5000]);
+                client.DownloadFile("docs/report.bin", download);
+                Assert.Equal(data, File.ReadAllBytes(download));
 
                 Assert.Equal(FileListStyle.WindowsStyle, FtpClient.GuessFileListStyle(new[] { "", "12-31-20  11:05AM       <DIR>          docs" }));
                 Assert.Equal(FileListStyle.Unknown, FtpClient.GuessFileListStyle(new[] { "total 0" }));
