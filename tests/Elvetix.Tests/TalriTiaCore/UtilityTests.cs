@@ -30,6 +30,15 @@ namespace Elvetix.Tests.TalriTiaCore
             var decrypted = new MemoryStream();
             CryptoHelper.DecryptSymmetricToStream(new MemoryStream(cipher), "AES", key, iv).CopyTo(decrypted);
             Assert.Equal(plain, decrypted.ToArray());
+
+            byte[] givenIV = (byte[])iv.Clone();
+            givenIV[0] ^= 0xFF;
+            byte[] passedIV = givenIV;
+            var cipherWithGivenIV = new MemoryStream();
+            CryptoHelper.EncryptSymmetricToStream(new MemoryStream(plain), "AES", key, ref passedIV).CopyTo(cipherWithGivenIV);
+            var decryptedWithGivenIV = new MemoryStream();
+            CryptoHelper.DecryptSymmetricToStream(new MemoryStream(cipherWithGivenIV.ToArray()), "AES", key, givenIV).CopyTo(decryptedWithGivenIV);
+            Assert.Equal(plain, decryptedWithGivenIV.ToArray());
             Assert.Equal("900150983CD24FB0D6963F7D28E17F72", CryptoHelper.GenerateMD5("abc"));
         }
 

@@ -121,6 +121,8 @@ namespace TalriTia.Core.Security.Cryptography
                 encryptionSymmetric.GenerateIV( );
                 encryptionIV = encryptionSymmetric.IV;
             }
+            else
+                encryptionSymmetric.IV = encryptionIV;
 
             CryptoStream symmetricEncryptedStream = new CryptoStream( outputMS, encryptionSymmetric.CreateEncryptor( ), CryptoStreamMode.Write );
             StreamHelper.WriteToStream( inStream, symmetricEncryptedStream, 1000 );
