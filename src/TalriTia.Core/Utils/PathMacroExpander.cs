@@ -107,7 +107,9 @@ namespace TalriTia.Core.Utils
 					strToMatch = pair.Key;
 				}
 
-				if (path.IndexOf(strToMatch) >= 0)
+				if (strToMatch.Length > 0 &&
+					(pair.Value == null || pair.Value.IndexOf(strToMatch) == -1) &&
+					path.IndexOf(strToMatch) >= 0)
 				{
 					return new KeyValuePairObject<string, string>(strToMatch, pair.Value);
 				}
