@@ -1,5 +1,6 @@
 using System;
 using System.Linq;
+using System.Net;
 
 namespace TalriTia.Core.Web.RssReader
 {
@@ -22,21 +23,21 @@ namespace TalriTia.Core.Web.RssReader
 		public string GetHtmlContents(RssFeed Feed, string Template, string ItemPrefix, string ItemSuffix)
 		{
 			string tmp = Template;
-			tmp = tmp.Replace("%Title%", Feed.Title);
-			tmp = tmp.Replace("%Description%", Feed.Description);
-			tmp = tmp.Replace("%Link%", Feed.Link);
-			tmp = tmp.Replace("%Language%", Feed.Language);
-			tmp = tmp.Replace("%Copyright%", Feed.Copyright);
-			tmp = tmp.Replace("%Webmaster%", Feed.Webmaster);
-			tmp = tmp.Replace("%PubDate%", Feed.PubDate);
-			tmp = tmp.Replace("%LastBuildDate%", Feed.LastBuildDate);
-			tmp = tmp.Replace("%Category%", Feed.Category);
-			tmp = tmp.Replace("%Generator%", Feed.Generator);
-			tmp = tmp.Replace("%Ttl%", Feed.Ttl);
-			tmp = tmp.Replace("%Rating%", Feed.Rating);
-			tmp = tmp.Replace("%Skiphours%", Feed.Skiphours);
-			tmp = tmp.Replace("%Skipdays%", Feed.Skipdays);
-			tmp = tmp.Replace("%ManagingEditor%", Feed.ManagingEditor);
+			tmp = tmp.Replace("%Title%", WebUtility.HtmlEncode(Feed.Title));
+			tmp = tmp.Replace("%Description%", WebUtility.HtmlEncode(Feed.Description));
+			tmp = tmp.Replace("%Link%", WebUtility.HtmlEncode(Feed.Link));
+			tmp = tmp.Replace("%Language%", WebUtility.HtmlEncode(Feed.Language));
+			tmp = tmp.Replace("%Copyright%", WebUtility.HtmlEncode(Feed.Copyright));
+			tmp = tmp.Replace("%Webmaster%", WebUtility.HtmlEncode(Feed.Webmaster));
+			tmp = tmp.Replace("%PubDate%", WebUtility.HtmlEncode(Feed.PubDate));
+			tmp = tmp.Replace("%LastBuildDate%", WebUtility.HtmlEncode(Feed.LastBuildDate));
+			tmp = tmp.Replace("%Category%", WebUtility.HtmlEncode(Feed.Category));
+			tmp = tmp.Replace("%Generator%", WebUtility.HtmlEncode(Feed.Generator));
+			tmp = tmp.Replace("%Ttl%", WebUtility.HtmlEncode(Feed.Ttl));
+			tmp = tmp.Replace("%Rating%", WebUtility.HtmlEncode(Feed.Rating));
+			tmp = tmp.Replace("%Skiphours%", WebUtility.HtmlEncode(Feed.Skiphours));
+			tmp = tmp.Replace("%Skipdays%", WebUtility.HtmlEncode(Feed.Skipdays));
+			tmp = tmp.Replace("%ManagingEditor%", WebUtility.HtmlEncode(Feed.ManagingEditor));
 
 			string htmlItems = "";
 			string itemPrefix = "";
@@ -52,26 +53,26 @@ namespace TalriTia.Core.Web.RssReader
 				itemPrefix = ItemPrefix;
 
 				//Process fields
-				itemPrefix = itemPrefix.Replace("%Title%", Feed.Items[i].Title);
-				itemPrefix = itemPrefix.Replace("%Description%", Feed.Items[i].Description);
-				itemPrefix = itemPrefix.Replace("%Link%", Feed.Items[i].Link);
-				itemPrefix = itemPrefix.Replace("%Author%", Feed.Items[i].Author);
-				itemPrefix = itemPrefix.Replace("%Comments%", Feed.Items[i].Comments);
-				itemPrefix = itemPrefix.Replace("%Pubdate%", Feed.Items[i].Pubdate);
-				itemPrefix = itemPrefix.Replace("%Guid%", Feed.Items[i].Guid);
+				itemPrefix = itemPrefix.Replace("%Title%", WebUtility.HtmlEncode(Feed.Items[i].Title));
+				itemPrefix = itemPrefix.Replace("%Description%", WebUtility.HtmlEncode(Feed.Items[i].Description));
+				itemPrefix = itemPrefix.Replace("%Link%", WebUtility.HtmlEncode(Feed.Items[i].Link));
+				itemPrefix = itemPrefix.Replace("%Author%", WebUtility.HtmlEncode(Feed.Items[i].Author));
+				itemPrefix = itemPrefix.Replace("%Comments%", WebUtility.HtmlEncode(Feed.Items[i].Comments));
+				itemPrefix = itemPrefix.Replace("%Pubdate%", WebUtility.HtmlEncode(Feed.Items[i].Pubdate));
+				itemPrefix = itemPrefix.Replace("%Guid%", WebUtility.HtmlEncode(Feed.Items[i].Guid));
 
 				htmlItems += itemPrefix;
 
 				itemPrefix = ItemSuffix;
 
 				//Process fields!
-				itemPrefix = itemPrefix.Replace("%Title%", Feed.Items[i].Title);
-				itemPrefix = itemPrefix.Replace("%Description%", Feed.Items[i].Description);
-				itemPrefix = itemPrefix.Replace("%Link%", Feed.Items[i].Link);
-				itemPrefix = itemPrefix.Replace("%Author%", Feed.Items[i].Author);
-				itemPrefix = itemPrefix.Replace("%Comments%", Feed.Items[i].Comments);
-				itemPrefix = itemPrefix.Replace("%Pubdate%", Feed.Items[i].Pubdate);
-				itemPrefix = itemPrefix.Replace("%Guid%", Feed.Items[i].Guid);
+				itemPrefix = itemPrefix.Replace("%Title%", WebUtility.HtmlEncode(Feed.Items[i].Title));
+				itemPrefix = itemPrefix.Replace("%Description%", WebUtility.HtmlEncode(Feed.Items[i].Description));
+				itemPrefix = itemPrefix.Replace("%Link%", WebUtility.HtmlEncode(Feed.Items[i].Link));
+				itemPrefix = itemPrefix.Replace("%Author%", WebUtility.HtmlEncode(Feed.Items[i].Author));
+				itemPrefix = itemPrefix.Replace("%Comments%", WebUtility.HtmlEncode(Feed.Items[i].Comments));
+				itemPrefix = itemPrefix.Replace("%Pubdate%", WebUtility.HtmlEncode(Feed.Items[i].Pubdate));
+				itemPrefix = itemPrefix.Replace("%Guid%", WebUtility.HtmlEncode(Feed.Items[i].Guid));
 
 				htmlItems += itemPrefix;
 			}
