@@ -50,7 +50,7 @@ namespace TalriTia.Core.Web.Services
 		// Receive the initializer returned by GetInitializer.
 		public override void Initialize(object initializer)
 		{
-			CompressionSoapExtensionAttribute attrib = (CompressionSoapExtensionAttribute)initializer;
+			CompressionSoapExtensionAttribute attrib = initializer as CompressionSoapExtensionAttribute;
 		}
 
 		// Compress the outgoing message after it has been serialized and
