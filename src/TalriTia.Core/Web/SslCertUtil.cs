@@ -124,7 +124,7 @@ namespace TalriTia.Core.Web
 
 		private bool CertValidator(object sender, X509Certificate certificate, X509Chain chain, SslPolicyErrors sslPolicyErrors)
 		{
-			int iCertIndex = 0; // root cert starts with an index of 1
+			int iCertIndex = 0; // leaf cert starts with an index of 1
 			int iChainCount = chain.ChainElements.Count;
 			
 			// create directory where the certificates will be saved
@@ -166,7 +166,7 @@ namespace TalriTia.Core.Web
 
 					xw.WriteCertificate(CertificateType.Root, subj);
 				}
-				else if (iLevelsUp == 1)
+				else if (iCertIndex == 1)
 				{
 					OnCertificateRetrieved(subj, CertificateType.Leaf);
 
