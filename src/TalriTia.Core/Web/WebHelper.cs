@@ -32,7 +32,11 @@ namespace TalriTia.Core.Web
 			HttpWebRequest req = (HttpWebRequest)WebRequest.Create(url);
 			req.Method = "GET";
 			HttpWebResponse iResponse = (HttpWebResponse)req.GetResponse();
-			Bitmap bmp = new Bitmap(iResponse.GetResponseStream());
+			Bitmap bmp;
+			using (Bitmap src = new Bitmap(iResponse.GetResponseStream()))
+			{
+				bmp = new Bitmap(src);
+			}
 			iResponse.Close();
 
 			return bmp;
