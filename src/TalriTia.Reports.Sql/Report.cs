@@ -112,7 +112,9 @@ namespace TalriTia.Reports.Sql
 		/// <param name="reportData">report data</param>
 		public static Report LoadReport(byte[] reportData)
 		{
-			return LoadLocalReport(new LocalReport(), reportData);
+			Report report = LoadLocalReport(new LocalReport(), reportData);
+			report.IsLocalReportOwnedByMe = true;
+			return report;
 		}
 
 		#endregion
@@ -172,7 +174,14 @@ namespace TalriTia.Reports.Sql
 		/// <param name="reader">a TextReader containing report definition data</param>
 		public void LoadReportDefinition(TextReader reader)
 		{
-			LocalReport.LoadReportDefinition(reader);
+			string definition = reader.ReadToEnd();
+			LocalReport.LoadReportDefinition(new StringReader(definition));
+
+			ReportDocument = new XmlDocument();
+			ReportDocument.XmlResolver = null;
+			ReportDocument.LoadXml(definition);
+
+			Init();
 		}
 
 		/// <summary>
@@ -1020,7 +1029,7 @@ namespace TalriTia.Reports.Sql
 
 		public void Render(ref ReportExportFormatType exportFormat, string filepath)
 		{
-			using (FileStream stream = File.OpenWrite(filepath))
+			using (FileStream stream = File.Create(filepath))
 			{
 				Render(ref exportFormat, stream);
 			}
@@ -1051,12 +1060,18 @@ namespace TalriTia.Reports.Sql
 
 					case ReportExportFormatType.PeopleSoft:
 						RenderPeopleSoftDataFile(stream);
-						stream.Flush();
+						if (stream.CanWrite)
+						{
+							stream.Flush();
+						}
 						return;
 
 					case ReportExportFormatType.Csv:
 						RenderCsvDataFile(stream);
-						stream.Flush();
+						if (stream.CanWrite)
+						{
+							stream.Flush();
+						}
 						return;
 
 					default:
