@@ -126,15 +126,20 @@ namespace TalriTia.Reports.Sql
 				object output = null;
 				if (this.UseSeparateAppDomain)
 				{
-					CreateAppDomain();
+					try
+					{
+						CreateAppDomain();
 
-					string name = typeof(RemoteLoaderFactory).FullName;
-					RemoteLoaderFactory factory = (RemoteLoaderFactory)ExecutionAppDomain.CreateInstanceFrom(RemoteLoaderDllPath, name).Unwrap();
+						string name = typeof(RemoteLoaderFactory).FullName;
+						RemoteLoaderFactory factory = (RemoteLoaderFactory)ExecutionAppDomain.CreateInstanceFrom(RemoteLoaderDllPath, name).Unwrap();
 
-					IExpression evaluator = factory.Create(OutputAssemblyPath, CLASS_NAME, null);
-					output = evaluator.Execute();
-
-					UnloadAppDomain();
+						IExpression evaluator = factory.Create(OutputAssemblyPath, CLASS_NAME, null);
+						output = evaluator.Execute();
+					}
+					finally
+					{
+						UnloadAppDomain();
+					}
 				}
 				else
 				{
@@ -330,18 +335,18 @@ namespace TalriTia.Reports.Sql
 							}
 							case ParameterDataType.DateTime:
 							{
-								replacementText = "DateTimeOffset.Parse(\"" + value + "\")";
+								replacementText = "DateTimeOffset.Parse(\"" + value?.Replace("\"", "\"\"") + "\")";
 								break;
 							}
 							case ParameterDataType.Boolean:
 							case ParameterDataType.Float:
 							{
-								replacementText = value.ToString();
+								replacementText = value ?? VB_NULL;
 								break;
 							}
 							case ParameterDataType.Integer:
 							{
-								replacementText = value.ToString();
+								replacementText = value ?? VB_NULL;
 								break;
 							}
 						}
