@@ -121,7 +121,20 @@ namespace TalriTia.Reports.Sql
 							}
 							case ParameterDataType.Integer:
 							{
-								value = FormatSqlNumber(value);
+								if (sParam.MultiValue && sParam.Values.Count > 1)
+								{
+									value = "";
+									for (int i = 0; i < sParam.Values.Count; i++)
+									{
+										value = value + FormatSqlNumber(sParam.Values[i]);
+										if (i < sParam.Values.Count - 1)
+											value += ",";
+									}
+								}
+								else
+								{
+									value = FormatSqlNumber(value);
+								}
 								break;
 							}
 							case ParameterDataType.DateTime:
@@ -131,11 +144,15 @@ namespace TalriTia.Reports.Sql
 									DateTime sDT = DateTime.Parse(sParam.Values[0]);
 									value = "CAST('" + Utils.DateTimeToSqlString(sDT) + "' AS DATETIME)";
 								}
+								else
+								{
+									value = "NULL";
+								}
 								break;
 							}
 						}
 
-						result = result.Replace(queryParameter.Name, value);
+						result = Regex.Replace(result, Regex.Escape(queryParameter.Name) + @"(?!\w)", m => value);
 					}
 				}
 				else
@@ -153,19 +170,19 @@ namespace TalriTia.Reports.Sql
 						object value = engine.Execute(reportParameters, expression);
 						if (value == null)
 						{
-							result = result.Replace(queryParameter.Name, "NULL");
+							result = Regex.Replace(result, Regex.Escape(queryParameter.Name) + @"(?!\w)", m => "NULL");
 						}
 						else if (value is string)
 						{
-							result = result.Replace(queryParameter.Name, "'" + EscapeSqlString((string)value) + "'");
+							result = Regex.Replace(result, Regex.Escape(queryParameter.Name) + @"(?!\w)", m => "'" + EscapeSqlString((string)value) + "'");
 						}
 						else if (value is DateTime)
 						{
-							result = result.Replace(queryParameter.Name, "'" + Utils.DateTimeToSqlString((DateTime)value) + "'");
+							result = Regex.Replace(result, Regex.Escape(queryParameter.Name) + @"(?!\w)", m => "'" + Utils.DateTimeToSqlString((DateTime)value) + "'");
 						}
 						else if (Utils.IsNumericType(value.GetType()))
 						{
-							result = result.Replace(queryParameter.Name, Convert.ToString(value));
+							result = Regex.Replace(result, Regex.Escape(queryParameter.Name) + @"(?!\w)", m => Convert.ToString(value, CultureInfo.InvariantCulture));
 						}
 					}
 				}
@@ -185,7 +202,7 @@ namespace TalriTia.Reports.Sql
 		private static string FormatSqlNumber(string text)
 		{
 			if (text == null)
-				return null;
+				return "NULL";
 			double number;
 			if (!double.TryParse(text, NumberStyles.Float, CultureInfo.InvariantCulture, out number) || double.IsNaN(number) || double.IsInfinity(number))
 				throw new FormatException("Report parameter value is not a valid number.");

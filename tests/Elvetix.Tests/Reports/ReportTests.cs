@@ -93,6 +93,32 @@ namespace Elvetix.Tests.Reports
         }
 
         [Fact]
+        public void BuildsTheQueryWithEveryValueOfAMultiValueIntegerAndParametersSharingAPrefix()
+        {
+            string rdl = Rdl(
+                "<ReportParameter Name=\"Id\"><DataType>Integer</DataType><MultiValue>true</MultiValue><Prompt>Ids</Prompt></ReportParameter>" +
+                "<ReportParameter Name=\"Id2\"><DataType>Integer</DataType><Prompt>Kind</Prompt></ReportParameter>",
+                DataSet("Items", "SELECT Id FROM Items WHERE Id IN (@Id) AND Kind = @Id2", "Id", "Id2"),
+                Tablix("ItemsTable", "Items"));
+
+            var queries = new List<string>();
+            using (var report = Report.LoadReport(Encoding.UTF8.GetBytes(rdl)))
+            {
+                report.DataSetRequired = (r, args) => { queries.Add(args.Query); return new DataTable(); };
+                report.SetReportParameters(new[]
+                {
+                    new ReportParameterInputValue { Name = "Id", Values = { "3", "5" } },
+                    new ReportParameterInputValue { Name = "Id2", Values = { "7" } },
+                });
+
+                var format = ReportExportFormatType.Pdf;
+                report.RenderInMemory(ref format);
+
+                Assert.Equal("SELECT Id FROM Items WHERE Id IN (3,5) AND Kind = 7", queries.Last());
+            }
+        }
+
+        [Fact]
         public void LoadsSubreportsAndDrillthroughReportsNextToTheReport()
         {
             string dir = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "reports-" + Guid.NewGuid().ToString("N"))).FullName;
