@@ -44,6 +44,12 @@ namespace Elvetix.Tests.ElvetixCore
             Assert.True(setField.TryTranslateValue(out string value));
             Assert.Equal("ABC/123", value);
             Assert.Equal(11, setField.ID);
+
+            var comparison = Assert.IsType<ComparisonCondition>(setField.Condition);
+            comparison.Not = true;
+            Assert.False(comparison.Evaluate(new ConditionEvaluationContext(setField)));
+            comparison.ComparisonType = ConditionComparisonType.LessThan;
+            Assert.True(comparison.Evaluate(new ConditionEvaluationContext(setField)));
         }
     }
 }

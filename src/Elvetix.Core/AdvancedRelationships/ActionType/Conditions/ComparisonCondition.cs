@@ -85,26 +85,26 @@ namespace Elvetix.Core.AdvancedRelationships.ActionType.Conditions
                 case ConditionComparisonType.GreaterThan: 
                     double temp;
                     if (double.TryParse(left, out temp) && double.TryParse(right, out temp)) {
-                        // The ordering cases return here directly, so Not is never applied to
-                        // them.
-                        return Convert.ToDouble(left) > Convert.ToDouble(right);
+                        // The ordering cases return here directly, so Not is applied in each
+                        // return.
+                        return (Convert.ToDouble(left) > Convert.ToDouble(right)) != this.Not;
                     }
-                    return String.Compare(left, right) > 0;
+                    return (String.Compare(left, right) > 0) != this.Not;
                 case ConditionComparisonType.GreatherThanOrEquals:
                     if (double.TryParse(left, out temp) && double.TryParse(right, out temp)) {
-                        return Convert.ToDouble(left) >= Convert.ToDouble(right);
+                        return (Convert.ToDouble(left) >= Convert.ToDouble(right)) != this.Not;
                     }
-                    return String.Compare(left, right) >= 0;
+                    return (String.Compare(left, right) >= 0) != this.Not;
                 case ConditionComparisonType.LessThan:
                     if (double.TryParse(left, out temp) && double.TryParse(right, out temp)) {
-                        return Convert.ToDouble(left) < Convert.ToDouble(right);
+                        return (Convert.ToDouble(left) < Convert.ToDouble(right)) != this.Not;
                     }
-                    return String.Compare(left, right) < 0;
+                    return (String.Compare(left, right) < 0) != this.Not;
                 case ConditionComparisonType.LessThanOrEquals:
                     if (double.TryParse(left, out temp) && double.TryParse(right, out temp)) {
-                        return Convert.ToDouble(left) <= Convert.ToDouble(right);
+                        return (Convert.ToDouble(left) <= Convert.ToDouble(right)) != this.Not;
                     }
-                    return String.Compare(left, right) <= 0;
+                    return (String.Compare(left, right) <= 0) != this.Not;
                 default:
                     throw new NotImplementedException("Condition Comparison Type: " + this.ComparisonType.ToString() + " not supported.");
             }
