@@ -140,7 +140,7 @@ namespace Elvetix.Core.AdvancedRelationships.ActionType.Lockers.MyPup {
 
         /// <summary>
         /// Kept as a string even though the name suggests a flag. The setter stores
-        /// value.ToString(), so a null value throws there.
+        /// the value as given, like the other string settings.
         /// </summary>
         [SerializableProperty]
         public string AllowLargerLockers {
@@ -148,7 +148,7 @@ namespace Elvetix.Core.AdvancedRelationships.ActionType.Lockers.MyPup {
                 return GetProperty("AllowLargerLockers");
             }
             set {
-                SetProperty("AllowLargerLockers", value.ToString());
+                SetProperty("AllowLargerLockers", value);
             }
         }
     }
