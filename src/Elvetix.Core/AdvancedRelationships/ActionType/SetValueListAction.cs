@@ -20,7 +20,7 @@ namespace Elvetix.Core.AdvancedRelationships.ActionType
             set { SetProperty("Field", value); }
         }
         /// <summary>
-        /// Null when unset; stored text that is not a number throws in Convert.ToInt32.
+        /// Null when unset or empty; other stored text that is not a number throws in Convert.ToInt32.
         /// </summary>
         [SerializableProperty]
         public int? ValueListId
@@ -28,11 +28,10 @@ namespace Elvetix.Core.AdvancedRelationships.ActionType
             get
             {
                 var res = GetProperty("ValueListId", null);
-                if (res == null) return null;
+                if (string.IsNullOrEmpty(res)) return null;
                 return Convert.ToInt32(res);
             }
-            // A null value is stored as an empty string, which is not null, so the getter then
-            // runs Convert.ToInt32 on "".
+            // A null value is stored as an empty string, which the getter reads back as null.
             set { SetProperty("ValueListId", value.ToString()); }
         }
         [SerializableProperty]
