@@ -37,7 +37,7 @@ namespace Elvetix.Core.AdvancedRelationships.ActionType
 
             foreach (KeyValuePair<AssetField, string> kvp in hshFieldValues)
             {
-                strFieldValues += kvp.Key.ToString() + "=" + kvp.Value + ";";
+                strFieldValues += kvp.Key.ToString() + "=" + (kvp.Value ?? "").Replace(";", "\\;") + ";";
             }
 
             string assetStringPart1 = strFieldValues;
