@@ -24,6 +24,7 @@ namespace Elvetix.Core.AdvancedRelationships.Desktop
 
             foreach (DataRow dr in dtRelation.Rows)
             {
+                if (dr.RowState == DataRowState.Deleted) { continue; }
                 RelationID = Convert.ToInt32(dr["RelationID"]);
                 AdvancedRelationshipDesktop adRel = GetAdvancedRelationship(dsAdvRelsDesktop, RelationID);
                 if (adRel == null)
