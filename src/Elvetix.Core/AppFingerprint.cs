@@ -23,6 +23,11 @@ namespace Elvetix.Core
 			{
 				SemanticVersion = new Version(matchVersion.Groups["version"].Value);
 			}
+			else
+			{
+				Match matchPlainVersion = Regex.Match(versionInfo, @"^\s*(?<version>\d+(\.\d+){1,3})");
+				SemanticVersion = matchPlainVersion.Success ? new Version(matchPlainVersion.Groups["version"].Value) : new Version();
+			}
 
 			Match matchBranch = Regex.Match(versionInfo, @"Branch:\s*(?<branch>.+?)(;|$)", RegexOptions.IgnoreCase);
 			if (matchBranch.Success)
