@@ -2,6 +2,7 @@ using Elvetix.Core.Lexer;
 using Elvetix.Core.Utilities;
 using System;
 using System.Collections.Generic;
+using System.Globalization;
 using System.Xml;
 
 namespace Elvetix.Core.Configuration.Descriptions
@@ -385,10 +386,10 @@ namespace Elvetix.Core.Configuration.Descriptions
 			NumericRangeType numericRangeType = new NumericRangeType();
 
 			// mimnimum
-			numericRangeType.MinValue = Convert.ToDouble(tempNode.Attributes["min"].Value);
+			numericRangeType.MinValue = Convert.ToDouble(tempNode.Attributes["min"].Value, CultureInfo.InvariantCulture);
 
 			// maximum
-			numericRangeType.MaxValue = Convert.ToDouble(tempNode.Attributes["max"].Value);
+			numericRangeType.MaxValue = Convert.ToDouble(tempNode.Attributes["max"].Value, CultureInfo.InvariantCulture);
 
 			// value type
 			XmlAttribute attribute = tempNode.Attributes["valueType"];
@@ -398,7 +399,7 @@ namespace Elvetix.Core.Configuration.Descriptions
 			// increment
 			attribute = tempNode.Attributes["increment"];
 			if (attribute != null)
-				numericRangeType.Increment = Convert.ToDouble(attribute.Value);
+				numericRangeType.Increment = Convert.ToDouble(attribute.Value, CultureInfo.InvariantCulture);
 
 			return numericRangeType;
 		}
