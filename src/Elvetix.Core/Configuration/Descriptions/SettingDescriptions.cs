@@ -173,7 +173,7 @@ namespace Elvetix.Core.Configuration.Descriptions
         public bool AllowBlankEntry
         {
             get { return _bAllowBlankEntry; }
-            internal set { _bAllowBlankEntry = false; }
+            internal set { _bAllowBlankEntry = value; }
         }
 
         private int _maxItems;
