@@ -44,6 +44,7 @@ namespace Elvetix.Core.Configuration.Providers
 					using (XmlWriter writer = XmlWriter.Create(ms, settings))
 					{						
 						xsl.Transform(doc, writer);
+						writer.Flush();
 
 						// write the contents to the file					
 						File.WriteAllBytes(configFilePath, ms.ToArray());
