@@ -16,6 +16,8 @@ namespace Elvetix.Tests.ElvetixCore
             dt.Columns.Add("ProfileID", typeof(int));
             dt.Rows.Add("Main.Carrier.Enabled", "True", null, 1);
             dt.Rows.Add("Sort.Mode", "1", null, 1);
+            dt.Rows.Add("Sort.DefaultValue.ItemVar", "first", 1, 1);
+            dt.Rows.Add("Sort.DefaultValue.ItemVar", "second", 2, 1);
 
             var settings = new ClientSettings(1, dt);
             Assert.True(settings.Main.CarrierEnabled);
@@ -26,6 +28,12 @@ namespace Elvetix.Tests.ElvetixCore
             settings.Save();
 
             Assert.Equal("0", dt.Select("Client_Setting = 'Sort.Mode'")[0]["Client_Value"]);
+
+            settings.Sort.SetDefaultItemVarValue(1, "changed");
+            settings.Save();
+
+            Assert.Equal("changed", dt.Select("Client_Setting = 'Sort.DefaultValue.ItemVar' AND Setting_VarId = 1")[0]["Client_Value"]);
+            Assert.Equal("second", dt.Select("Client_Setting = 'Sort.DefaultValue.ItemVar' AND Setting_VarId = 2")[0]["Client_Value"]);
         }
     }
 }

@@ -114,6 +114,16 @@ namespace Elvetix.Core.Configuration.Providers {
 			}
 		}
 
+		private int? GetRowVarId(DataRow row)
+		{
+			object varIdObj = row[VarIdColumn];
+			if (varIdObj == null || Convert.IsDBNull(varIdObj))
+			{
+				return null;
+			}
+			return Convert.ToInt32(varIdObj);
+		}
+
 		protected ZenneRixSettingsPropertyValue AddSetting(IntraField<TSettingKeys> key, object initialValue)
 		{
 			var val = this.CreateSetting(key, initialValue);
@@ -300,9 +310,9 @@ namespace Elvetix.Core.Configuration.Providers {
 				{
 					string fieldKey = value.Description.Key;
 
-					// Rows are looked up by key only, so for a key with several var-id rows the
-					// last row is updated regardless of which var id changed.
-					DataRow[] rows = FindDataRow(fieldKey);
+					// Rows are looked up by key and then narrowed to the row whose var id matches
+					// the setting's var id.
+					DataRow[] rows = FindDataRow(fieldKey).Where(r => string.IsNullOrEmpty(VarIdColumn) || GetRowVarId(r) == key.VarId).ToArray();
 					SettingDescription desc = value.Description;
 
 					if (rows.Length > 0)
