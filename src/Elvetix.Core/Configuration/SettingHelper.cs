@@ -212,10 +212,9 @@ namespace Elvetix.Core.Configuration
 
                     if (string.IsNullOrEmpty(txtSettingsList) == false)
                     {
-                        // Add throws if another thread inserted the same key first, and this
-                        // mutates the shared dictionary in place.
-                        _settingsCache.Add(cacheKey, ReadMap(txtSettingsList, "settings", clientTypeString));
-                        return _settingsCache[cacheKey];
+                        // Stored through GetOrAddToCache, which replaces the dictionary as a whole
+                        // copy under the write lock.
+                        return GetOrAddToCache(cacheKey, () => ReadMap(txtSettingsList, "settings", clientTypeString));
                     }
                     else return null;
             }
@@ -301,9 +300,11 @@ namespace Elvetix.Core.Configuration
 
         public static string GetDefaultSetting<T>(string propertyName)
         {
-            // The attribute is read from the type T itself; propertyName is not used, so every
-            // property gets the same default.
-            var defaultAttributes = typeof(T).GetCustomAttributes(typeof(DefaultSettingValueAttribute), true);
+            // The attribute is read from the named property of the type T.
+            var property = typeof(T).GetProperty(propertyName);
+            if (property == null)
+                return null;
+            var defaultAttributes = property.GetCustomAttributes(typeof(DefaultSettingValueAttribute), true);
 
             if (defaultAttributes == null || defaultAttributes.Length == 0)
                 return null;
