@@ -25,7 +25,9 @@ namespace Elvetix.Core.Configuration
                     else
                     {
                         Type elementType = convertToType.GetGenericArguments()[0];
-                        result = Convert.ChangeType(value, elementType);
+                        result = elementType.IsEnum
+                            ? Enum.Parse(elementType, value, true)
+                            : Convert.ChangeType(value, elementType);
                     }
                 }
                 else if (convertToType.IsEnum)
@@ -51,9 +53,8 @@ namespace Elvetix.Core.Configuration
             object resultObject;
             bool converted = TryConvert(typeof(T), value, out resultObject);
 
-            // When T is a value type that is not nullable and conversion failed, this cast of null
-            // throws.
-            result = (T)resultObject;
+            // When conversion failed, result is the default value of T.
+            result = converted ? (T)resultObject : default(T);
             return converted;
         }
 
