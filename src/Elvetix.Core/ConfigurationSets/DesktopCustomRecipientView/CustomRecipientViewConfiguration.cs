@@ -27,15 +27,17 @@ namespace Elvetix.Core.ConfigurationSets.DesktopCustomRecipientView
     }
 
     /// <summary>
-    /// A different type from Intra.Core.ConfigurationSets.QueryInputParameter. Its members have no
+    /// A different type from Intra.Core.ConfigurationSets.QueryInputParameter. Its members carry the
     /// DataMember attribute.
     /// </summary>
     [DataContract]
     [Elvetix.Core.ObjectSerializer.SerializableObject(Version = 1)]
     public class QueryInputParameter
     {
+        [DataMember]
         public string ParameterName { get; set; }
 
+        [DataMember]
         public string ParameterValue { get; set; }
     }
 }
