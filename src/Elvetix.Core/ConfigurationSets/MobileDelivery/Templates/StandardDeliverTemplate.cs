@@ -12,10 +12,11 @@ namespace Elvetix.Core.ConfigurationSets.MobileDelivery.Templates
 FROM    dbo.VIEW_ASSETCURRENT ac
 INNER JOIN  dbo.Status s
     ON  ac.HStatus = s.StatusName
+    AND s.ProfileId = ac.ProfileId
 WHERE   s.HotSyncAction = 1 
         AND ac.ProfileId = @profileid
         AND ac.DestinationId = @clientname";
-            // Unlike the other templates, the join does not filter on ProfileId.
+            // As in the other templates, the join filters on ProfileId.
             this.SummaryViewQuery =
 @"SELECT rd.FullName AS [_Name], g.cnt AS [_Count], g.HStatus AS [Status], rd.RecipVar1, g.DestinationId
 FROM
