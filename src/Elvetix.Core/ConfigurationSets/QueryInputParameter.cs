@@ -58,7 +58,11 @@ namespace Elvetix.Core.ConfigurationSets
                 case SqlDbType.TinyInt:
                     // The invariant culture keeps '.' as the decimal separator whatever the thread
                     // culture is.
-                    return Convert.ToString(this.Value, CultureInfo.InvariantCulture);
+                    string number = Convert.ToString(this.Value, CultureInfo.InvariantCulture);
+                    double parsed;
+                    if (!double.TryParse(number, NumberStyles.Float, CultureInfo.InvariantCulture, out parsed) || double.IsNaN(parsed) || double.IsInfinity(parsed))
+                        throw new ArgumentException("The value must be numeric");
+                    return number;
 
                 case SqlDbType.DateTime:
                 case SqlDbType.Date:
