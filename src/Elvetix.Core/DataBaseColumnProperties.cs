@@ -220,7 +220,7 @@ namespace Elvetix.Core
 
 			columnList = columnList.Trim();
 
-			string pattern = @"(?:\[?(?<TableName>[\w_]+)\.\]?)?\[?(?<ColumnName>(?:\w+\([\w,]*\))|(?:[\w_]+))\]?(?:\s+AS\s+\[?(?<RenamedColumn>[\w_ \#]+)\]?)?(?:\s*,\s*)?";
+			string pattern = @"(?:\[?(?<TableName>[\w_]+)\]?\.)?\[?(?<ColumnName>(?:\w+\([\w,]*\))|(?:[\w_]+))\]?(?:\s+AS\s+\[?(?<RenamedColumn>[\w_ \#]+)\]?)?(?:\s*,\s*)?";
 
 			MatchCollection matches = Regex.Matches(columnList, pattern, RegexOptions.IgnoreCase);
 			List<DataBaseColumnProperties> columnProperties = new List<DataBaseColumnProperties>(matches.Count);
