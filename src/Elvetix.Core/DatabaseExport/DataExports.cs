@@ -162,8 +162,8 @@ namespace Elvetix.Core.DatabaseExport
 			// ItemVars columns that hold its ID.
 			export.ChildTables.Add("ValueLists", new ColumnMap[]
 				{
-					new ColumnMap("ID", "DesktopClientValueListId"),
-					new ColumnMap("ID", "MobileClientVAlueListId"),
+					new ColumnMap("DesktopClientValueListId", "ID"),
+					new ColumnMap("MobileClientVAlueListId", "ID"),
 				});
 			_exports.Add(export.TableName, export);
 
