@@ -289,8 +289,8 @@ namespace Elvetix.Core.HighlightRules
                             case ConditionComparisonOperator.NotContains: return folderName.IndexOf(conditionValue, sc) < 0;
                             case ConditionComparisonOperator.EndsWith: return folderName.EndsWith(conditionValue, sc);
                             case ConditionComparisonOperator.NotEndsWith: return !folderName.EndsWith(conditionValue, sc);
-                            case ConditionComparisonOperator.Like: return RegexLike(folderName);
-                            case ConditionComparisonOperator.NotLike: return !RegexLike(folderName);
+                            case ConditionComparisonOperator.Like: return RegexLike(folderName, conditionValue);
+                            case ConditionComparisonOperator.NotLike: return !RegexLike(folderName, conditionValue);
                             // Ordering on strings is lexical, not numeric: "10" sorts before "9".
                             case ConditionComparisonOperator.GreaterThan: return string.Compare(folderName, conditionValue, sc) > 0;
                             case ConditionComparisonOperator.GreatherThanOrEquals: return string.Compare(folderName, conditionValue, sc) >= 0;
@@ -311,7 +311,12 @@ namespace Elvetix.Core.HighlightRules
         /// </summary>
         private bool RegexLike(string input)
         {
-            string strRegex = Value;
+            return RegexLike(input, Value);
+        }
+
+        private bool RegexLike(string input, string pattern)
+        {
+            string strRegex = pattern;
             strRegex = strRegex.Replace(".", @"\.");
             strRegex = strRegex.Replace("*", ".*");
             RegexOptions rxOptions = RegexOptions.None;
