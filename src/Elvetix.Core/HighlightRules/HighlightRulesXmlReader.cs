@@ -431,6 +431,10 @@ namespace Elvetix.Core.HighlightRules
 				int r = Convert.ToInt32(match.Groups["R"].Value);
 				int g = Convert.ToInt32(match.Groups["G"].Value);
 				int b = Convert.ToInt32(match.Groups["B"].Value);
+				if (r > 255 || g > 255 || b > 255)
+				{
+					return Color.Empty;
+				}
 				return Color.FromArgb(r, g, b);
 			}
 			else
