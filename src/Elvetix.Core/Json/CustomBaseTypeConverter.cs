@@ -71,10 +71,16 @@ namespace Elvetix.Core.Json
                 // this method.
                 serializer.Converters.Remove(this);
 
-                object obj = jt.ToObject(type, serializer);
-
-                // restore this converter, so this can happen again.
-                serializer.Converters.Add(this);
+                object obj;
+                try
+                {
+                    obj = jt.ToObject(type, serializer);
+                }
+                finally
+                {
+                    // restore this converter, so this can happen again.
+                    serializer.Converters.Add(this);
+                }
 
                 return (T)obj;
             }
