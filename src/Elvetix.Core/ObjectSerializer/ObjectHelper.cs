@@ -409,7 +409,7 @@ namespace Elvetix.Core.ObjectSerializer
 
                         // special case
                         // if this is a byte, it will be encoded in base64
-                        if(propType.Equals(typeof(byte[])))
+                        if(propType.Equals(typeof(byte[])) && objValue != null)
                             objValue = Convert.FromBase64String((string) objValue);
                         // special case
                         // if this is a enum, it will be encoded as a string
@@ -417,13 +417,13 @@ namespace Elvetix.Core.ObjectSerializer
                             objValue = Enum.Parse(prop.PropertyType, (string) objValue, true);
 
                         // ask for the custom type through the callback
-                        if(propType.IsAbstract)
-                            propType = resolveObject((int) DeserializeFlags.None, path, dictProperties);
+                        if(propType.IsAbstract && objValue is IDictionary<string,object>)
+                            propType = resolveObject((int) DeserializeFlags.None, path + strKey + "/", (IDictionary<string,object>) objValue);
 
                         // A list property is never replaced; the list its getter returns is
                         // filled. The destination object must therefore create that list itself,
                         // since a null list throws ArgumentNullException.
-                        if(typeof(IList).IsAssignableFrom(propType)) // then look for create + add (for mapping)
+                        if(typeof(IList).IsAssignableFrom(propType) && !propType.Equals(typeof(byte[]))) // then look for create + add (for mapping)
                         {
                             // set each member into the list
                             var destList = (IList) prop.GetValue(destination, null);
@@ -447,7 +447,7 @@ namespace Elvetix.Core.ObjectSerializer
                                 // Only decorated classes are rebuilt recursively. Any other value
                                 // is assigned as-is, so its runtime type must already fit the
                                 // property, or SetValue throws ArgumentException.
-                                if (propType.IsClass && subobject != null)
+                                if (propType.IsClass && subobject != null && objValue != null)
                                 {
                                     // create this type
                                     value = Activator.CreateInstance(propType);
