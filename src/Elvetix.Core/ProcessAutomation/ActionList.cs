@@ -27,7 +27,7 @@ namespace Elvetix.Core.ProcessAutomation
             set
             {
                 this.RemoveAt(index);
-                _actions[index] = value;
+                _actions.Insert(index, value);
                 this.SetReferencesOnInsert(value, index);
             }
         }
