@@ -116,7 +116,7 @@ namespace Elvetix.Core.ProcessAutomation {
         }
 
         public void Reset() {
-            this.Index = 0;
+            this.Index = -1;
         }
 
         /// <summary>
