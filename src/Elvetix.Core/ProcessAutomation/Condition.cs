@@ -33,7 +33,7 @@ namespace Elvetix.Core.ProcessAutomation {
             for(int i=0; i<args.Length; i++) {
                 if (i > 0) text += ",";
                 string arg = args[i];
-                if (arg != null) arg = arg.Replace("'", "\'");
+                if (arg != null) arg = arg.Replace("'", "\\'");
                 text += "'" + arg + "'";
             }
             text += ")";
