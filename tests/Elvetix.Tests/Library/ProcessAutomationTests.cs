@@ -19,6 +19,8 @@ namespace Elvetix.Tests.Library
             var condition = (LogicalCondition)parser.Parse("@equals('{{trigger.barcode}}', '1Z') and (@!isempty(\"{{name}}\") or true)");
             Assert.Equal("@equals('{{trigger.barcode}}','1Z') AND (@!isempty('{{name}}') OR true)", condition.Serialize());
             Assert.True(((LogicalCondition)condition.RightOperand).LeftOperand.Inverted);
+            var atLeast = new ComparisonCondition { Left = "{{count}}", Right = "3", ComparisonType = Elvetix.Core.AdvancedRelationships.ActionType.Conditions.ConditionComparisonType.GreatherThanOrEquals };
+            Assert.Equal("@greatherthanorequals('{{count}}','3')", parser.Parse(atLeast.Serialize()).Serialize());
 
             var rule = new AutomationRule { Name = "Hold 1Z", Trigger = new EventTrigger { EventType = EventType.BeforeSubmitManifest } };
             var step = new ActionCondition { Condition = condition };

@@ -4,7 +4,7 @@ namespace Elvetix.Core.ProcessAutomation.Conditions
 {
 	[SupportsClientProcess(ZenneRixClientType.Mobile_Android, "*")]
 	[SupportsClientProcess(ZenneRixClientType.Mobile_iOS, "*")]
-    [Condition("Comparison", ExpressionNames = new string[] { "contains", "equals", "greaterthan", "greaterthanorequals", "lessthan", "lessthanorequals", "startswith", "endswith", "like", "regex", "isempty" })]
+    [Condition("Comparison", ExpressionNames = new string[] { "contains", "equals", "greaterthan", "greaterthanorequals", "greatherthanorequals", "lessthan", "lessthanorequals", "startswith", "endswith", "like", "regex", "isempty" })]
     public class ComparisonCondition : Condition
     {
         // Display text. Only Left is shown unquoted in the IsEmpty form: Left x with Inverted set
@@ -175,6 +175,7 @@ namespace Elvetix.Core.ProcessAutomation.Conditions
                 case "equals":
                 case "greaterthan":
                 case "greaterthanorequals":
+                case "greatherthanorequals":
                 case "lessthanorequals":
                 case "startswith":
                 case "like":
