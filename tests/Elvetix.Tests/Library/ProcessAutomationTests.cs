@@ -21,6 +21,8 @@ namespace Elvetix.Tests.Library
             Assert.True(((LogicalCondition)condition.RightOperand).LeftOperand.Inverted);
             var atLeast = new ComparisonCondition { Left = "{{count}}", Right = "3", ComparisonType = Elvetix.Core.AdvancedRelationships.ActionType.Conditions.ConditionComparisonType.GreatherThanOrEquals };
             Assert.Equal("@greatherthanorequals('{{count}}','3')", parser.Parse(atLeast.Serialize()).Serialize());
+            var name = new ComparisonCondition { Left = "{{name}}", Right = "O'Brien" };
+            Assert.Equal("O'Brien", ((ComparisonCondition)parser.Parse(name.Serialize())).Right);
 
             var rule = new AutomationRule { Name = "Hold 1Z", Trigger = new EventTrigger { EventType = EventType.BeforeSubmitManifest } };
             var step = new ActionCondition { Condition = condition };

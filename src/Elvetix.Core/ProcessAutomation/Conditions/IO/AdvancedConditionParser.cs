@@ -210,7 +210,10 @@ namespace Elvetix.Core.ProcessAutomation.Conditions.IO
 						var s = tr.Current.Value;
 						// The tokenizer wraps every parameter in single quotes, whatever quote the
 						// input used, and they are stripped here.
-						if (s != null) s = s.Trim(new char[] { '\'' });
+						if (s != null && s.Length > 0 && s[0] == '\'') s = s.Substring(1);
+						if (s != null && s.Length > 0 && s[s.Length - 1] == '\'') s = s.Substring(0, s.Length - 1);
+						// A quote inside the value comes escaped, as Condition.Serialize writes it.
+						if (s != null) s = s.Replace("\\'", "'");
 						parameters.Add(s);
 						break;
 
