@@ -171,7 +171,7 @@ namespace Elvetix.Core.ProcessAutomation.Conditions.IO
 
         public void Reset()
         {
-            Index = 0;
+            Index = -1;
         }
 
         public Token Current
