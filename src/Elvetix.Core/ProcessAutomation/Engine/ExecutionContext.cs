@@ -58,7 +58,7 @@ namespace Elvetix.Core.ProcessAutomation.Engine {
         }
 
         public ReplaceVariablesResult ReplaceVariables(string inputText) {
-            return this.ReplaceVariables(inputText, "");
+            return this.ReplaceVariables(inputText, null);
         }
 
         /// <summary>
@@ -92,7 +92,10 @@ namespace Elvetix.Core.ProcessAutomation.Engine {
                     RuntimeVariable var = this.GetVariable(varName);
                     string varValue = null;
 
-                    if (var == null) {
+                    if (var == null && replaceMissingVarsWith != null) {
+                        // Var does not exist and the caller supplied a replacement
+                        varValue = replaceMissingVarsWith;
+                    } else if (var == null) {
                         // Var does not exist
                         switch (this.Owner.Configuration.MissingVarBehavior) {
                             case MissingVarBehavior.ReplaceEmpty:
