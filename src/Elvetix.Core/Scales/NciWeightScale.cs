@@ -1,4 +1,5 @@
 using System;
+using System.Globalization;
 using System.IO.Ports;
 using System.Text;
 using System.Text.RegularExpressions;
@@ -73,7 +74,7 @@ namespace Elvetix.Core.Scales
 
                 if (weightGroup.Success)
                 {
-                    return Convert.ToDouble(weightGroup.Value);
+                    return Convert.ToDouble(weightGroup.Value, CultureInfo.InvariantCulture);
                 }
             }
 
