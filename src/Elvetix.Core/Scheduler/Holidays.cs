@@ -18,12 +18,15 @@ namespace Elvetix.Core.Scheduler
         }
 
         /// <summary>
-        /// The weekend is taken as the culture's first and last day of the week.
+        /// The weekend is taken as the culture's first and last day of the week, or as Saturday
+        /// and Sunday when the week starts on Monday.
         /// </summary>
         public static ISchedule GetWeekendSchedule(CultureInfo culture)
         {
             DayOfWeek firstDayOfWeek = ScheduleUtils.GetFirstDayOfWeek(culture);
             DayOfWeek lastDayOfWeek = ScheduleUtils.GetLastDayOfWeek(culture);
+            if (firstDayOfWeek == DayOfWeek.Monday)
+                firstDayOfWeek = DayOfWeek.Saturday;
             return GetRecurringWeeklyDaySchedule(new DayOfWeek[] { firstDayOfWeek, lastDayOfWeek });
         }
 
@@ -100,7 +103,7 @@ namespace Elvetix.Core.Scheduler
 
     /// <summary>
     /// The next occurrence is one day after the next fourth Thursday of November found from
-    /// baseTime.
+    /// one day before baseTime.
     /// </summary>
     public class DayAfterThanksgivingSchedule : ScheduleBase
     {
@@ -115,7 +118,7 @@ namespace Elvetix.Core.Scheduler
         {
             // The one-day shift is applied after the Thanksgiving lookup, and a null result passes
             // through unchanged.
-            DateTimeOffset? dt = _monthSched.GetNextOccurrence(baseTime);
+            DateTimeOffset? dt = _monthSched.GetNextOccurrence(baseTime.AddDays(-1));
             if (dt != null)
                 dt = dt.Value.AddDays(1);
 

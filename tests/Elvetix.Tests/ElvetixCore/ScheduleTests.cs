@@ -15,6 +15,11 @@ namespace Elvetix.Tests.ElvetixCore
             mlkDay.TimeZone = TimeZoneInfo.Utc;
             Assert.Equal(new DateTime(2024, 1, 15), mlkDay.GetNextOccurrence(saturday).Value.Date);
 
+            // Asked on Thanksgiving Day itself, the day after is the next day, not a year later.
+            ISchedule dayAfterThanksgiving = HolidayHelper.GetHolidaySchedule(Holiday.DayAfterThanksgiving);
+            dayAfterThanksgiving.TimeZone = TimeZoneInfo.Utc;
+            Assert.Equal(new DateTime(2024, 11, 29), dayAfterThanksgiving.GetNextOccurrence(new DateTimeOffset(2024, 11, 28, 10, 0, 0, TimeSpan.Zero)).Value.Date);
+
             Assert.True(ScheduleUtils.TryParse("30 9 * * 1-5", out ISchedule cron));
             Assert.Equal(ScheduleType.Cron, cron.ScheduleType);
             cron.TimeZone = TimeZoneInfo.Utc;
