@@ -70,7 +70,7 @@ namespace Elvetix.Core.Scheduler
             // is 3, and the result is 03:00.
             TimeSpan dtDiff = baseTime.Subtract(StartsInternal).Add(TimeSpan.FromMilliseconds(1));
             double dTicks = dtDiff.Ticks;
-            double dCount = Math.Ceiling(dTicks / Interval.Ticks);
+            double dCount = Math.Max(0, Math.Ceiling(dTicks / Interval.Ticks));
             TimeSpan diff = TimeSpan.FromTicks((long)dCount * Interval.Ticks);
             DateTimeOffset dt = StartsInternal.Add(diff);
             if (EndsInternal != null && dt > EndsInternal.GetValueOrDefault())

@@ -23,6 +23,8 @@ namespace Elvetix.Tests.Library
 
             Assert.Equal(Start.AddDays(31).AddHours(-1), next(Utc(new OneTimeSchedule(), Start.AddDays(31).AddHours(-1))));
             Assert.Equal(wednesday.AddHours(1), next(Utc(new IntervalSchedule(TimeSpan.FromHours(5)))));
+            // Asked before it starts, an interval schedule begins at its start.
+            Assert.Equal(Start, Utc(new IntervalSchedule(TimeSpan.FromHours(5))).GetNextOccurrence(Start.AddHours(-12)));
             Assert.Equal(Start.AddDays(12), next(Utc(new DailySchedule(3))));
             // Every other week from the week of Jan 1: the week of Jan 8 is skipped, Jan 15 is next.
             var fortnightly = Utc(new WeeklySchedule(DaysOfWeek.Monday | DaysOfWeek.Friday, 2));
