@@ -48,6 +48,7 @@ namespace Elvetix.Core.Scheduler
             baseOcc = BaseSchedule.GetNextOccurrence(baseTime, endTime);
             if (!baseOcc.HasValue)
                 return null;
+            DateTimeOffset origOcc = baseOcc.Value;
             
             // Saturday is checked before Sunday. A Saturday moved to Friday cannot then become
             // Sunday, so a date moves at most once.
@@ -65,6 +66,10 @@ namespace Elvetix.Core.Scheduler
             // date is not returned again.
             if (baseOcc == baseTime)
                 return GetNextOccurrenceInternal(baseTime.AddDays(7), endTime, true);
+
+            // A date moved back to before baseTime is skipped by searching on from the unmoved date.
+            if (baseOcc < baseTime)
+                return GetNextOccurrenceInternal(origOcc, endTime, true);
 
             return baseOcc;
         }
@@ -88,17 +93,14 @@ namespace Elvetix.Core.Scheduler
             if (string.IsNullOrEmpty(value))
                 return false;
 
-            string strExp = @"Weekday closest to (?<schedule>.+?)";
+            string strExp = @"^Weekday closest to (?<schedule>.+)$";
             var regEx = new Regex(strExp, RegexOptions.IgnoreCase);
 
             var m = regEx.Match(value);
-            if (m.Success && m.Groups["month"].Success && m.Groups["day"].Success)
+            if (m.Success && m.Groups["schedule"].Success)
             {
-                MonthsOfYear months = (MonthsOfYear)(Enum.Parse(typeof(MonthsOfYear), m.Groups["month"].Value, true));
-                int nDay = Convert.ToInt32(m.Groups["day"].Value);
-
                 ISchedule baseSched = null;
-                if (ScheduleUtils.TryParse(value, out baseSched))
+                if (ScheduleUtils.TryParse(m.Groups["schedule"].Value, out baseSched))
                 {
                     schedule = new NearestWeekdaySchedule(baseSched);
                     return true;

@@ -115,8 +115,14 @@ namespace Elvetix.Core.Scheduler
             if (string.IsNullOrEmpty(value) || string.IsNullOrEmpty(value.Trim()))
                 return false;
 
+            // try to parse nearest weekday schedule first: the monthly and weekly patterns are not
+            // anchored and would take its inner schedule text
+            if (NearestWeekdaySchedule.TryParse(value, out schedule))
+            {
+                return true;
+            }
             // try to parse monthly schedule
-            if (MonthlySchedule.TryParse(value, out schedule))
+            else if (MonthlySchedule.TryParse(value, out schedule))
             {
                 return true;
             }
@@ -132,11 +138,6 @@ namespace Elvetix.Core.Scheduler
             }
             // try to parse interval schedule
             else if (IntervalSchedule.TryParse(value, out schedule))
-            {
-                return true;
-            }
-            // try to parse nearest weekday schedule
-            else if (NearestWeekdaySchedule.TryParse(value, out schedule))
             {
                 return true;
             }

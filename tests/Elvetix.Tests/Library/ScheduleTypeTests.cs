@@ -32,6 +32,8 @@ namespace Elvetix.Tests.Library
             Assert.Equal(Start.AddDays(14), Utc(new MonthlySchedule(MonthsOfYear.January | MonthsOfYear.March, 15, -1)).GetNextOccurrence(wednesday));
             // Feb 10 2024 is a Saturday: the nearest weekday is Friday the 9th.
             Assert.Equal(new DateTimeOffset(2024, 2, 9, 9, 0, 0, TimeSpan.Zero), next(new NearestWeekdaySchedule(Utc(new MonthlySchedule(MonthsOfYear.February, 10)))));
+            // Asked on that Friday afternoon, the next one is Monday Feb 10 2025, not the Friday morning gone by.
+            Assert.Equal(new DateTimeOffset(2025, 2, 10, 9, 0, 0, TimeSpan.Zero), new NearestWeekdaySchedule(Utc(new MonthlySchedule(MonthsOfYear.February, 10))).GetNextOccurrence(new DateTimeOffset(2024, 2, 9, 15, 0, 0, TimeSpan.Zero)));
             var both = (ScheduleCollection)Utc(new ScheduleCollection());
             both.Add(Utc(new DailySchedule(3)));
             both.Add(fortnightly);
@@ -40,6 +42,9 @@ namespace Elvetix.Tests.Library
             Assert.Equal("Every 2 weeks on Monday and Friday", fortnightly.ToString());
             Assert.True(ScheduleUtils.TryParse("Second Tuesday of February", out ISchedule parsed));
             Assert.Equal(new DateTimeOffset(2024, 2, 13, 9, 0, 0, TimeSpan.Zero), next(Utc(parsed)));
+            Assert.True(ScheduleUtils.TryParse("Weekday closest to 10th day of February", out ISchedule closest));
+            Assert.IsType<NearestWeekdaySchedule>(closest);
+            Assert.Equal("Weekday closest to 10th day of February", closest.ToString());
         }
     }
 }
