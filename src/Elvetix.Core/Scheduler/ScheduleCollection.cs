@@ -28,18 +28,18 @@ namespace Elvetix.Core.Scheduler
         protected override DateTimeOffset? GetNextOccurrenceInternal(DateTimeOffset baseTime, DateTimeOffset endTime,
             bool bIsRecursive)
         {
-            // Starts at MaxValue so the first non-null child result wins. If no child yields
-            // anything, MaxValue is returned and not null. An empty collection also returns
-            // MaxValue.
-            DateTimeOffset? occurrence = DateTimeOffset.MaxValue;
+            // Starts at null so the first non-null child result wins. If no child yields
+            // anything, null is returned. An empty collection also returns
+            // null.
+            DateTimeOffset? occurrence = null;
 
             foreach (var schedule in this)
             {
                 // Each child applies its own time zone, Starts and Ends.
                 DateTimeOffset? o = schedule.GetNextOccurrence(baseTime, endTime);
-                // A null child result compares false and is ignored, so finished children do not
+                // A null child result is ignored, so finished children do not
                 // hide the others.
-                if (o < occurrence)
+                if (o.HasValue && (!occurrence.HasValue || o < occurrence))
                     occurrence = o;
             }
 
