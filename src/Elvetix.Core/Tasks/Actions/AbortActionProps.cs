@@ -15,7 +15,7 @@ namespace Elvetix.Core.Tasks.Actions
         {
             // The middle word is the Description attribute of the chosen comparison, not its enum
             // name.
-            return string.Format("{0} {1} {2}", Parameter, SharedUtils.GetSingleAttribute<DescriptionAttribute>(Condition), Value);
+            return string.Format("{0} {1} {2}", Parameter, SharedUtils.GetSingleAttribute<DescriptionAttribute>(Condition)?.Description, Value);
         }
     }
 }
