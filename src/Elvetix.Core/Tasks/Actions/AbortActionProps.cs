@@ -1,4 +1,5 @@
 using System.ComponentModel;
+using System.Runtime.Serialization;
 namespace Elvetix.Core.Tasks.Actions
 {
     /// <summary>
@@ -8,8 +9,11 @@ namespace Elvetix.Core.Tasks.Actions
     [ZenneRixTaskAction("Abort", "Abort Action", Description = "Aborts any subsequent actions when this condition is true.", SupportedInput = new[] { ActionDataTypes.Any })]
     public class AbortActionProps : TaskActionPropertiesBase
     {
+        [DataMember]
         public string Parameter { get; set; }
+        [DataMember]
         public CompareCondition Condition { get; set; }
+        [DataMember]
         public string Value { get; set; }
         public override string ToString()
         {

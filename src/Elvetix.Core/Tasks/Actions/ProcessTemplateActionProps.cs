@@ -11,7 +11,9 @@ namespace Elvetix.Core.Tasks.Actions
         SupportedOutput = ActionDataTypes.String)]
     public class ProcessTemplateActionProps : TaskActionPropertiesBase
     {
-        // This has no DataMember attribute, so it is left out of data contract serialization.
+        // This is included in data contract serialization.
+        [DataMember]
+        [TaskProperty("Template")]
         public string Template { get; set; }
     }
 }
