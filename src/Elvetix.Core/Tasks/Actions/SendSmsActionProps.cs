@@ -10,19 +10,23 @@ namespace Elvetix.Core.Tasks.Actions
         SupportedInput = new[] { ActionDataTypes.Any })]
     public class SendSmsActionProps : TaskActionPropertiesBase
     {
+        [DataMember]
         [TaskProperty("PhoneNumber", Required = true)]
         [SupportsTemplates]
         public string PhoneNumber { get; set; }
 
+        [DataMember]
         [TaskProperty("CarrierId", Required = true)]
         public string CarrierId { get; set; }
 
+        [DataMember]
         [TaskProperty("Message", Required = true)]
         [SupportsTemplates]
         public string Message { get; set; }
 
-        // The key "CarrierId" is the same key used by CarrierId above.
-        [TaskProperty("CarrierId", DefaultValue = 320)]
+        // The key "MaxMessageLength" is separate from the key used by CarrierId above.
+        [DataMember]
+        [TaskProperty("MaxMessageLength", DefaultValue = 320)]
         public int MaxMessageLength { get; set; }
 
         public override string ToString()
