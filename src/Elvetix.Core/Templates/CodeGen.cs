@@ -694,8 +694,8 @@ namespace Elvetix.Core.Templates
             {
                 foreach (var hashArg in hashArgs)
                 {
-                    // Attribute values are not escaped, and each pair ends in a space.
-                    string attrItem = hashArg.Key + "=\"" + templateEngine.Settings.ConvertToString(hashArg.Value) + "\" ";
+                    // Attribute values are HTML-encoded, and each pair ends in a space.
+                    string attrItem = hashArg.Key + "=\"" + System.Web.HttpUtility.HtmlEncode(templateEngine.Settings.ConvertToString(hashArg.Value)) + "\" ";
                     htmlAttrs = htmlAttrs + attrItem;
                 }
                 htmlAttrs = htmlAttrs.TrimEnd(new char[0]);
@@ -876,6 +876,14 @@ namespace Elvetix.Core.Templates
             int? result = TemplateHelpers.CompareTo(v1, v2);
             if ( result.HasValue )
             {
+                if (TemplateUtils.IsEmpty(v1))
+                {
+                    return v2;
+                }
+                if (TemplateUtils.IsEmpty(v2))
+                {
+                    return v1;
+                }
                 // On ties Min returns v1 and Max returns v2; when not comparable both return null.
                 return ( result <= 0 ) ? v1 : v2;
             }
