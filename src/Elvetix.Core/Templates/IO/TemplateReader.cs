@@ -124,7 +124,7 @@ namespace Elvetix.Core.Templates.IO
                     yield return new TemplateToken(TokenType.CommentStart, "{{!", startPosition);
                     break;
                 case BLOCK_BEGIN:
-
+                    sr.ReadChar();
                     _startTokens.Push("{{#");
                     yield return new TemplateToken(TokenType.BlockStart, "{{#", startPosition);
                     break;
@@ -146,10 +146,10 @@ namespace Elvetix.Core.Templates.IO
         {
             value = 0;
 
-            var regexStr = @"[-+]?([0-9]*\.[0-9]+|[0-9]+)";
+            var regexStr = @"^[-+]?([0-9]*\.[0-9]+|[0-9]+)$";
             if (Regex.IsMatch(text, regexStr))
             {
-                value = Convert.ToInt32(text);
+                value = Convert.ToDouble(text, System.Globalization.CultureInfo.InvariantCulture);
                 return true;
             }
 
