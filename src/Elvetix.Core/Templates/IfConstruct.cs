@@ -177,7 +177,9 @@ namespace Elvetix.Core.Templates
             // if both values are empty then they are the same
             if(TemplateUtils.IsEmpty(left) && TemplateUtils.IsEmpty(right))
             { 
-                return true;
+                return this.Comparison == ConditionalComparisonType.Equals
+                    || this.Comparison == ConditionalComparisonType.GreaterThanOrEquals
+                    || this.Comparison == ConditionalComparisonType.LessThanOrEquals;
             }
             
             switch (this.Comparison)

@@ -23,6 +23,7 @@ namespace Elvetix.Tests.Library
             Assert.Equal("B", run("{{#if a == 3}}A{{elseif b == 3}}B{{else}}N{{/if}}"));
             Assert.Equal("N", run("{{#if a == 3}}A{{elseif b == 4}}B{{else}}N{{/if}}"));
             Assert.Equal("A", run("{{#if a}}A{{else}}N{{/if}}"));
+            Assert.Equal("N", run("{{#if nickname != alias}}A{{else}}N{{/if}}"));
             Assert.Equal("0=box;1=letter;", run("{{#each items}}{{@index}}={{label}};{{/each}}"));
             Assert.Equal("&lt;b&gt;|<b>", run("{{note}}|{{{note}}}"));
         }
