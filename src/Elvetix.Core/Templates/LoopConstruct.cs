@@ -40,7 +40,7 @@ namespace Elvetix.Core.Templates
 			}
 
 			// If we have a collection then loop through each item and loop the children context object to it.
-			IEnumerable enumerable = val as IEnumerable;
+			IEnumerable enumerable = val is IDataReader ? null : val as IEnumerable;
 			if (enumerable != null)
 			{
 				// @index is zero-based and counts iterations of this loop only.
