@@ -156,7 +156,7 @@ namespace Elvetix.Core.Templates
 				{
 					// A null value retries the lookup against the enclosing context's Value, not
 					// its current loop item. At the root this returns false.
-					return this.ParentExecutionContext != null &&
+					return this.ParentExecutionContext != null && this.ParentExecutionContext.Value != null &&
 						this.TryGetValue(this.ParentExecutionContext.Value, valueConstruct, out result);
 				}
 				else if (Convert.IsDBNull(value))
@@ -218,7 +218,7 @@ namespace Elvetix.Core.Templates
 					{
 						IDataReader reader = (IDataReader)value;
 
-						int ordinal = reader.GetOrdinal(varName);
+						int ordinal = FindOrdinal(reader, varName);
 						if (ordinal >= 0)
 						{
 							result = reader.GetValue(ordinal);
@@ -307,6 +307,25 @@ namespace Elvetix.Core.Templates
 			}
 
 			return false;
+		}
+
+		private static int FindOrdinal(IDataReader reader, string name)
+		{
+			for (int i = 0; i < reader.FieldCount; i++)
+			{
+				if (string.Equals(reader.GetName(i), name, StringComparison.Ordinal))
+				{
+					return i;
+				}
+			}
+			for (int i = 0; i < reader.FieldCount; i++)
+			{
+				if (string.Equals(reader.GetName(i), name, StringComparison.OrdinalIgnoreCase))
+				{
+					return i;
+				}
+			}
+			return -1;
 		}
 
 		#endregion

@@ -1,3 +1,4 @@
+using System;
 using System.Collections.Generic;
 using Elvetix.Core.Templates;
 using Xunit;
@@ -19,6 +20,8 @@ namespace Elvetix.Tests.ElvetixCore
             };
 
             Assert.Equal("Hello Ann: box letter (VIP)", engine.Execute(data));
+            // Without data the loop's list is unresolved: an error, as for a plain {{name}}.
+            Assert.Throws<Exception>(() => new TemplateEngine("{{#each items}} {{label}}{{/each}}").Execute(null));
         }
     }
 }
