@@ -116,7 +116,7 @@ namespace Elvetix.Core.Templates
 
 		public override string ToString()
 		{
-            return "Variable: " + ((StaticConstruct)Children[0]).Value;
+            return "Variable: " + VarName;
 		}
         #endregion
     }
