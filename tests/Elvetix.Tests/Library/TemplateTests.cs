@@ -35,6 +35,7 @@ namespace Elvetix.Tests.Library
             Assert.Equal("SurName", resolver.ResolveExpressionName(null, "sur_name"));
             Assert.Equal("My.Property", resolver.ResolveExpressionName(null, "my.property"));
             Assert.Equal("&lt;a href=&quot;x&quot;&gt;&#233;&amp;", new HtmlEncoder().Encode("<a href=\"x\">\u00e9&"));
+            Assert.Equal("&#128512;", new HtmlEncoder().Encode("\U0001F600"));
         }
     }
 }

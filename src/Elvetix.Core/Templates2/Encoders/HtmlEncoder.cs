@@ -46,8 +46,14 @@ namespace Elvetix.Core.Templates2.Encoders
                         // Safe cast
                         if (text[i] > 159)
                         {
+                            int code = text[i];
+                            if (Char.IsSurrogatePair(text, i))
+                            {
+                                code = Char.ConvertToUtf32(text, i);
+                                i++;
+                            }
                             sb.Append("&#")
-                              .Append(((int)text[i]).ToString(CultureInfo.InvariantCulture))
+                              .Append(code.ToString(CultureInfo.InvariantCulture))
                               .Append(";");
                         }
                         else
