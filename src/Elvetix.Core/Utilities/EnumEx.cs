@@ -89,11 +89,15 @@ namespace Elvetix.Core.Utilities
 
             if (value is string)
             {
-                // IsNumeric also accepts commas, decimals and exponents, which Convert.ToInt64 may
-                // reject and throw on, for example "1.5".
+                // IsNumeric also accepts commas, decimals and exponents, which long.TryParse may
+                // reject, for example "1.5".
                 if (StringEx.IsNumeric((string) value))
                 {
-                    long tempValue = Convert.ToInt64(value);
+                    long tempValue;
+                    if (!long.TryParse((string) value, out tempValue))
+                    {
+                        return false;
+                    }
                     int i = 0;
 
                     foreach (var temp in values)
@@ -188,7 +192,12 @@ namespace Elvetix.Core.Utilities
                 return null;
             }
             // Get the enum field.
-            object[] attributes = type.GetField(enumString).GetCustomAttributes(typeof(T), false);
+            var field = type.GetField(enumString);
+            if (field == null)
+            {
+                return null;
+            }
+            object[] attributes = field.GetCustomAttributes(typeof(T), false);
 
             if (attributes == null || attributes.Length == 0)
             {
@@ -221,7 +230,7 @@ namespace Elvetix.Core.Utilities
             var dict = new Dictionary<Enum, string>(enumValues.Length);
             foreach (Enum item in enumValues)
             {
-                dict.Add(item, item.ToString());
+                dict[item] = item.ToString();
             }
 
             return dict;
