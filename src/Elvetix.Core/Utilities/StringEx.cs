@@ -52,7 +52,7 @@ namespace Elvetix.Core.Utilities
 
             foreach (char c in text)
             {
-                readableText += GetPrintingString(c);
+                readableText += char.IsSurrogate(c) ? c.ToString() : GetPrintingString(c);
             }
 
             return readableText;
@@ -175,7 +175,7 @@ namespace Elvetix.Core.Utilities
         public static bool IsNumeric(string value)
         {
 			// From RegExLib.com
-            const string pattern = @"(^[-+]?\d+(,?\d*)*\.?\d*([Ee][-+]\d*)?$)|(^[-+]?\d?(,?\d*)*\.\d+([Ee][-+]\d*)?$)";
+            const string pattern = @"(^[-+]?\d[,\d]*\.?\d*([Ee][-+]\d*)?$)|(^[-+]?[,\d]*\.\d+([Ee][-+]\d*)?$)";
 
             return System.Text.RegularExpressions.Regex.IsMatch(value, pattern,
               System.Text.RegularExpressions.RegexOptions.IgnoreCase | System.Text.RegularExpressions.RegexOptions.Compiled | System.Text.RegularExpressions.RegexOptions.IgnorePatternWhitespace);
