@@ -193,7 +193,7 @@ namespace Elvetix.Core.Vars
                 {
                     if (!VarId.HasValue)
                         return 0;
-                    return archetype.CompareTo(objArchetype);
+                    return 1;
                 }
                 return archetype.CompareTo(objArchetype);
             }
