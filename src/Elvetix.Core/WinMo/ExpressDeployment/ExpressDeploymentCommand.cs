@@ -300,33 +300,45 @@ namespace Elvetix.Core.WinMo.ExpressDeployment
 			int j = 0;
 			string uniqueFirstTwoChar = 
 				BEGIN_CHAR + GenerateUniqueSequence(BEGIN_ASCII, END_ASCII, 2);
-			int numCharsInHeader = 
-				uniqueFirstTwoChar.Length
-				+ 2							// total commands index which is up to 2 chars
-				+ DELIMITER.ToString().Length;
+			int numDigits = 1; // digits taken by each of the command index and total commands
+			int numCharsInHeader = 0;
 			int numCharsInTypeHeader = 
 				SerializeDeploymentType(type).Length + DELIMITER.ToString().Length; // type index which is the first payload.
 			int numChars = 0; // number of chars to be taken selectively from data
 
 			/* count the number of payload commands that will be sent. */
-			while (i < data.Length)
+			do
 			{
-				if (i == 0)
+				i = 0;
+				j = 0;
+				numCharsInHeader = 
+					uniqueFirstTwoChar.Length
+					+ 2 * numDigits				// command index and total commands, each up to numDigits chars
+					+ DELIMITER.ToString().Length;
+
+				while (i < data.Length)
 				{
-					numChars = lengthPerCommand - (numCharsInHeader + numCharsInTypeHeader);
-				}
-				else
-				{
-					numChars = lengthPerCommand - numCharsInHeader;
+					if (i == 0)
+					{
+						numChars = lengthPerCommand - (numCharsInHeader + numCharsInTypeHeader);
+					}
+					else
+					{
+						numChars = lengthPerCommand - numCharsInHeader;
+					}
+
+					if (numChars >= (data.Length - i))
+						i = data.Length;
+					else
+						i += numChars;
+
+					++j;
 				}
 
-				if (numChars >= (data.Length - i))
-					i = data.Length;
-				else
-					i += numChars;
-
-				++j;
-			}
+				if (Math.Max(j - 1, 0).ToString().Length <= numDigits)
+					break;
+				numDigits = Math.Max(j - 1, 0).ToString().Length;
+			} while (true);
 
 			List<string> payload = new List<string>();
 
