@@ -2004,7 +2004,7 @@ namespace Elvetix.Core {
                     /// <summary>
                     /// The column name for {Schema}.{Table}.{ColumnName}.
                     /// </summary>
-                    public const string ClientType = "Username";
+                    public const string ClientType = "ClientType";
 
                     /// <summary>
                     /// The column name for {Schema}.{Table}.{ColumnName}.
@@ -5382,7 +5382,7 @@ namespace Elvetix.Core {
                 /// <summary>
                 /// The name of the database table and DataSet Table for {Schema}.{Table}.
                 /// </summary>
-                public const string Name = "ID";
+                public const string Name = "RelationSource";
                 /// <summary>
                 /// Defines constants for columns of {Schema}.{Table}.
                 /// </summary>
