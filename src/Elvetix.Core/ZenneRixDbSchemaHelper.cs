@@ -7,6 +7,8 @@ namespace Elvetix.Core
     public static class ZenneRixDbSchemaHelper
     {
         public static class Email {
+            private static readonly Random QueueIdRandom = new Random();
+
             /// <summary>
             /// Column names and types must match what consumers of the email queue read.
             /// </summary>
@@ -35,9 +37,11 @@ namespace Elvetix.Core
             /// </summary>
             public static DataRow CreateEmailDataRow(DataTable dtEmailOutbox, String toAddress, String subject, String body, EmailBodyType bodyType, Int32 profileId) {
                 var dr = dtEmailOutbox.NewRow();
-                // The id is random, with no check for duplicates. Each call seeds a new Random, so
-                // calls made close together may repeat an id.
-                dr["Email_QueueId"] = new Random().Next(1, Int32.MaxValue);
+                // The id is random, with no check for duplicates. All calls share one Random, so
+                // calls made close together do not reuse the same seed.
+                lock (QueueIdRandom) {
+                    dr["Email_QueueId"] = QueueIdRandom.Next(1, Int32.MaxValue);
+                }
                 dr["Email_To"] = toAddress;
                 dr["Email_Subject"] = subject;
                 dr["Email_Body"] = body;
