@@ -118,8 +118,13 @@ namespace ElriNor
                     if (this.IsCancelled(download))
                         return;
 
+                    // The Bitmap keeps its source stream, so it is built from an in-memory copy
+                    // that stays open after the response stream is closed.
+                    var buffer = new MemoryStream();
+                    stream.CopyTo(buffer);
+                    buffer.Position = 0;
                     retarg.Success = true;
-                    retarg.Image = new Bitmap(stream);
+                    retarg.Image = new Bitmap(buffer);
                 }
                 else
                 {
