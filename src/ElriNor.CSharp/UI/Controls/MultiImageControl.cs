@@ -429,6 +429,11 @@ namespace ElriNor.UI.Controls
         {
             // The timer fires on a thread-pool thread. Invoke runs the body on the UI thread,
             // which owns the control and the tooltip.
+            if (this.IsDisposed || !this.IsHandleCreated)
+            {
+                return;
+            }
+
             this.Invoke(new MethodInvoker(() => {
                 Image img = this.CurrentImage;
                 if (!this._imageToolTip.IsVisible && img != null)
@@ -553,6 +558,20 @@ namespace ElriNor.UI.Controls
         /// </summary>
         public void EndInit()
         {
+        }
+
+        /// <summary>
+        /// Releases the tooltip timer along with the control.
+        /// </summary>
+        /// <param name="disposing">True when called from Dispose.</param>
+        protected override void Dispose(bool disposing)
+        {
+            if (disposing)
+            {
+                this._tooltipTimer.Dispose();
+            }
+
+            base.Dispose(disposing);
         }
     }
 }
