@@ -39,5 +39,30 @@ Namespace Devices
             End Using
         End Sub
 
+        ' Two strokes on the ePad with the pen lifted between them: the signature has no line
+        ' across the gap where the pen was up.
+        <Fact>
+        Public Sub EPadSignature_HasNoLineWhereThePenWasLifted()
+            Using sig As New Global.ElriNor.UI.Signature.EPadInkSigCapControl() With {.Width = 400}
+                sig.ResizeMyself()
+                Dim pad = sig.Controls.OfType(Of AxGIIEPADLib.AxGIIEPad)().Single()
+                pad.Size = New Size(400, 200)
+                Mouse(pad, "OnMouseDown", 20, 100)
+                Mouse(pad, "OnMouseMove", 80, 100)
+                Mouse(pad, "OnMouseUp", 80, 100)
+                Mouse(pad, "OnMouseDown", 320, 100)
+                Mouse(pad, "OnMouseMove", 380, 100)
+                Mouse(pad, "OnMouseUp", 380, 100)
+                Assert.True(sig.HasSignature)
+
+                Using img = DirectCast(sig.GetImage(), Bitmap)
+                    Dim inked = Function(x0 As Integer, x1 As Integer) Enumerable.Range(x0, x1 - x0).Sum(Function(x) Enumerable.Range(0, img.Height).Count(Function(y) img.GetPixel(x, y).GetBrightness() < 0.5F))
+                    Assert.True(inked(30, 70) > 0, "the first stroke is missing")
+                    Assert.True(inked(330, 370) > 0, "the second stroke is missing")
+                    Assert.Equal(0, inked(120, 280))
+                End Using
+            End Using
+        End Sub
+
     End Class
 End Namespace

@@ -31,7 +31,8 @@ namespace ElriNor.UI.Signature
             }
 
             /// <summary>
-            /// Draws the points as one connected line. It draws nothing when the list is null or
+            /// Draws the points as connected lines, starting a new line after each point whose X is
+            /// NaN. It draws nothing when the list is null or
             /// empty, so the target is left untouched in that case.
             /// </summary>
             public void DrawSignature(LinkedList<PointF> signaturePoints, Graphics gx)
@@ -49,6 +50,12 @@ namespace ElriNor.UI.Signature
 
                         foreach (PointF p in signaturePoints)
                         {
+                            if (float.IsNaN(p.X))
+                            {
+                                i = 0;
+                                continue;
+                            }
+
                             if (i == 0)
                             {
                                 // A single point still shows, drawn as a zero-length line.
@@ -211,7 +218,7 @@ namespace ElriNor.UI.Signature
 
                 if (s.ToLower().Contains("epad-ink"))
                 {
-                    pad = s;
+                    pad = p;
                 }
 
                 pList.Add(s);
@@ -335,17 +342,22 @@ namespace ElriNor.UI.Signature
                 this.pbSig.SignaturePoints = this._signaturePoints;
             }
 
-            this._signaturePoints.AddLast(new PointF(currentX, currentY));
-
             if (e.fTouch)
             {
-                // Every report is stored, but only touching reports count as a signature.
+                // Only touching reports are stored, and they count as a signature.
                 this.HasSignature = true;
 
                 if (this._isFirstTouch)
                 {
                     this._isFirstTouch = false;
+
+                    if (this._signaturePoints.Count > 0)
+                    {
+                        this._signaturePoints.AddLast(new PointF(float.NaN, float.NaN));
+                    }
                 }
+
+                this._signaturePoints.AddLast(new PointF(currentX, currentY));
             }
             else
             {
