@@ -77,7 +77,7 @@ Public Class IBLEntry
 	End Sub
 
 	''' <summary>
-	''' A read error stops this entry silently. Fields read so far keep their values, and the
+	''' A read error is passed on to the caller. Fields read so far keep their values, and the
 	''' rest stay at their previous or default values.
 	''' </summary>
 	Public Sub LoadEntry(br As BinaryReader)
@@ -109,6 +109,7 @@ Public Class IBLEntry
 			Reserved = br.ReadByte()
 			ImageLength = br.ReadInt32()
 		Catch ex As Exception
+			Throw
 		End Try
 	End Sub
 
@@ -206,10 +207,10 @@ Public Class ElvetixLabelFile
 	Public ReadOnly Property PreviewImage As System.Drawing.Image
 		Get
 			' Lazy load image
-			If Me._header IsNot Nothing AndAlso Me._header.PImageData IsNot Nothing Then
-				Using stream = New IO.MemoryStream(Me._header.PImageData)
-					_previewImage = System.Drawing.Image.FromStream(stream)
-				End Using
+			If Me._previewImage Is Nothing AndAlso Me._header IsNot Nothing AndAlso Me._header.PImageData IsNot Nothing Then
+				' The image reads from this stream for its whole lifetime, so it stays open.
+				Dim stream = New IO.MemoryStream(Me._header.PImageData)
+				_previewImage = System.Drawing.Image.FromStream(stream)
 			End If
 			Return Me._previewImage
 		End Get
@@ -228,6 +229,7 @@ Public Class ElvetixLabelFile
 	Public Sub Load(br As BinaryReader)
 		Dim entries As New List(Of IBLEntry)
 		Me._header = New IBLHeader
+		Me._previewImage = Nothing
 		Me._header.LoadHeader(br)
 
 		For x As Integer = 0 To _header.Count - 1
