@@ -142,8 +142,12 @@ Public Class LabelField
     Public Function ToStringKeyV2() As String
         Dim nameText = Me.Field.ToString()
 
-        Dim attr = EnumEx.GetAttribute(Of LabelTemplateKeyAttribute)(Me.Field)(0)
-        If MyBase.VarId.HasValue Then
+        Dim attrs = EnumEx.GetAttribute(Of LabelTemplateKeyAttribute)(Me.Field)
+        If attrs Is Nothing OrElse attrs.Length = 0 Then
+            Return nameText
+        End If
+        Dim attr = attrs(0)
+        If MyBase.VarId.HasValue AndAlso attr.V2Key IsNot Nothing Then
             ' V2Key serves as a format string, with VarId filling {0}.
             nameText = String.Format(attr.V2Key, MyBase.VarId.Value)
         Else
