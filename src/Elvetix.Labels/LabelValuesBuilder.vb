@@ -81,7 +81,7 @@ Public Class LabelValuesBuilder
         AddValue(a, New LabelField(LabelTemplateKey.Label_Status), "Status:")
         AddValue(a, New LabelField(LabelTemplateKey.Label_EmpId), "EmpID:")
         AddValue(a, New LabelField(LabelTemplateKey.Label_Name), "Name:")
-        AddValue(a, New LabelField(LabelTemplateKey.ProfileName), ProfileName())
+        AddValue(a, New LabelField(LabelTemplateKey.ProfileName), ProfileName.Invoke())
     End Sub
 
     Public Sub FillTextLabelDesignerTemplateNames(a As Dictionary(Of LabelField, Object))
@@ -374,6 +374,7 @@ Public Class LabelValuesBuilder
             ' Written before the record check, so the employee ID appears even when no Destination
             ' record was loaded.
             AddValue(output, New LabelField(LabelTemplateKey.RecipientEmpId), asset.DestinationID)
+            AddValue(output, New LabelField(LabelTemplateKey.DestinationId), asset.DestinationID)
             Dim dest As Elvetix.Contracts.Data.Recipient.RecipientRecord = assetInput.Destination
             If Not dest Is Nothing Then
                 AddValue(output, New LabelField(LabelTemplateKey.RecipientName), dest.FullName)

@@ -74,7 +74,7 @@ Namespace Labels
 
         <Fact>
         Public Sub TemplateFieldIsFilledFromTheItemsValues()
-            Dim asset As New AssetRecord With {.AssetID = "TRK-0042"}
+            Dim asset As New AssetRecord With {.AssetID = "TRK-0042", .DestinationID = "EMP-1002"}
             asset.ItemVars.Add(3, "Fragile")
             Dim values = New LabelValuesBuilder(Nothing, Nothing, Nothing, Function() "Main").GetAssetTemplateValues(New AssetLabelInput With {.Asset = asset})
 
@@ -82,10 +82,14 @@ Namespace Labels
             builder.Components.Add(New LabelInfo With {.IsTemplate = True, .MapTo = New LabelField(LabelTemplateKey.AssetId), .Location = New Point(10, 10)})
             ' An older file names the field by its caption; it maps to item var 3.
             builder.Components.Add(New LabelInfo With {.IsTemplate = True, .MapTo = LabelField.GetLabelFieldFromKey("(ItemVarValue3)"), .Location = New Point(10, 50)})
+            builder.Components.Add(New LabelInfo With {.IsTemplate = True, .MapTo = New LabelField(LabelTemplateKey.DestinationId), .Location = New Point(10, 90)})
+            builder.Components.Add(New LabelInfo With {.IsTemplate = True, .MapTo = New LabelField(LabelTemplateKey.ProfileName), .Location = New Point(10, 130)})
             Dim zpl = ZplLabelConverter.Create(builder.Label, 203, values, Nothing)
 
             Assert.Contains("^FDTRK-0042^FS", zpl)
             Assert.Contains("^FDFragile^FS", zpl)
+            Assert.Contains("^FDEMP-1002^FS", zpl)
+            Assert.Contains("^FDMain^FS", zpl)
         End Sub
 
     End Class
