@@ -36,9 +36,9 @@ Public Class IntraFFUtil
 
         For Each row As DataRow In ds.Tables(0).Rows
             Dim i As Integer = 0
-            ' Each value is converted to String. A DBNull value cannot be converted and throws
-            ' InvalidCastException.
-            For Each item As String In row.ItemArray
+            ' Each value is converted to String. A DBNull value is written as an empty string.
+            For Each value As Object In row.ItemArray
+                Dim item As String = Convert.ToString(value)
                 If item.IndexOf(token) >= 0 Then
                     s.Write(""""c & item & """")
                 Else
@@ -81,10 +81,19 @@ Public Class IntraFFUtil
         'Read first line into colNames.
         line = s.ReadLine()
         Do While line.Length > 0
-            ' With token ",", "a,b" gives "a" then "b". The first line is split with no quote
-            ' handling.
-            colNames.Add(line.Substring(0, CInt(IIf(line.IndexOf(token) >= 0, line.IndexOf(token), line.Length))))
-            line = line.Remove(0, CInt(IIf(line.IndexOf(token) >= 0, line.IndexOf(token) + 1, line.Length)))
+            ' With token ",", "a,b" gives "a" then "b". A field that starts with a quote runs to
+            ' the next quote.
+            If line.IndexOf(""""c) = 0 Then
+                line = line.Remove(0, 1)
+                colNames.Add(line.Substring(0, line.IndexOf(""""c)))
+                line = line.Remove(0, line.IndexOf(""""c) + 1)
+                If line.Length > 0 AndAlso line(0) = token Then
+                    line = line.Remove(0, 1)
+                End If
+            Else
+                colNames.Add(line.Substring(0, CInt(IIf(line.IndexOf(token) >= 0, line.IndexOf(token), line.Length))))
+                line = line.Remove(0, CInt(IIf(line.IndexOf(token) >= 0, line.IndexOf(token) + 1, line.Length)))
+            End If
         Loop
 
         ds.Tables.Add("NewTable")
@@ -127,6 +136,9 @@ Public Class IntraFFUtil
                     line = line.Remove(0, 1)
                     row.Item(j) = line.Substring(0, line.IndexOf(""""c))
                     line = line.Remove(0, line.IndexOf(""""c) + 1)
+                    If line.Length > 0 AndAlso line(0) = token Then
+                        line = line.Remove(0, 1)
+                    End If
                 Else
                     row.Item(j) = line.Substring(0, CInt(IIf(line.IndexOf(token) >= 0, line.IndexOf(token), line.Length)))
                     line = line.Remove(0, CInt(IIf(line.IndexOf(token) >= 0, line.IndexOf(token) + 1, line.Length)))

@@ -29,7 +29,7 @@ Friend Module ElvetixFFUtil
 			Dim count as Integer = 0
 			Dim item as Object
 			For Each item In row.ItemArray()
-				Dim temp As String = CStr(item)
+				Dim temp As String = Convert.ToString(item)
 				If( temp.IndexOf( token ) >= 0 ) Then
 					' Quoting is applied only when the value contains the delimiter, matching the
 					' reader's quote check.
@@ -69,10 +69,18 @@ Friend Module ElvetixFFUtil
 		Dim line as String = sr.ReadLine()
 		''First find the header values for the datatable
 		Dim values as ArrayList = New ArrayList()
-		' The first line is split without quote handling, so a quoted value containing the
-		' delimiter becomes several columns. A trailing delimiter adds no column, e.g. "a,b,"
-		' gives 2 columns.
+		' A quoted value runs to the next quote, delimiters included. A trailing delimiter adds no
+		' column, e.g. "a,b," gives 2 columns.
 		While( line.Length > 0 )
+			If( line.IndexOf( """"c ) = 0 ) Then
+				line = line.Remove(0,1)
+				values.Add( line.Substring( 0, line.IndexOf( """"c ) ) )
+				line = line.Remove( 0, line.IndexOf( """"c ) + 1 )
+				If( line.IndexOf( token ) = 0 ) Then
+					line = line.Remove( 0, 1 )
+				End If
+				Continue While
+			End If
 			''Parse the first entry and add it to the datatable
 			values.Add( line.Substring( 0, If( line.IndexOf( token ) >= 0, line.IndexOf( token ), line.Length() ) ) )
 			''remove the first entry from the line
