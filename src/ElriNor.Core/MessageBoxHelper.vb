@@ -85,12 +85,13 @@ Public Module MessageBoxHelper
 
         info.Caption = String.Format("Delete {0}", objectName)
         info.Header = String.Format("Delete {0}?", objectName)
-        info.TextFormatted = String.Format("<p>If you continue {0} {1} will be deleted.</p><p>Do you want to continue?</p>", If(numberOfRecordsToDelete > 1, numberOfRecordsToDelete.ToString(), "the"), "the selected " & objectName)
+        info.TextFormatted = String.Format("<p>If you continue {0} {1} will be deleted.</p><p>Do you want to continue?</p>", If(numberOfRecordsToDelete > 1, numberOfRecordsToDelete.ToString(), "the selected"), objectName)
         info.ContentAreaAppearance.Image = SharedResourceHelper.Delete_Large
         ' With YesNo, Button1 is Yes, so pressing Enter confirms the delete.
         info.DefaultButton = MessageBoxDefaultButton.Button1
         info.Buttons = MessageBoxButtons.YesNo
         Dim Result = MessageBoxHelper.Manager.ShowMessageBox(info)
+        info.Dispose()
         ' Only Yes returns True. No, or closing the box any other way, returns False.
         Return Result = DialogResult.Yes
 
@@ -117,7 +118,7 @@ Public Module MessageBoxHelper
             If Not String.IsNullOrEmpty(assetId) Then
                 tempString += assetName & " '" & assetId & "'"
             Else
-                tempString += "the"
+                tempString += "the selected " & assetName
             End If
         Else
             tempString += numAssetsToDelete.ToString() & " " & objectName
@@ -128,7 +129,9 @@ Public Module MessageBoxHelper
         info.ContentAreaAppearance.Image = SharedResourceHelper.Delete_Large
         info.DefaultButton = MessageBoxDefaultButton.Button1
         info.Buttons = MessageBoxButtons.YesNo
-        Return MessageBoxHelper.Manager.ShowMessageBox(info) = DialogResult.Yes
+        Dim result = MessageBoxHelper.Manager.ShowMessageBox(info)
+        info.Dispose()
+        Return result = DialogResult.Yes
 
     End Function
 
