@@ -278,7 +278,7 @@ Public Class PickControl
                 h = mPos.Y - t
             Case 7
                 l = mPos.X
-                w = w - delta.X
+                w = r - l
         End Select
 
         ' Top-side handles keep the bottom edge fixed. With b = 100 and the pointer at 90, h would
