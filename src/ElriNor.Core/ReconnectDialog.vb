@@ -38,6 +38,14 @@ Public Class ReconnectDialog
         Me.KeepAliveTimer.Start()
     End Sub
 
+    Private Sub ReconnectDialog_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles MyBase.FormClosed
+        If Me.KeepAliveTimer IsNot Nothing Then
+            Me.KeepAliveTimer.Stop()
+            Me.KeepAliveTimer.Dispose()
+            Me.KeepAliveTimer = Nothing
+        End If
+    End Sub
+
     Private Sub ExitAppButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExitAppButton.Click
         ' Cancel is what a ShowDialog caller sees.
         Me.DialogResult = Windows.Forms.DialogResult.Cancel
