@@ -18,7 +18,9 @@ Public Class SmallSplash
             oThread = New Thread(New ThreadStart(AddressOf ShowForm))
             ' A background thread does not keep the process alive if the splash is never closed.
             oThread.IsBackground = True
-            oThread.GetApartmentState()
+            oThread.SetApartmentState(ApartmentState.STA)
+            ' Reset so that a splash shown after an earlier close is not closed at once.
+            isClosed = False
             oThread.Start()
         Catch ex As Exception
 
@@ -35,8 +37,6 @@ Public Class SmallSplash
     Private Shared Sub ShowForm()
         Try
             mySplashScreen = New SmallSplash
-            ' Reset so that a splash shown after an earlier close is not closed at once.
-            isClosed = False
             ' Gives the splash its own message loop, which blocks this thread until the form
             ' closes.
             Application.Run(mySplashScreen)
