@@ -593,10 +593,10 @@ Public Module ZenneRixData
 
         ' A lookup that misses locally falls back to the server. A row found there is not added to
         ' the local table, so repeated lookups for it go back to the server each time.
-        empId = EscapeDataString(empId)
+        Dim escapedEmpId As String = EscapeDataString(empId)
 
         Dim rows As DataRow() = Nothing
-        Dim filter As String = String.Format("{0} = '{1}'", "EmpID", EscapeDataString(empId))
+        Dim filter As String = String.Format("{0} = '{1}'", "EmpID", escapedEmpId)
         rows = GetRecipients().Select(filter)
         If rows.Length <= 0 Then
             'Not on client. Look on server.
@@ -641,7 +641,7 @@ Public Module ZenneRixData
         empId = EscapeDataString(empId)
 
         Dim rows As DataRow() = Nothing
-        Dim filter As String = String.Format("{0} = '{1}'", "EmpID", EscapeDataString(empId))
+        Dim filter As String = String.Format("{0} = '{1}'", "EmpID", empId)
         rows = GetRecipients().Select(filter)
         If rows Is Nothing OrElse rows.Length <= 0 Then
             Return False
@@ -1442,7 +1442,7 @@ Public Module ZenneRixData
                 img.Save(ms, System.Drawing.Imaging.ImageFormat.Png)
                 ms.Flush()
                 'Convert the bytes to data that can be saved in the database.
-                row("Layout_Image") = ms.GetBuffer
+                row("Layout_Image") = ms.ToArray()
             End Using
         End If
 
@@ -1561,9 +1561,9 @@ Public Module ZenneRixData
         ' Nothing or an empty array gives Nothing instead of an exception from Image.FromStream.
         If imgData Is Nothing OrElse imgData.Length <= 0 Then Return Nothing
 
-        Using ms = New MemoryStream(imgData)
-            Return Image.FromStream(ms)
-        End Using
+        ' The stream must stay open for the lifetime of the image, so it is not disposed here.
+        Dim ms = New MemoryStream(imgData)
+        Return Image.FromStream(ms)
     End Function
 
     ''' <summary>
