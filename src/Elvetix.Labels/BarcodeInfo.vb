@@ -116,7 +116,7 @@ Public Class BarcodeInfo
                     ' control is exactly the size of the symbol.
                     options.Margin = 0
                     writer.Options = options
-                    Dim bm = writer.Encode(BarcodeData)
+                    Dim bm = writer.Encode(If(String.IsNullOrEmpty(BarcodeData), "No Data", BarcodeData))
                     bcImg = CreateBitmap(bm, ScaleFactor)
                 End If
             Case BarcodeType.QR_Code

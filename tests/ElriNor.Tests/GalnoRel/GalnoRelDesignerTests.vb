@@ -15,7 +15,7 @@ Namespace GalnoRel
             End Using
         End Sub
 
-        ' QR and Aztec previews are drawn at the scale factor, with dark modules.
+        ' QR and Aztec previews are square symbols drawn at the scale factor, with dark modules.
         <Theory>
         <InlineData(BarcodeType.QrCode)>
         <InlineData(BarcodeType.Aztec)>
@@ -28,6 +28,7 @@ Namespace GalnoRel
 
             Dim bmp = DirectCast(barcode.Image, Bitmap)
             Assert.Equal(oneFold * 3, bmp.Width)
+            Assert.Equal(bmp.Width, bmp.Height)
             Assert.Contains(Enumerable.Range(0, bmp.Width * bmp.Height), Function(i) bmp.GetPixel(i Mod bmp.Width, i \ bmp.Width).R < 128)
         End Sub
 
