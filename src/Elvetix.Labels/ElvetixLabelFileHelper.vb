@@ -68,9 +68,9 @@ Public Module ElvetixLabelFileHelper
                         Dim b As Byte() = ms.ToArray
                         imgStore.Add(b)
                         imgSizes(icount) = b.Length
-                        icount += 1
                     End If
                 End Using
+                icount += 1
             End If
         Next
 

@@ -26,6 +26,8 @@ Namespace Labels
         <Fact>
         Public Sub SavedIblFileLoadsBackWithTheSameComponents()
             Dim builder = BuildLabel()
+            ' An image element with no picture yet comes before the one with a picture.
+            builder.Components.Add(New ImageInfo With {.Key = "Image0", .Location = New Point(300, 100), .Size = New Size(40, 40)})
             builder.Components.Add(New ImageInfo With {.Key = "Image1", .Location = New Point(300, 20), .Size = New Size(40, 40), .Image = New Bitmap(8, 8)})
             Dim label = builder.Label
 
@@ -45,7 +47,8 @@ Namespace Labels
             Assert.Equal("ABC123", barcode.BarcodeData)
             Assert.Equal(BarcodeType.Code128, barcode.BarcodeType)
             Assert.Equal("Barcode1", barcode.Key)
-            Assert.Equal(New Size(8, 8), DirectCast(loaded.Components(2), ImageInfo).Image.Size)
+            Assert.Null(DirectCast(loaded.Components(2), ImageInfo).Image)
+            Assert.Equal(New Size(8, 8), DirectCast(loaded.Components(3), ImageInfo).Image.Size)
             Dim line = Assert.Single(loaded.CustGraphics)
             Assert.Equal(EntryType.Line, line.Type)
             Assert.Equal(New Point(200, 10), line.EndPoint)
