@@ -13,17 +13,16 @@ Namespace FileUtilities
 				Throw New ArgumentNullException("labelData")
 			End If
 
-			' Image.FromStream decodes from imgStream, which is closed when this method returns.
+			' Image.FromStream decodes from imgStream, which stays open for the lifetime of the returned image.
 			Using str As New MemoryStream(labelData)
 				str.Seek(0, SeekOrigin.Begin)
 				Using br As New BinaryReader(str)
 					Dim header As New IBLHeader()
 					header.LoadHeader(br)
 
-					Using imgStream As New MemoryStream(header.PImageData)
-						Dim img As Drawing.Image = Drawing.Image.FromStream(imgStream)
-						Return img
-					End Using
+					Dim imgStream As New MemoryStream(header.PImageData)
+					Dim img As Drawing.Image = Drawing.Image.FromStream(imgStream)
+					Return img
 				End Using
 			End Using
 		End Function
