@@ -58,10 +58,10 @@ Public Class ImageInfo
             .InitialZIndex = i.TopMost
             ' Missing or empty image data leaves Image as Nothing.
             If i.LoadedImageData IsNot Nothing AndAlso i.LoadedImageData.Length > 0 Then
-                Using ms As New IO.MemoryStream(i.LoadedImageData)
-                    ms.Position = 0
-                    .Image = New Bitmap(ms)
-                End Using
+                ' The stream stays open for the lifetime of the bitmap, as GDI+ requires.
+                Dim ms As New IO.MemoryStream(i.LoadedImageData)
+                ms.Position = 0
+                .Image = New Bitmap(ms)
             End If
         End With
         i = Nothing
@@ -224,7 +224,7 @@ Public Class ImageInfo
         Set(value As Image)
             origImage = value
             If value Is Nothing Then
-                MyBase.Image = Nothing
+                DeleteRenderedImage()
                 Exit Property
             Else
                 DeleteRenderedImage()
