@@ -204,6 +204,7 @@ Public Class LabelInfo
                 ly = 0
             Case ContentAlignment.TopCenter
                 lx = (Me.ClientRectangle.Width - sz.Width) / 2
+                If Rotation = 90 OrElse Rotation = 270 Then lx = (Me.ClientRectangle.Width - sz.Height) / 2
                 ly = 0
             Case ContentAlignment.TopRight
                 ly = 0
