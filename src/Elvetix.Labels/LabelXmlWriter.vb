@@ -86,6 +86,7 @@ Public Class LabelXmlWriter
 			' to the writer.
 			Throw New Exception("Invalid Label Component Type: " & component.GetType().Name)
 		End If
+		_xw.WriteEndElement()
 	End Sub
 
 #End Region
