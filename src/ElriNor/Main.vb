@@ -331,5 +331,6 @@ Public Class Main
         'and this results in an access denied or file not found error (I don't recall which).
     End Sub
 
+    <System.ThreadStatic()>
     Shared _bResolvingAssembly As Boolean = False
 End Class
