@@ -65,6 +65,8 @@ Partial Public Class MainForm
                 ' After an error, layoutId stays -1 so the caller sees a failed save.
                 Exit Try
             End Try
+        ElseIf layout.LayoutImage IsNot Nothing Then
+            layout.LayoutImage.Dispose()
         End If
         Return layoutId
     End Function
@@ -166,6 +168,8 @@ Partial Public Class MainForm
                 writer.Flush()
                 writer.Close()
                 Return writer.ToString()
+            ElseIf layout.LayoutImage IsNot Nothing Then
+                layout.LayoutImage.Dispose()
             End If
         End If
         Return Nothing
@@ -390,6 +394,7 @@ Partial Public Class MainForm
                 mgmtConsoleLocation = _
                     Microsoft.Win32.Registry.LocalMachine.OpenSubKey("SOFTWARE\GarteTec\ZenneRix Management Console", False).GetValue( _
                     "Location").ToString()
+                System.Diagnostics.Process.Start(mgmtConsoleLocation)
             Catch ex As Exception
                 LoggingHandler.HandleError(ex)
                 MessageBox.Show("Cannot Start ZenneRix Management Console. Check to see if it is installed and try again.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -553,7 +558,11 @@ Partial Public Class MainForm
         IntraStatusBar.Panels("SortType").Text = ResourceValuesContext.Instance.GetString("receive_verify")
 
         Main.UpdateSplashStatusText(ResourceValuesContext.Instance.GetString("splash_launching_app"))
-        SetSortMode(ZenneRixData.GetClientSettings().Sort.SortMode)
+        If AssetManifest.Current.Mode = DesktopClientProcessType.ToDos Then
+            SetSortMode(ZenneRixData.GetClientSettings().ToDo.SortMode)
+        Else
+            SetSortMode(ZenneRixData.GetClientSettings().Sort.SortMode)
+        End If
 
         ' The form is maximised and shown before the splash closes, so there is no moment with
         ' neither on screen.
@@ -566,9 +575,13 @@ Partial Public Class MainForm
     Private Sub ClientSettings_ValueChanged(ByVal sender As Object, ByVal key As IntraField(Of Settings.ClientSettingsKey))
         Select Case key.Field
             Case Settings.ClientSettingsKey.DefaultSortMode
-                SetSortMode(ZenneRixData.GetClientSettings().Sort.SortMode)
+                If AssetManifest.Current.Mode <> DesktopClientProcessType.ToDos Then
+                    SetSortMode(ZenneRixData.GetClientSettings().Sort.SortMode)
+                End If
             Case Settings.ClientSettingsKey.ToDoSortMode
-                SetSortMode(ZenneRixData.GetClientSettings().ToDo.SortMode)
+                If AssetManifest.Current.Mode = DesktopClientProcessType.ToDos Then
+                    SetSortMode(ZenneRixData.GetClientSettings().ToDo.SortMode)
+                End If
             Case Settings.ClientSettingsKey.ReceiveDefaultScreenLayout, _
                 Settings.ClientSettingsKey.SortDefaultScreenLayout, _
                 Settings.ClientSettingsKey.ToDoDefaultScreenLayout
