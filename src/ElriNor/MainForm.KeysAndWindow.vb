@@ -136,7 +136,7 @@ Partial Public Class MainForm
         ' This block runs whatever was handled above, and it tests Control.ModifierKeys rather
         ' than e.Modifiers, so Ctrl+Shift+M toggles the sort mode as well.
         Select Case AssetManifest.Current.Mode
-            Case DesktopClientProcessType.Sort
+            Case DesktopClientProcessType.Sort, DesktopClientProcessType.ToDo
                 If (ModifierKeys And Keys.Control) = Keys.Control Then
                     Select Case e.KeyCode
                         Case Keys.F
@@ -176,8 +176,8 @@ Partial Public Class MainForm
     End Sub
 
     ''' <summary>
-    ''' Only the stored flag flips here; the window itself is put into full screen by
-    ''' MainForm_Shown.
+    ''' Only the stored flag flips here; ClientSettings_ValueChanged then puts the window into or
+    ''' out of full screen, and at startup MainForm_Shown applies the stored flag.
     ''' </summary>
     Private Sub ToggleFullscreenMode()
         ZenneRixData.GetClientSettings().Main.FullScreenModeEnabled = Not ZenneRixData.GetClientSettings().Main.FullScreenModeEnabled
