@@ -496,9 +496,10 @@ Public Class AssetFile
     Public Overridable Function GetFileHash() As String
 
         '' Get file as stream
-        Using oFs As New FileStream(Me.Filepath, FileMode.Open)
-            Dim offSha256 As New System.Security.Cryptography.SHA256CryptoServiceProvider()
-            Return Convert.ToBase64String(offSha256.ComputeHash(oFs))
+        Using oFs As New FileStream(Me.Filepath, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+            Using offSha256 As New System.Security.Cryptography.SHA256CryptoServiceProvider()
+                Return Convert.ToBase64String(offSha256.ComputeHash(oFs))
+            End Using
         End Using
 
     End Function
@@ -653,9 +654,9 @@ Public Class AssetFileCollection
         For index = 0 To Me.Count - 1
             Dim itm = MyBase.Item(index)
 
-            ' Two files whose Filepath is Nothing compare equal here. This includes
-            ' AssetFileImage, so a second path-less file is treated as already present.
-            If String.Equals(itm.Filepath, item.Filepath, StringComparison.OrdinalIgnoreCase) Then
+            ' A file without a Filepath, such as an AssetFileImage, is matched only by instance,
+            ' never by path.
+            If Not String.IsNullOrEmpty(item.Filepath) AndAlso String.Equals(itm.Filepath, item.Filepath, StringComparison.OrdinalIgnoreCase) Then
                 Return index
             End If
 
