@@ -233,7 +233,11 @@ Public Class ElvetixVarCollection(Of TElvetixVarType As ElvetixVar)
 
     Public Sub RemoveAt(index As Integer) Implements IList(Of TElvetixVarType).RemoveAt
         ' The argument is used as an Id key, not as a position. An unknown Id is ignored.
-        _hshElvetixVars.Remove(index)
+        Dim item As TElvetixVarType = Nothing
+        If _hshElvetixVars.TryGetValue(index, item) Then
+            RemoveHandler CType(item, INotifyPropertyChanged).PropertyChanged, AddressOf ItemVar_PropertyChanged
+            _hshElvetixVars.Remove(index)
+        End If
     End Sub
 
     Public Function GetEnumerator1() As IEnumerator Implements IEnumerable.GetEnumerator
