@@ -83,6 +83,8 @@ Public Class ToDos
         Set(value As Boolean)
             If value <> _bEnabled Then
                 _bEnabled = value
+
+                UpdateCanChangeLookupValue()
             End If
         End Set
     End Property
@@ -109,6 +111,7 @@ Public Class ToDos
             ' RejectChanges returns the row to Unchanged, so it can be matched and counted
             ' again.
             hshProcessedToDos(e.Asset).RejectChanges()
+            hshProcessedToDos.Remove(e.Asset)
         End If
         UpdateCanChangeLookupValue()
         UpdateAreAllAssetsProcessed()
@@ -314,7 +317,7 @@ Public Class ToDos
     ''' <remarks></remarks>
     Public Function IsToDoItem(assetId As String) As FindToDoItemResults
         Dim colname As String = GetAssetMatchColumn()
-        Dim val As String = assetId
+        Dim val As String = Me.AssetMatchPattern
         If String.IsNullOrEmpty(Me.AssetMatchPattern) = True Then
             ' there is no spoofing pattern. So we'll use the actual assetid itself
             val = assetId
