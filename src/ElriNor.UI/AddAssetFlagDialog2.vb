@@ -9,6 +9,7 @@ Imports Elvetix.Core.Win.UI
 Public Class AddAssetFlagDialog2
     Private _alert As FlagRecord
     Private _bCanEditAssetId As Boolean = True
+    Private Shared _dialogIcon As System.Drawing.Icon
 
     Public Sub New()
         InitializeComponent()
@@ -18,7 +19,9 @@ Public Class AddAssetFlagDialog2
         Me.FlagStartDateTime.AccessibleName = "Flag Not Effective Until"
         Me.FlagEndDateTime.AccessibleName = "Flag Not Effective After"
         MyBase.Font = GlobalLibrary.UserFont
-        Me.Icon = System.Drawing.Icon.FromHandle(DirectCast(SharedResourceHelper.Asset_Dark_HighContrast_16x16, Bitmap).GetHicon)
+        ' The icon handle is made once and shared by every dialog, so opening one takes no new handle.
+        If _dialogIcon Is Nothing Then _dialogIcon = System.Drawing.Icon.FromHandle(DirectCast(SharedResourceHelper.Asset_Dark_HighContrast_16x16, Bitmap).GetHicon)
+        Me.Icon = _dialogIcon
         Me.UltraValidator1.ErrorAppearance = ZenneRixUiHelper.TextBoxErrorAppearance
         Me.UltraValidator1.NotificationSettings.Action = NotificationAction.ErrorIcon
         Me.UltraValidator1.ValidationTrigger = ValidationTrigger.ControlValidating
@@ -26,7 +29,7 @@ Public Class AddAssetFlagDialog2
         ' passes.
         Dim assetIdValSettings As ValidationSettings = Me.UltraValidator1.GetValidationSettings(Me.txtAssetId)
         assetIdValSettings.IsRequired = True
-        assetIdValSettings.EmptyValueCriteria = EmptyValueCriteria.NullString
+        assetIdValSettings.EmptyValueCriteria = EmptyValueCriteria.NullOrEmptyString
 
         ' This default only holds if Alert is never set, because the Alert setter always replaces
         ' both dates.

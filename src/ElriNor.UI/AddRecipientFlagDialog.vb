@@ -7,6 +7,8 @@ Imports ElriNor.DataModels
 
 Partial Public Class AddRecipientFlagDialog
 
+    Private Shared _dialogIcon As Drawing.Icon
+
     Public Sub New()
         ' This call is required by the designer.
         InitializeComponent()
@@ -22,7 +24,9 @@ Partial Public Class AddRecipientFlagDialog
         Me.cboRecipient.DisplayLayout.NewColumnLoadStyle = Infragistics.Win.UltraWinGrid.NewColumnLoadStyle.Hide
         Me.cboRecipient.DisplayLayout.ScrollStyle = Infragistics.Win.UltraWinGrid.ScrollStyle.Immediate
 
-        Me.Icon = Drawing.Icon.FromHandle(DirectCast(SharedResourceHelper.Flag_Recipient_Small, Bitmap).GetHicon())
+        ' The icon handle is made once and shared by every dialog, so opening one takes no new handle.
+        If _dialogIcon Is Nothing Then _dialogIcon = Drawing.Icon.FromHandle(DirectCast(SharedResourceHelper.Flag_Recipient_Small, Bitmap).GetHicon())
+        Me.Icon = _dialogIcon
 
         Dim table = ElriNor.Core.ZenneRixData.GetRecipients()
         Me.cboRecipient.DataSource = table
