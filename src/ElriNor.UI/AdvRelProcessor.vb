@@ -217,10 +217,11 @@ Public Module AdvRelProcessor
     End If
 
     'First pass locate by trigger
-    Dim rel As AdvancedRelationshipDesktop = GetKeyPressTriggerFirstRelationshipMatch(args, AdvRelSourceFields.None, GetCurrentScreen().Value)
+    Dim screen As AdvRelsDesktopScreenContexts? = GetCurrentScreen()
+    If Not screen.HasValue Then Return RunAdvRel(Nothing)
+    Dim rel As AdvancedRelationshipDesktop = GetKeyPressTriggerFirstRelationshipMatch(args, AdvRelSourceFields.None, screen.Value)
 
-    ' The lookup above calls Value on GetCurrentScreen's result. That throws
-    ' InvalidOperationException unless the manifest mode is Processing, GenBoxing or Dock.
+    ' A manifest mode other than Processing, GenBoxing or Dock has no screen and runs no rule.
     Return RunAdvRel(rel)
   End Function
 
@@ -238,7 +239,9 @@ Public Module AdvRelProcessor
     End If
 
     'First pass locate by trigger
-    Dim rel As AdvancedRelationshipDesktop = GetIntraEventTriggerFirstRelationshipMatch(eventType, AdvRelSourceFields.None, GetCurrentScreen().Value)
+    Dim screen As AdvRelsDesktopScreenContexts? = GetCurrentScreen()
+    If Not screen.HasValue Then Return RunAdvRel(Nothing)
+    Dim rel As AdvancedRelationshipDesktop = GetIntraEventTriggerFirstRelationshipMatch(eventType, AdvRelSourceFields.None, screen.Value)
 
     Return RunAdvRel(rel)
   End Function
@@ -591,7 +594,7 @@ Public Module AdvRelProcessor
 
     ' The focused control must have been registered through AddFocusableControl. Any other
     ' control fails every focus condition.
-    If Not _hshFocusControls.ContainsKey(ctl) Then
+    If ctl Is Nothing OrElse Not _hshFocusControls.ContainsKey(ctl) Then
       Return False
     Else
       source = _hshFocusControls(ctl)
@@ -712,7 +715,9 @@ Public Module AdvRelProcessor
               AssetManifest.Current.Submit()
 
             Case AdvancedRelationships.AdvRelsActionType.SubmitBackgroundAsset
-              Call DoSubmitBackgroundAsset(CType(Action, SubmitBackgroundAssetAction))
+              If Not DoSubmitBackgroundAsset(CType(Action, SubmitBackgroundAssetAction)) Then
+                Throw New InvalidOperationException("The background asset could not be added or submitted.")
+              End If
 
             Case AdvancedRelationships.AdvRelsActionType.GenerateRandomString
 
@@ -1035,13 +1040,15 @@ Public Module AdvRelProcessor
           Exit Sub
         End If
 
-        If action.Field = AdvRelsDesktopGetField_ID.ScaleGrossWeight Then
-          var = Convert.ToString(ws.GetWeight)
-        ElseIf action.Field = AdvRelsDesktopGetField_ID.ScaleGrossWeightWithUnits Then
-          var = ws.GetWeightWithUnits
-        End If
-
-        ws.Dispose()
+        Try
+          If action.Field = AdvRelsDesktopGetField_ID.ScaleGrossWeight Then
+            var = Convert.ToString(ws.GetWeight)
+          ElseIf action.Field = AdvRelsDesktopGetField_ID.ScaleGrossWeightWithUnits Then
+            var = ws.GetWeightWithUnits
+          End If
+        Finally
+          ws.Dispose()
+        End Try
 
       Case AdvRelsDesktopGetField_ID.ItemVariableIsLocked
         Dim iVarID As Integer = action.Field.VarId.Value
@@ -1195,7 +1202,9 @@ Public Module AdvRelProcessor
 
     ds = ZenneRixData.ProcessServerSideAdvRelAction(dbValueAction.ID.Value, dbValueAction.GetTokensInScope())
 
-    dbValueAction.SetQueryResults(ds.Tables(0))
+    If ds IsNot Nothing AndAlso ds.Tables.Count > 0 Then
+      dbValueAction.SetQueryResults(ds.Tables(0))
+    End If
 
     ' An empty result lets the rule continue unless the action is set to cancel on no results. A
     ' result with rows always lets it continue.
@@ -1313,7 +1322,7 @@ Public Module AdvRelProcessor
           textEditor.SelectionLength = 0
         Case FocusDesktopFieldAction.SelectionType.End
           If textEditor.TextLength > 0 Then
-            textEditor.SelectionStart = textEditor.TextLength - 1
+            textEditor.SelectionStart = textEditor.TextLength
           Else
             textEditor.SelectionStart = 0
           End If
@@ -1334,7 +1343,7 @@ Public Module AdvRelProcessor
           txt.SelectionLength = 0
         Case FocusDesktopFieldAction.SelectionType.End
           If txt.TextLength > 0 Then
-            txt.SelectionStart = txt.TextLength - 1
+            txt.SelectionStart = txt.TextLength
           Else
             txt.SelectionStart = 0
           End If
@@ -1522,7 +1531,7 @@ Public Module AdvRelProcessor
     Dim processAssetInput As New Elvetix.Contracts.Data.Asset.ProcessAssetInput(currentAssetId)
     processAssetInput.ProcessExtCarrier = False
     processAssetInput.ProcessType = CType(AssetManifest.Current.Mode, ScreenMode).ToString
-    processAssetInput.ManifestId = New Guid().ToString()
+    processAssetInput.ManifestId = manifest.ManifestId
     processAssetInput.DecodePurolator = False
 
     ' A non-zero result from AddAsset or Submit counts as failure.
