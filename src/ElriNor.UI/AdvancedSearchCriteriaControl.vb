@@ -138,7 +138,7 @@ Public Class AdvancedSearchCriteriaControl
         vlAllComparison.ValueListItems.Add(SearchComparisonType.NotContains, Intra.Resources.Core.ResourceValuesContext.Instance.GetString("does_not_contain"))
         vlAllComparison.ValueListItems.Add(SearchComparisonType.NotStartsWith, Intra.Resources.Core.ResourceValuesContext.Instance.GetString("does_not_start_with"))
         vlAllComparison.ValueListItems.Add(SearchComparisonType.NotEndsWith, Intra.Resources.Core.ResourceValuesContext.Instance.GetString("does_not_end_with"))
-        vlAllComparison.ValueListItems.Add(SearchComparisonType.NotEqualTo, Intra.Resources.Core.ResourceValuesContext.Instance.GetString("not_like") & " (!*)")
+        vlAllComparison.ValueListItems.Add(SearchComparisonType.NotLike, Intra.Resources.Core.ResourceValuesContext.Instance.GetString("not_like") & " (!*)")
         vlAllComparison.ValueListItems.Add(SearchComparisonType.IsEmpty, Intra.Resources.Core.ResourceValuesContext.Instance.GetString("is_empty"))
         vlAllComparison.ValueListItems.Add(SearchComparisonType.IsNotEmpty, Intra.Resources.Core.ResourceValuesContext.Instance.GetString("is_not_empty"))
         vlAllComparison.ValueListItems.Add(SearchComparisonType.GreaterThan, Intra.Resources.Core.ResourceValuesContext.Instance.GetString("greater_than") & " (>)")
@@ -169,7 +169,7 @@ Public Class AdvancedSearchCriteriaControl
         vlStringComparison.ValueListItems.Add(SearchComparisonType.NotContains, Intra.Resources.Core.ResourceValuesContext.Instance.GetString("does_not_contain"))
         vlStringComparison.ValueListItems.Add(SearchComparisonType.NotStartsWith, Intra.Resources.Core.ResourceValuesContext.Instance.GetString("does_not_start_with"))
         vlStringComparison.ValueListItems.Add(SearchComparisonType.NotEndsWith, Intra.Resources.Core.ResourceValuesContext.Instance.GetString("does_not_end_with"))
-        vlStringComparison.ValueListItems.Add(SearchComparisonType.NotEqualTo, Intra.Resources.Core.ResourceValuesContext.Instance.GetString("not_like") & " (!*)")
+        vlStringComparison.ValueListItems.Add(SearchComparisonType.NotLike, Intra.Resources.Core.ResourceValuesContext.Instance.GetString("not_like") & " (!*)")
         vlStringComparison.ValueListItems.Add(SearchComparisonType.IsEmpty, Intra.Resources.Core.ResourceValuesContext.Instance.GetString("is_empty"))
         vlStringComparison.ValueListItems.Add(SearchComparisonType.IsNotEmpty, Intra.Resources.Core.ResourceValuesContext.Instance.GetString("is_not_empty"))
 
