@@ -497,8 +497,12 @@ Public Class AssetFilesControl
                 removeFromAll = True
         End Select
 
+        Dim filesToRemove As New List(Of AssetFile)
         For Each row As UltraGridRow In filesGrid.Selected.Rows
-            Dim assetFile As AssetFile = CType(row.ListObject, AssetFile)
+            filesToRemove.Add(CType(row.ListObject, AssetFile))
+        Next
+
+        For Each assetFile As AssetFile In filesToRemove
             AssetManifest.Current.RemoveFile(assetFile, removeFromAll)
         Next
     End Sub
@@ -514,13 +518,14 @@ Public Class AssetFilesControl
             If TypeOf assetFile IsNot AssetFileImage Then
                 Try
                     ' UseShellExecute opens the file with its associated program. Using disposes
-                    ' only the Process object, and launch errors are ignored.
+                    ' only the Process object, and launch errors are shown to the user.
                     Using proc As New Process()
                         proc.StartInfo.UseShellExecute = True
                         proc.StartInfo.FileName = assetFile.Filepath
                         proc.Start()
                     End Using
                 Catch ex As Exception
+                    MessageBox.Show(ex.Message, String.Empty, MessageBoxButtons.OK, MessageBoxIcon.Error)
                 End Try
             End If
         End If
