@@ -60,7 +60,7 @@ Namespace Global.ElriNor.UI.Logging
         Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
             Get
                 If Object.ReferenceEquals(resourceMan, Nothing) Then
-                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("ElriNor.UI.AboutElvetix", GetType(AboutElvetix).Assembly)
+                    Dim temp As Global.System.Resources.ResourceManager = New Global.System.Resources.ResourceManager("ElriNor.UI.AboutLogisticsOs", GetType(AboutLogisticsOs).Assembly)
                     resourceMan = temp
                 End If
                 Return resourceMan
