@@ -195,6 +195,7 @@ Partial Public Class ElvetixOptions
         Else
             AdvRelProcessor.Enabled = False
         End If
+        ElriNor.Core.ZenneRixData.GetClientSettings().Main.AdvancedRelationshipsEnabled = cbAdvRelsEnabled.Checked
     End Sub
 
     Private Sub ElvetixOptionGroupBox_Click(sender As Object, e As EventArgs) Handles ElvetixOptionGroupBox.Click
