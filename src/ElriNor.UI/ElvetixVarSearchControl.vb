@@ -23,7 +23,7 @@ Public Class ElvetixVarSearchControl
         l.ValueListItems.Add(SearchComparisonType.DoesNotContain, ResourceValuesContext.Instance().GetString("does_not_contain"))
         l.ValueListItems.Add(SearchComparisonType.DoesNotStartWith, ResourceValuesContext.Instance().GetString("does_not_start_with"))
         l.ValueListItems.Add(SearchComparisonType.DoesNotEndWith, ResourceValuesContext.Instance().GetString("does_not_end_with"))
-        l.ValueListItems.Add(SearchComparisonType.NotEquals, ResourceValuesContext.Instance().GetString("not_like") & " (!*)")
+        l.ValueListItems.Add(SearchComparisonType.NotLike, ResourceValuesContext.Instance().GetString("not_like") & " (!*)")
         l.ValueListItems.Add(SearchComparisonType.IsEmpty, ResourceValuesContext.Instance().GetString("is_empty"))
         l.ValueListItems.Add(SearchComparisonType.IsNotEmpty, ResourceValuesContext.Instance().GetString("is_not_empty"))
 
