@@ -1254,9 +1254,8 @@ Partial Public Class AssetDetailsControl
         If e.Button = MouseButtons.Right Then
             Dim row = UltraGridHelper.GetLastEnteredRow(detailsGrid)
             If row IsNot Nothing AndAlso row.IsDataRow Then
-                ' The old selection is cleared only when the clicked row is neither active nor
-                ' selected.
-                If Not row.IsActiveRow AndAlso Not row.Selected Then
+                ' The old selection is cleared only when the clicked row is not selected.
+                If Not row.Selected Then
                     detailsGrid.Selected.Rows.Clear()
                     detailsGrid.Refresh()
                 End If

@@ -18,6 +18,7 @@ Public Class FlagControl
         ' The grid binds directly to the shared flag list, so additions and removals there show up
         ' without a reload.
         FlagGrid.DataSource = ElriNor.DataModels.AssetManifest.Current.Flags
+        If ElriNor.DataModels.AssetManifest.Current.Flags.Count > 0 Then Me.lblNoAlerts.Visible = False
         AddHandler ElriNor.DataModels.AssetManifest.Current.Flags.FlagAdded, AddressOf AssetManifestFlags_FlagAdded
         AddHandler ElriNor.DataModels.AssetManifest.Current.Flags.FlagsCleared, AddressOf AssetManifestFlags_FlagsCleared
         InitContextMenu()
@@ -232,7 +233,7 @@ Public Class FlagControl
                     ' Right-clicking an unselected row replaces the selection with that row.
                     ' Right-clicking a row already selected keeps a multi-row selection, so delete
                     ' acts on all of them.
-                    If Not row.IsActiveRow AndAlso row.Selected = False Then
+                    If row.Selected = False Then
                         'The row that the user right-clicked is not selected, so deselect all other rows and activate the right-clicked row
                         grid.Selected.Rows.Clear()
                         grid.Refresh()

@@ -1004,9 +1004,9 @@ Partial Public Class RecipLocSelectionControl
       Dim activeRow As UltraGridRow = UltraGridHelper.GetLastEnteredRow(LRGrid)
       Dim isValidRow As Boolean = (activeRow IsNot Nothing AndAlso activeRow.IsDataRow)
       If (isValidRow) Then
-        ' Right-clicking a row that is neither active nor selected drops the old selection, so
-        ' only the clicked row ends up selected.
-        If Not activeRow.IsActiveRow AndAlso Not activeRow.Selected Then
+        ' Right-clicking a row that is not selected drops the old selection, so only the
+        ' clicked row ends up selected.
+        If Not activeRow.Selected Then
           LRGrid.Selected.Rows.Clear()
           LRGrid.Refresh()
         End If

@@ -492,7 +492,7 @@ Public Class ToDoControl
             If validRightClick Then
                 ' Right-clicking a row outside the current selection replaces the selection with
                 ' that row. Right-clicking an already selected row keeps a multi-row selection.
-                If Not activeRow.IsActiveRow AndAlso Not activeRow.Selected Then
+                If Not activeRow.Selected Then
                     grid.Selected.Rows.Clear()
                     grid.Selected.Cells.Clear()
                     grid.ActiveRow = Nothing
