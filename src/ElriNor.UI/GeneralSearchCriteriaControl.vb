@@ -217,6 +217,7 @@ Public Class GeneralSearchCriteriaControl
             txtAssetId.Text = value.AssetId
             txtParentId.Text = value.ParentId
             DateRangeControl1.DateRange = value.DateRange
+            cboRecipSearchType.Value = value.RecipSearchType
 
             'Set the carrier selection
             If value.Carriers IsNot Nothing Then

@@ -38,6 +38,10 @@ Namespace Search
                 general.Criteria = New GeneralSearchCriteria With {.Statuses = {"Delivered"}}
                 Assert.True(general.IsValidSearch(False))
                 Assert.Equal({"FIND-03", "FIND-04"}, Found(general.Criteria))
+
+                ' Criteria loaded for destination recipients only are built back the same way.
+                general.Criteria = New GeneralSearchCriteria With {.Statuses = {"Delivered"}, .RecipSearchType = BasicSearchCriteria.RecipientSearchType.Destination}
+                Assert.Equal(BasicSearchCriteria.RecipientSearchType.Destination, general.GeneralSearchCriteria.RecipSearchType)
             End Using
         End Sub
 
