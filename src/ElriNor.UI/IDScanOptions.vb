@@ -56,6 +56,7 @@ Public Class IDScanOptions
 
             Dim fs As FileStream = New FileStream(Dir & "\idconfig.ini", FileMode.Open, FileAccess.Read)
             Dim scre As StreamReader = New StreamReader(fs)
+            Try
 
             Dim s As String = scre.ReadLine()
             ' Reading stops at the end of the file or at the first blank line; later lines are
@@ -91,8 +92,10 @@ Public Class IDScanOptions
                 s = scre.ReadLine()
             End While
 
+            Finally
             scre.Close()
             fs.Close()
+            End Try
 
         Else
             DelimiterTextBox.Text = ","
