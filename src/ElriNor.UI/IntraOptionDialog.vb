@@ -17,6 +17,7 @@ Public Class IntraOptionDialog
     Dim toDoOptionsControl As UI.ToDoOptions
     Dim m_iSelectedNode As Integer
     Dim m_eSelectedParent As NodeSelectType
+    Dim m_sSelectedOption As String
     Public Sub New(Optional ByVal nType As NodeSelectType = NodeSelectType.System, Optional ByVal spOption As String = vbNullString)
 
         ' The role check runs before InitializeComponent, so users without EditClientSettings get
@@ -33,6 +34,7 @@ Public Class IntraOptionDialog
         InitializeOptionPanels()
         OptionTree.ExpandAll()
         m_eSelectedParent = nType
+        m_sSelectedOption = spOption
         If (Not spOption Is Nothing) AndAlso spOption.Length > 0 Then
             If nType = NodeSelectType.System Then
                 ' Index 1 is expected to be the System Options root and index 0 the Intra Options
@@ -155,7 +157,11 @@ Public Class IntraOptionDialog
         OptionTree.ExpandAll()
         ' Selecting this node raises AfterSelect, which shows the first page; without it, the
         ' holder would show only hidden pages.
-        OptionTree.Nodes("IntraOpt").Selected = True
+        If (Not m_sSelectedOption Is Nothing) AndAlso m_sSelectedOption.Length > 0 Then
+            OptionTree.Nodes(If(m_eSelectedParent = NodeSelectType.System, 1, 0)).Nodes(m_iSelectedNode).Selected = True
+        Else
+            OptionTree.Nodes("IntraOpt").Selected = True
+        End If
     End Sub
 
     Private Sub OptionTree_AfterSeect(sender As System.Object, e As Infragistics.Win.UltraWinTree.SelectEventArgs) Handles OptionTree.AfterSelect

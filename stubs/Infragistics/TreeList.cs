@@ -34,6 +34,7 @@ namespace Infragistics.Win.UltraWinTree
         public bool Selected { get => IsSelected; set { if (value && TreeView != null) TreeView.SelectedNode = this; } }
         public bool Expanded { get => IsExpanded; set { if (value) Expand(); else Collapse(); } }
         public new UltraTreeNode Parent => base.Parent as UltraTreeNode;
+        public new TreeNodesCollection Nodes => new TreeNodesCollection(base.Nodes);
     }
 
     public class SelectedNodesCollection : IEnumerable<UltraTreeNode>
