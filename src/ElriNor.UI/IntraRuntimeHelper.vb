@@ -528,7 +528,7 @@ Public Module IntraRuntimeHelper
         Using d As New LabelDialog
             d.StartPosition = FormStartPosition.CenterParent
             ZenneRixUiHelper.ApplyControlTheme(d)
-            If d.ShowDialog() = DialogResult.OK Then
+            If d.ShowDialog(owner) = DialogResult.OK Then
                 Return d.LabelRecord
             End If
         End Using
