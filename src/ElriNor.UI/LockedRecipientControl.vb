@@ -40,9 +40,10 @@ Public Class LockedRecipientControl
             Case RecipientType.Person
                 lblRecipient.Appearance.Image = ZenneRixUiHelper.SelectImage(SharedResourceHelper.Recip_Person_Dark_Small, SharedResourceHelper.Recip_Person_Dark_HighContrast_Small)
 
-            ' Other types set no image, so an icon from an earlier call stays.
+            ' Other types show no image, so an icon from an earlier call is cleared.
             Case Else
                 'leave blank
+                lblRecipient.Appearance.Image = Nothing
 
         End Select
 
