@@ -36,9 +36,9 @@ Partial Public Class MainPanel
             Case "ItemVarApplyType"
                 Dim ctl As StateButtonTool = DirectCast(tool, StateButtonTool)
                 If ctl.Checked Then
-                    tool.SharedProps.ToolTipText = ResourceValuesContext.Instance.GetString("tooltip_enable_apply_to_all_itemvars")
-                Else
                     tool.SharedProps.ToolTipText = ResourceValuesContext.Instance.GetString("tooltip_disable_apply_to_all_itemvars")
+                Else
+                    tool.SharedProps.ToolTipText = ResourceValuesContext.Instance.GetString("tooltip_enable_apply_to_all_itemvars")
                 End If
         End Select
     End Sub
