@@ -326,6 +326,7 @@ Public Class ManageScreenLayoutsDialog
 				' If we right clicked on a layout that is not selected, select it
 				If Not dataRow.IsActiveRow AndAlso Not dataRow.Selected Then
 					grid.Selected.Rows.Clear()
+					dataRow.Selected = True
 					grid.Refresh()
 				End If
 
@@ -451,6 +452,7 @@ Public Class ManageScreenLayoutsDialog
 		' They keep 3px at the sides, 22px under the caption and 2px at the bottom. For a 294 x
 		' 164 client area this gives (3, 22, 288, 140).
 		MAX_IMG_BOUNDS = New System.Drawing.Rectangle(3, 22, gbPreviewImage.ClientSize.Width - 6, gbPreviewImage.ClientSize.Height - 22 - 2)
+		RefreshScreenLayoutImage()
 	End Sub
 
 	Private Sub screenLayoutsToolbarsManager_ToolClick(sender As Object, e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs) Handles screenLayoutsToolbarsManager.ToolClick
@@ -733,11 +735,11 @@ Public Class ManageScreenLayoutsDialog
 			Dim layoutDescription As String = Convert.ToString(row.GetCellValue("Layout_Description"))
 
 			Dim formattedText As String = String.Format("<b>{0}:</b>", ResourceValuesContext.Instance.GetString("Name"))
-			formattedText &= String.Concat("<p>", layoutName, "</p>", "<br />")
+			formattedText &= String.Concat("<p>", System.Security.SecurityElement.Escape(layoutName), "</p>", "<br />")
 			' The description block is left out when the description is empty.
 			If Not String.IsNullOrEmpty(layoutDescription) Then
 				formattedText &= String.Format("<b>{0}:</b>", ResourceValuesContext.Instance.GetString("description"))
-				formattedText &= String.Concat("<p>", layoutDescription, "</p>")
+				formattedText &= String.Concat("<p>", System.Security.SecurityElement.Escape(layoutDescription), "</p>")
 			End If
 
 			layoutPropertiesLabel.Value = formattedText
