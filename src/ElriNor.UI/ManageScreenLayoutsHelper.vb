@@ -69,12 +69,13 @@ Public Module ManageScreenLayoutsHelper
        ''' <param name="grid">The grid itself.</param>
        Public Sub DoLayoutImport(ByVal grid As UltraGrid)
 		' Figure out which files to import.
-		Dim dlgGetFiles As New OpenFileDialog()
-		dlgGetFiles.Filter = "Elvetix Layout Files|*.ilx"
-		dlgGetFiles.Multiselect = True
-		' Cancelling the dialog leaves the grid unchanged.
-		If dlgGetFiles.ShowDialog() <> DialogResult.OK Then Return
-		ImportLayouts(grid, dlgGetFiles.FileNames)
+		Using dlgGetFiles As New OpenFileDialog()
+			dlgGetFiles.Filter = "Elvetix Layout Files|*.ilx"
+			dlgGetFiles.Multiselect = True
+			' Cancelling the dialog leaves the grid unchanged.
+			If dlgGetFiles.ShowDialog() <> DialogResult.OK Then Return
+			ImportLayouts(grid, dlgGetFiles.FileNames)
+		End Using
 	End Sub
 
 
@@ -109,6 +110,7 @@ Public Module ManageScreenLayoutsHelper
 		' Get the existing layout and retrieve the image (important to do this before conversion, since the conversion
 		' does not copy the image, but the copy should have it so the wizard will show the image.
 		Dim layoutOld As ElvetixLayoutManager.ElvetixLayout = GetLayoutFromRow(row, True)
+		If layoutOld Is Nothing Then Return Nothing
 		layoutOld.LayoutImage = GetLayoutImageFromRow(row)
 
 		' Convert to the target type.
@@ -131,7 +133,7 @@ Public Module ManageScreenLayoutsHelper
 		Dim drLayoutRow As UltraGridRow = grid.GetBoundDataRow(drLayout)
 		grid.Selected.Rows.Clear()
 		grid.ActiveRow = drLayoutRow
-		drLayoutRow.Selected = True
+		If drLayoutRow IsNot Nothing Then drLayoutRow.Selected = True
 		Return drLayout
 	End Function
 
@@ -213,7 +215,9 @@ Public Module ManageScreenLayoutsHelper
 
 			If (imagebin IsNot Nothing) AndAlso (imagebin.Length > 0) Then
 				Using ms As New System.IO.MemoryStream(imagebin)
-					bmp = Image.FromStream(ms)
+					Using src As Image = Image.FromStream(ms)
+						bmp = New Bitmap(src)
+					End Using
 				End Using
 			End If
 		Else
@@ -249,7 +253,9 @@ Public Module ManageScreenLayoutsHelper
 			Dim layoutImageBin As Byte() = bmpDataColl(Elvetix.Contracts.Data.Asset.IntraImageType.LayoutData).ImageData
 			If (layoutImageBin IsNot Nothing) AndAlso (layoutImageBin.Length > 0) Then
 				Using ms As New System.IO.MemoryStream(layoutImageBin)
-					Return Image.FromStream(ms)
+					Using src As Image = Image.FromStream(ms)
+						Return New Bitmap(src)
+					End Using
 				End Using
 			End If
 		End If
@@ -292,21 +298,25 @@ Public Module ManageScreenLayoutsHelper
 			If sfd.ShowDialog(owner) = DialogResult.OK Then
 				' Write out all the layouts in one file.
 				Dim writer As New ElvetixLayoutManager.ElvetixLayoutXmlWriter(sfd.FileName)
-				For Each row As UltraGridRow In rows
-					' Get the image.
-					Dim img As Image = ManageScreenLayoutsHelper.GetLayoutImageFromRow(row)
+				Try
+					For Each row As UltraGridRow In rows
+						' Get the image.
+						Dim img As Image = ManageScreenLayoutsHelper.GetLayoutImageFromRow(row)
 
-					' Get the layout object.
-					Dim layout As ElvetixLayoutManager.ElvetixLayout = Nothing
-					layout = ManageScreenLayoutsHelper.GetLayoutFromRow(row, True)
-					layout.LayoutImage = img
+						' Get the layout object.
+						Dim layout As ElvetixLayoutManager.ElvetixLayout = Nothing
+						layout = ManageScreenLayoutsHelper.GetLayoutFromRow(row, True)
+						If layout Is Nothing Then Continue For
+						layout.LayoutImage = img
 
-					' Write the layout.
-					writer.WriteLayout(layout)
-				Next row
-				' The writer is closed only after every selected layout is written, so all of
-				' them go into one file.
-				writer.Close()
+						' Write the layout.
+						writer.WriteLayout(layout)
+					Next row
+				Finally
+					' The writer is closed after every selected layout is written, or when writing
+					' fails, so all of them go into one file.
+					writer.Close()
+				End Try
 				Return True
 			End If
 		End Using
@@ -358,7 +368,7 @@ Public Module ManageScreenLayoutsHelper
 			Using ms As New System.IO.MemoryStream()
 				image.Save(ms, Imaging.ImageFormat.Png)
 				ms.Flush()	' Make sure all info from ms is transferred to barr.
-				drLayout("Layout_Image") = ms.GetBuffer()
+				drLayout("Layout_Image") = ms.ToArray()
 			End Using
 		End If
 		drLayout("Layout_Data") = barrLayoutData
