@@ -37,11 +37,11 @@ Public Class ManifestCountControl
         Dim s = AssetManifest.Current.Count.ToString()
         e.Graphics.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
         Using bf = ManifestCountControl.CalculateFontSizeToFill(s, ft, e.Graphics, Me.ClientSize)
-            Using drawingBrush = New SolidBrush(ForeColor)
-                e.Graphics.DrawString(s, bf, drawingBrush, ClientRectangle, New StringFormat() With {
+            Using drawingBrush = New SolidBrush(ForeColor), sf = New StringFormat() With {
                 .Alignment = StringAlignment.Center,
                 .LineAlignment = StringAlignment.Center
-            })
+            }
+                e.Graphics.DrawString(s, bf, drawingBrush, ClientRectangle, sf)
             End Using
         End Using
     End Sub
@@ -67,6 +67,7 @@ Public Class ManifestCountControl
             Dim drawingSize = gr.MeasureString(text, ft)
             ftOld = ft
             If drawingSize.Height > targetSize.Height OrElse drawingSize.Width > targetSize.Width Then
+                If ft.Size - fontSizeIncrement <= 0 Then Exit While
                 bFontLargerThanClientAtLeastOnce = True
                 ft = New Font(ft.FontFamily, ft.Size - fontSizeIncrement, ft.Style)
                 ftOld.Dispose()
@@ -74,8 +75,9 @@ Public Class ManifestCountControl
                 If bFontFitInClientAtLeastOnce Then Exit While
             Else
                 bFontFitInClientAtLeastOnce = True
-                ft = New Font(ft.FontFamily, ft.Size + fontSizeIncrement, ft.Style)
                 If bFontLargerThanClientAtLeastOnce Then Exit While
+                ft = New Font(ft.FontFamily, ft.Size + fontSizeIncrement, ft.Style)
+                ftOld.Dispose()
             End If
         End While
         Return ft

@@ -118,5 +118,18 @@ Namespace Receive
                     Assert.True(panel.Controls.Find("IDLookupTextBox", True).Single().Enabled)
                 End Sub)
         End Sub
+
+        <Fact>
+        Public Sub TheManifestCountPaintsWhenTheLayoutGivesItNoHeight()
+            WithMainPanel(
+                Sub(panel, session)
+                    Scan(panel, "CNT-1")
+                    Using count As New Global.ElriNor.UI.ManifestCountControl() With {.Size = New Drawing.Size(40, 0)}
+                        Using bmp As New Drawing.Bitmap(40, 1)
+                            count.DrawToBitmap(bmp, New Drawing.Rectangle(0, 0, 40, 1))
+                        End Using
+                    End Using
+                End Sub)
+        End Sub
     End Class
 End Namespace
