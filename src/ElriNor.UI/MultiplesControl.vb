@@ -29,6 +29,10 @@ Public Class MultiplesControl
         RemoveHandler AssetManifest.Current.PropertyChanged, AddressOf AssetManifest_PropertyChanged
     End Sub
 
+    Private Sub MultiplesControl_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        CleanupResources()
+    End Sub
+
     Private Sub AssetManifest_PropertyChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs)
         Dim propertyName As String = e.PropertyName
 
@@ -97,7 +101,7 @@ Public Class MultiplesControl
         Dim newValue As Integer?
 
         newValue = Nothing
-        If neMultiples IsNot Nothing AndAlso Not Convert.IsDBNull(neMultiples.Value) Then
+        If neMultiples IsNot Nothing AndAlso neMultiples.Value.HasValue Then
             newValue = Convert.ToInt32(neMultiples.Value)
         End If
 
