@@ -84,6 +84,10 @@ Public Class ParentIdControl
         AssetManifest.Current.ParentId.Value = ParentIDTextBox.Text
     End Sub
 
+    Private Sub ParentIdControl_DisposedUnhook(sender As Object, e As EventArgs) Handles MyBase.Disposed
+        RemoveHandler AssetManifest.Current.ParentId.PropertyChanged, AddressOf ParentId_PropertyChanged
+    End Sub
+
 
 #End Region
 
