@@ -368,6 +368,7 @@ Public Class RecipientLocationSelectorControl
                     MessageBox.Show(Me, "You must first specify filter conditions.",
                                     "Specify Filter Conditions",
                                     MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    RefreshLazyLoadMessageView()
                     Return
                 End If
 
@@ -424,7 +425,7 @@ Public Class RecipientLocationSelectorControl
         If _bShowLazyLoadRecipMessage Then
             Dim message As String = "Input Search filters and then hit the 'Enter' key to do a Recipient/Location lookup."
             Dim control As Control = CType(sender, Control)
-            Dim stringFormat As New StringFormat()
+            Using stringFormat As New StringFormat()
             stringFormat.Alignment = StringAlignment.Center
             stringFormat.LineAlignment = StringAlignment.Center
 
@@ -440,8 +441,9 @@ Public Class RecipientLocationSelectorControl
                     Dim rect As Rectangle = control.ClientRectangle
                     Dim dY As Int32 = 10
                     rect = New Rectangle(rect.X, rect.Y + dY, rect.Width, rect.Height - dY)
-                    e.Graphics.DrawString(message, font, brush, control.ClientRectangle, stringFormat)
+                    e.Graphics.DrawString(message, font, brush, rect, stringFormat)
                 End Using
+            End Using
             End Using
         End If
     End Sub
@@ -504,6 +506,7 @@ Public Class RecipientLocationSelectorControl
         If Args.Tool.Key = printLabelsTool.Key Then
 
             Dim loadingdialog As LabelDialog = New LabelDialog()
+            loadingdialog.Dispose()
 
             Using dialog As LabelDialog = New LabelDialog()
                 dialog.StartPosition = FormStartPosition.CenterParent
