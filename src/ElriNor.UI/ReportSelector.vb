@@ -124,7 +124,7 @@ Public Class ReportSelector
         column.Hidden = False
         ' Cells cannot be edited. The report runs from the name's cell button or from a
         ' double-click.
-        column.CellActivation = Activation.Disabled
+        column.CellActivation = Activation.ActivateOnly
         column.Style = Infragistics.Win.UltraWinGrid.ColumnStyle.EditButton
         column.CellButtonAppearance.Image = Win.UI.SharedResourceHelper.Run_Green_16x16
         column.PerformAutoResize()
