@@ -15,9 +15,9 @@ Public Class SaveScreenLayoutDialog
         Me.txtLayoutName.AccessibleName = "Layout Name"
         Me.txtLayoutDescription.AccessibleName = "Layout Description"
 
-        ' Read before InitResourceStrings replaces the label value, so ScreenName formats this
-        ' designer template: "Orders" gives "Save your <b>'Orders'</b> Screen Layout."
-        _screenText = DirectCast(Me.lblScreenText.Value, String)
+        ' The same localized template that InitResourceStrings puts in the label, so ScreenName
+        ' formats it: "Orders" is placed in the message as <b>'Orders'</b>.
+        _screenText = ResourceValuesContext.Instance.GetString("msg_save_screen_layout", "<b>'{0}'</b>")
 
         Me.IMG_OFFSET = New Size(6, 26) 'X & Y offset to compensate for edge lines
         ' Derived from the group box client size, so it must run after InitializeComponent. A
