@@ -184,11 +184,14 @@ Public Class SavedSearchesControl
                                                                                     Handles savedSearchesGrid.BeforeRowsDeleted
 
         ' Turns off the grid's built-in prompt so that only this dialog is shown; the prompt text
-        ' names the active row.
-        e.DisplayPromptMsg = False
-        Dim searchRec As SearchCriteriaRecord = savedSearchesGrid.ActiveRow.ListObject
-        ' Cancel is True when the user declines, which keeps the rows.
-        e.Cancel = Not MessageBoxHelper.ShowDeleteMessage(Me, 1, "saved search: '" & searchRec.Name & "'", "saved searches")
+        ' names the first row being deleted. A delete asked without a prompt (the context menu's
+        ' Delete, which has already asked) shows none.
+        If e.DisplayPromptMsg Then
+            e.DisplayPromptMsg = False
+            Dim searchRec As SearchCriteriaRecord = e.Rows(0).ListObject
+            ' Cancel is True when the user declines, which keeps the rows.
+            e.Cancel = Not MessageBoxHelper.ShowDeleteMessage(Me, e.Rows.Length, "saved search: '" & searchRec.Name & "'", "saved searches")
+        End If
         ' The server delete also takes the records out of the bound list, so the grid removes none itself.
         If Not e.Cancel Then ZenneRixData.DeleteSavedSearches(e.Rows.Select(Function(r) CType(r.ListObject, SearchCriteriaRecord)).ToArray()) : e.Cancel = True
     End Sub
@@ -224,6 +227,7 @@ Public Class SavedSearchesControl
             col.MinWidth = col.Width
             col.MaxWidth = col.Width
         End If
+        col = band.Columns(COL_SS_TYPE)
 
         col.Header.VisiblePosition = colIndex
         colIndex += 1
@@ -241,6 +245,7 @@ Public Class SavedSearchesControl
             col.MinWidth = col.Width
             col.MaxWidth = col.Width
         End If
+        col = band.Columns(COL_DELETE)
 
         col.Header.VisiblePosition = colIndex
         colIndex += 1

@@ -105,11 +105,18 @@ Namespace Search
                     Dim row = grid.Rows.Single(Function(r) DirectCast(r.ListObject, SearchCriteriaRecord).Name = "Drop me")
                     grid.ActiveRow = row
                     row.Selected = True
+                    Dim prompts = 0
                     Using yes As New Timer With {.Interval = 200} ' answers the delete prompt Yes
-                        AddHandler yes.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.DialogResult = DialogResult.Yes)
+                        AddHandler yes.Tick, Sub()
+                                                 Dim modal = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
+                                                 prompts += modal.Count
+                                                 modal.ForEach(Sub(f) f.DialogResult = DialogResult.Yes)
+                                             End Sub
                         yes.Start()
                         grid.DeleteSelectedRows(False)
                     End Using
+                    ' The context menu's Delete has asked already: the grid's delete asks no second time.
+                    Assert.Equal(0, prompts)
                 End Using
                 ZenneRixData.ClearAllData()
                 Assert.DoesNotContain(ZenneRixData.GetSavedSearches(), Function(s) s.Name = "Drop me")
