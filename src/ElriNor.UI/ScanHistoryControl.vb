@@ -42,7 +42,11 @@ Public Class ScanHistoryControl
     End Sub
 
     Private Sub CleanupResources()
+        RemoveHandler AssetManifest.Current.ManifestSubmitted, AddressOf AssetManifest_ManifestSubmitted
+    End Sub
 
+    Private Sub ScanHistoryControl_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        CleanupResources()
     End Sub
 
 #Region "AssetManifest Events"
@@ -392,6 +396,7 @@ Public Class ScanHistoryControl
                         Dim record As AssetRecord = DirectCast(row.ListObject, AssetRecord)
                         Dim defaultPrinter As String = Nothing
                         Dim origin As String = record.ProcessType
+                        alternateLabelid = Nothing
                         If origin = CType(DesktopClientProcessType.Label, ScreenMode).ToString Then
                             alternateLabelid = ZenneRixData.GetClientSettings().Receive.LabelId
                             defaultPrinter = ZenneRixData.GetClientSettings().Receive.LabelPrinter
