@@ -125,6 +125,7 @@ Public Class SearchDialog2
     End Sub
 
     Public Sub PerformSearch()
+        If Me.searchThread IsNot Nothing OrElse Me.pnlBackground IsNot Nothing Then Return
         If Me._previousSearchControl.IsValidSearch(True) Then
             Dim searchCriteria = Me._previousSearchControl.Criteria
             searchCriteria.OutputFields = Me.SearchOutputControl1.OutputFields
