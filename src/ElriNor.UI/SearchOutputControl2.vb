@@ -661,9 +661,11 @@ Public Class SearchOutputControl2
                 ' the loop.
                 targetIndex = targetRow.Index
                 Dim rows As SelectedRowsCollection = CType(e.Data.GetData(GetType(SelectedRowsCollection)), SelectedRowsCollection)
-                For Each row In rows
-                    .Rows.Move(row, targetIndex)
-                Next
+                If rows IsNot Nothing Then
+                    For Each row In rows
+                        .Rows.Move(row, targetIndex)
+                    Next
+                End If
             End If
         End With
     End Sub
