@@ -18,6 +18,7 @@ Public Class SignatureTouchViewControl
         ' At designer size this stretches the 400x160 bitmap into the 200x80 box; both are 5:2, so
         ' the signature is not distorted.
         pbSignature.SizeMode = PictureBoxSizeMode.StretchImage
+        pbSignature.Image = AssetManifest.Current.Signature
 
         btnClear.Text = ResourceValuesContext.Instance.GetString("clear")
         btnAcquire.Text = ResourceValuesContext.Instance.GetString("acquire")
@@ -30,8 +31,8 @@ Public Class SignatureTouchViewControl
     Private Sub AssetManifest_PropertyChanged(sender As Object, e As PropertyChangedEventArgs)
         Select Case e.PropertyName
             Case "Signature"
-                ' The picture box is refreshed only here, so both acquiring and clearing go
-                ' through the manifest.
+                ' After construction the picture box is refreshed only here, so both acquiring
+                ' and clearing go through the manifest.
                 pbSignature.Image = AssetManifest.Current.Signature
         End Select
     End Sub
