@@ -76,6 +76,7 @@ Public Class SingleSignonControl
                 browser.Start()
                 ' One-shot timer with an Infinite period, so the callback reschedules itself
                 ' and polls never overlap. The first poll comes after 5 seconds.
+                If loginStatusTimer IsNot Nothing Then loginStatusTimer.Dispose()
                 loginStatusTimer = New Threading.Timer(AddressOf loginStatusTimer_Callback, Nothing, CInt(SingleSignonControl.POLLING_INTERVAL.TotalMilliseconds), Timeout.Infinite)
 
         End Select
@@ -84,8 +85,10 @@ Public Class SingleSignonControl
     Private Shared POLLING_INTERVAL As TimeSpan = TimeSpan.FromSeconds(5)
     Private Sub loginStatusTimer_Callback(sender As Object)
         If Not _closing Then
+            Dim finished As Boolean = False
             Try
                 Dim result = IntraLoginServiceProxy2.Instance.Service.DoSsoLogin(_ssoInitProps.RequestId)
+                finished = result IsNot Nothing AndAlso (result.Sucess OrElse Not result.StillWaitingForUserLogin)
                 If result IsNot Nothing Then
                     ' The timer callback runs on a thread-pool thread, so the events are
                     ' raised on the control's UI thread.
@@ -107,9 +110,12 @@ Public Class SingleSignonControl
             End Try
 
             ' Checked again because the control may be disposed during the service call. No
-            ' poll is scheduled after disposal.
-            If Not _closing Then
-                loginStatusTimer.Change(CInt(SingleSignonControl.POLLING_INTERVAL.TotalMilliseconds), Timeout.Infinite)
+            ' poll is scheduled after disposal or once sign-in has finished.
+            If Not _closing AndAlso Not finished Then
+                Try
+                    loginStatusTimer.Change(CInt(SingleSignonControl.POLLING_INTERVAL.TotalMilliseconds), Timeout.Infinite)
+                Catch ex As ObjectDisposedException
+                End Try
             End If
         End If
 
@@ -120,6 +126,7 @@ Public Class SingleSignonControl
         ' Stops the polling loop at its next callback. A callback already running is not
         ' cancelled.
         _closing = True
+        If loginStatusTimer IsNot Nothing Then loginStatusTimer.Dispose()
     End Sub
 
 End Class
