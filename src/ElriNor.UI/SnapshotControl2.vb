@@ -418,8 +418,8 @@ Public Class SnapshotControl2
     Private Sub SelectExistingImageFile(ByVal filepath As String)
         If System.IO.File.Exists(filepath) Then
             Try
-                ' The preview is stopped before loading, so it stays stopped even if the file
-                ' cannot be read. A failed load leaves CurrentPhoto unchanged.
+                ' The preview is stopped before loading; a file that cannot be read restarts it
+                ' and is reported. A failed load leaves CurrentPhoto unchanged.
                 Me.StopPreview()
 
                 ' Image.FromFile keeps the file locked until the image is disposed.
@@ -427,7 +427,8 @@ Public Class SnapshotControl2
 
                 AssetManifest.Current.CurrentPhoto = New AssetPhoto(img)
             Catch ex As Exception
-
+                Me.StartPreview()
+                MessageBox.Show(Me, ex.Message, "Select Existing Image", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             End Try
         End If
     End Sub

@@ -426,6 +426,8 @@ Public Class SnapshotControlAviCap
             Dim loadedImage As Image = Image.FromFile(filepath)
             AssetManifest.Current.CurrentPhoto = New AssetPhoto(loadedImage)
          Catch ex As Exception
+            StartPreview()
+            MessageBox.Show(Me, ex.Message, "Select Existing Image", MessageBoxButtons.OK, MessageBoxIcon.Warning)
          End Try
       End If
    End Sub
