@@ -101,28 +101,11 @@ namespace TalriTia.Reports.Sql
 								break;
 							}
 							case ParameterDataType.Float:
+							case ParameterDataType.Integer:
 							{
 								if (sParam.MultiValue && sParam.Values.Count > 0)
 								{
 									// multiple values
-									value = "";
-									for (int i = 0; i < sParam.Values.Count; i++)
-									{
-										value = value + FormatSqlNumber(sParam.Values[i]);
-										if (i < sParam.Values.Count - 1)
-											value += ",";
-									}
-								}
-								else
-								{
-									value = FormatSqlNumber(value);
-								}
-								break;
-							}
-							case ParameterDataType.Integer:
-							{
-								if (sParam.MultiValue && sParam.Values.Count > 1)
-								{
 									value = "";
 									for (int i = 0; i < sParam.Values.Count; i++)
 									{
@@ -152,7 +135,7 @@ namespace TalriTia.Reports.Sql
 							}
 						}
 
-						result = Regex.Replace(result, Regex.Escape(queryParameter.Name) + @"(?!\w)", m => value);
+						result = ReplaceParameter(result, queryParameter.Name, value);
 					}
 				}
 				else
@@ -170,19 +153,19 @@ namespace TalriTia.Reports.Sql
 						object value = engine.Execute(reportParameters, expression);
 						if (value == null)
 						{
-							result = Regex.Replace(result, Regex.Escape(queryParameter.Name) + @"(?!\w)", m => "NULL");
+							result = ReplaceParameter(result, queryParameter.Name, "NULL");
 						}
 						else if (value is string)
 						{
-							result = Regex.Replace(result, Regex.Escape(queryParameter.Name) + @"(?!\w)", m => "'" + EscapeSqlString((string)value) + "'");
+							result = ReplaceParameter(result, queryParameter.Name, "'" + EscapeSqlString((string)value) + "'");
 						}
 						else if (value is DateTime)
 						{
-							result = Regex.Replace(result, Regex.Escape(queryParameter.Name) + @"(?!\w)", m => "'" + Utils.DateTimeToSqlString((DateTime)value) + "'");
+							result = ReplaceParameter(result, queryParameter.Name, "'" + Utils.DateTimeToSqlString((DateTime)value) + "'");
 						}
 						else if (Utils.IsNumericType(value.GetType()))
 						{
-							result = Regex.Replace(result, Regex.Escape(queryParameter.Name) + @"(?!\w)", m => Convert.ToString(value, CultureInfo.InvariantCulture));
+							result = ReplaceParameter(result, queryParameter.Name, Convert.ToString(value, CultureInfo.InvariantCulture));
 						}
 					}
 				}
@@ -197,6 +180,15 @@ namespace TalriTia.Reports.Sql
 
 			query = result;
 			return true;
+		}
+
+		/// <summary>
+		/// Replaces the parameter name only where no further word character follows, so a name
+		/// that is the start of a longer one (@Id, @Id2) leaves the longer one alone.
+		/// </summary>
+		private static string ReplaceParameter(string query, string name, string value)
+		{
+			return Regex.Replace(query, Regex.Escape(name) + @"(?!\w)", m => value);
 		}
 
 		private static string FormatSqlNumber(string text)
