@@ -309,11 +309,6 @@ namespace Elvetix.Core.HighlightRules
         /// regex characters pass through as they are. The result is not anchored, so "*.log"
         /// becomes ".*\.log" and also matches "a.log.bak".
         /// </summary>
-        private bool RegexLike(string input)
-        {
-            return RegexLike(input, Value);
-        }
-
         private bool RegexLike(string input, string pattern)
         {
             string strRegex = pattern;
