@@ -224,11 +224,6 @@ namespace Elvetix.Core.Win.UI
 
         public static class ThemeColors
         {
-            /// <summary>
-            /// Mutable on purpose: the Theme setter swaps it. The appearances built below read it
-            /// at the time they are created.
-            /// </summary>
-            public static Color PrimaryColor = Color.FromArgb(233, 65, 53);
             public static readonly Color ContentAreaColor = Color.White;
             #region New Theme
             public static readonly Color Red = Color.FromArgb(233, 65, 53);
@@ -239,6 +234,11 @@ namespace Elvetix.Core.Win.UI
             public static readonly Color Dark_Teal = Color.FromArgb(12, 123, 123);
 
             #endregion
+            /// <summary>
+            /// Mutable on purpose: the Theme setter swaps it. The appearances built below read it
+            /// at the time they are created. Declared after Red, whose value it starts with.
+            /// </summary>
+            public static Color PrimaryColor = Red;
             #region New Values
             public static readonly Color Blueish_v8 = Color.FromArgb(33, 133, 208);
             public static readonly Color Blue_v8 = Color.FromArgb(39, 66, 135);
