@@ -82,11 +82,12 @@ Public Class SubmitManifestProgressForm
     Private Sub SubmitManifestProgressForm_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         Using myFont = New Drawing.Font("Segoe UI", 9, FontStyle.Bold)
             Using myBrush = New SolidBrush(Color.White)
-                Dim format = New StringFormat()
-                ' Text is centred vertically only, so it starts at the left edge of the band.
-                format.LineAlignment = StringAlignment.Center
+                Using format = New StringFormat()
+                    ' Text is centred vertically only, so it starts at the left edge of the band.
+                    format.LineAlignment = StringAlignment.Center
 
-                e.Graphics.DrawString(ProgressText, myFont, myBrush, PROGRESSTEXT_BOUNDS, format)
+                    e.Graphics.DrawString(ProgressText, myFont, myBrush, PROGRESSTEXT_BOUNDS, format)
+                End Using
             End Using
         End Using
     End Sub
