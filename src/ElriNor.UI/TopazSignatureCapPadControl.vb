@@ -122,9 +122,9 @@ Partial Public Class TopazSignatureCapPadControl
 
 	Public Property SigCapPadEnabled() As Boolean Implements Signature.ISigCapControl.SigCapPadEnabled
         Get
-            ' When capture is switched off this reports True; otherwise it is True only while the
+            ' When capture is switched off this reports False; otherwise it is True only while the
             ' tablet state is 1.
-            Return (Not m_bEnabled) OrElse Me.SignatureCapturePad.GetTabletState() = 1
+            Return m_bEnabled AndAlso Me.SignatureCapturePad.GetTabletState() = 1
         End Get
 		Set
 			m_bEnabled = Value
