@@ -33,6 +33,7 @@ Partial Class BarcodeProperties
         Dim Appearance11 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
         Dim Appearance12 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
         Dim Appearance13 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
+        Dim Appearance14 As Infragistics.Win.Appearance = New Infragistics.Win.Appearance()
         Dim ValueListItem1 As Infragistics.Win.ValueListItem = New Infragistics.Win.ValueListItem()
         Dim ValueListItem2 As Infragistics.Win.ValueListItem = New Infragistics.Win.ValueListItem()
         Me.BarcodeTypeLabel = New Infragistics.Win.Misc.UltraLabel()
@@ -206,9 +207,9 @@ Partial Class BarcodeProperties
         'lblScaleFactor
         '
         Me.lblScaleFactor.Anchor = System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right
-        Appearance3.TextHAlignAsString = "Right"
-        Appearance3.TextVAlignAsString = "Middle"
-        Me.lblScaleFactor.Appearance = Appearance3
+        Appearance14.TextHAlignAsString = "Right"
+        Appearance14.TextVAlignAsString = "Middle"
+        Me.lblScaleFactor.Appearance = Appearance14
         Me.lblScaleFactor.Name = "ScaleFactor"
         Me.lblScaleFactor.Text = "Scale Factor:"
         '
