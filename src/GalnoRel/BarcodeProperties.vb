@@ -217,6 +217,9 @@ Public Class BarcodeProperties
     End Sub
     Public ReadOnly Property GetBarcode() As Elvetix.Labels.BarcodeInfo
         Get
+            If newBarcode Is Nothing Then
+                Return Nothing
+            End If
             Return newBarcode.Copy
         End Get
     End Property
@@ -234,6 +237,7 @@ Public Class BarcodeProperties
 
         Else
             Me.TemplateValuesDropDown.Enabled = False
+            TemplateValuesDropDown.Tag = tempBarcode.MapTo
             txtBarcodeText.Text = tempBarcode.BarcodeData
 
         End If
