@@ -62,7 +62,7 @@ Public Class DesignerLocationProperties2
             If _bIsSizeChanging Then Exit Sub
 
             _bIsSizeChanging = True
-            If MaintainAspectRatio Then
+            If MaintainAspectRatio AndAlso _aspectRatio > 0.0 Then
                 If ReferenceEquals(sender, neWidth) Then
                     ' With ratio 2.0, a width of 150 sets the height to 75.
                     neHeight.Value = Convert.ToInt32(Math.Round(DesignerSize.Width / _aspectRatio))
@@ -89,7 +89,7 @@ Public Class DesignerLocationProperties2
         If MaintainAspectRatio Then
             Dim sizeCurrent As Size = DesignerSize
             ' The ratio is captured from the size at this moment, e.g. 200 x 100 gives 2.0.
-            _aspectRatio = sizeCurrent.Width / sizeCurrent.Height
+            _aspectRatio = If(sizeCurrent.Height <> 0, sizeCurrent.Width / sizeCurrent.Height, 0.0)
         Else
             _aspectRatio = 0.0
         End If

@@ -15,6 +15,17 @@ Namespace GalnoRel
             End Using
         End Sub
 
+        ' An image with no height yet (a field image) takes the typed size when its aspect ratio is kept.
+        <Fact>
+        Public Sub ImageWithNoHeightTakesATypedSizeWithTheAspectRatioKept()
+            Using dlg As New Global.GalnoRel.ImageProperties(New ImageInfo With {.Size = New Size(120, 0)})
+                Dim location = DirectCast(dlg.Controls.Find("DesignerLocationProperties21", True).Single(), Global.GalnoRel.DesignerLocationProperties2)
+                location.MaintainAspectRatio = True
+                location.DesignerSize = New Size(120, 60)
+                Assert.Equal(New Size(120, 60), location.DesignerSize)
+            End Using
+        End Sub
+
         ' QR and Aztec previews are square symbols drawn at the scale factor, with dark modules.
         <Theory>
         <InlineData(BarcodeType.QrCode)>
