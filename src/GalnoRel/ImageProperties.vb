@@ -171,23 +171,23 @@ Public Class ImageProperties
                 Dim newWidth As Integer = sizeParameter.Width
                 Dim newHeight As Integer = sizeParameter.Height
                 ' Example: 200 x 100 gives ratio 2; if 200 exceeds the panel width of 278 it does
-                ' not, but at 400 x 200 the width becomes 278 and the height 200 / 2 = 100.
+                ' not, but at 400 x 200 the width becomes 278 and the height 278 / 2 = 139.
                 Dim ratio As Double = sizeParameter.Width / sizeParameter.Height
 
                 If sizeParameter.Height > Height AndAlso sizeParameter.Width > Width Then
                     If widthGreaterThanHeight Then
                         newWidth = Width
-                        newHeight = Convert.ToInt32(sizeParameter.Height / ratio)
+                        newHeight = Convert.ToInt32(Width / ratio)
                     Else
                         newHeight = Height
-                        newWidth = Convert.ToInt32(sizeParameter.Width / ratio)
+                        newWidth = Convert.ToInt32(Height * ratio)
                     End If
                 ElseIf sizeParameter.Width > Width Then
                     newWidth = Width
-                    newHeight = Convert.ToInt32(sizeParameter.Height / ratio)
+                    newHeight = Convert.ToInt32(Width / ratio)
                 ElseIf sizeParameter.Height > Height Then
                     newHeight = Height
-                    newWidth = Convert.ToInt32(sizeParameter.Width * ratio)
+                    newWidth = Convert.ToInt32(Height * ratio)
                 End If
 
 
@@ -216,7 +216,13 @@ Public Class ImageProperties
                 ' Description stores the file name without its extension; OK writes it back.
                 txtStatic.Text = System.IO.Path.GetFileNameWithoutExtension(file)
                 ' Image.FromFile keeps the file open for as long as the image is alive.
-                imageCopy.Image = System.Drawing.Image.FromFile(file)
+                Dim oldImage As System.Drawing.Image = imageCopy.Image
+                Using loaded As System.Drawing.Image = System.Drawing.Image.FromFile(file)
+                    imageCopy.Image = New System.Drawing.Bitmap(loaded)
+                End Using
+                If oldImage IsNot Nothing AndAlso oldImage IsNot m_image.Image Then
+                    oldImage.Dispose()
+                End If
             End If
         End Using
     End Sub
