@@ -41,7 +41,7 @@ Public Class IntraDesigner
     Private currentPageSize As Size
     ''' <summary>
     ''' Suffix counters for the names of new labels, images and barcodes. Inserting and pasting
-    ''' raise them, and DeleteControl lowers them.
+    ''' raise them; DeleteControl leaves them as they are.
     ''' </summary>
     Private _lblCounter As Integer
     Private _imgCounter As Integer
@@ -930,7 +930,7 @@ Public Class IntraDesigner
                 'Use the CURRENT 'Lower Right' Picture Box Corner
                 Dim crnr As New Point(c.Location.X + c.Size.Width, c.Location.Y + c.Size.Height) 'the Pic-Box's current lower Right Hand Corner
                 'Compare PB corner against the WorkPanel NEW Size(W x H)
-                Dim wrkpanelcrnr As New Point(workPanel.Location.X + workPanel.Size.Width, workPanel.Location.Y + workPanel.Size.Height)
+                Dim wrkpanelcrnr As New Point(workPanel.Size.Width, workPanel.Size.Height)
                 'If WP Smaller then...
                 If crnr.X > wrkpanelcrnr.X Or crnr.Y > wrkpanelcrnr.Y Then
                     'Move Control to the UpperLeft corner of the 'Current' WorkPanel 
@@ -1236,7 +1236,7 @@ Public Class IntraDesigner
         Finally
             Cursor.Current = Cursors.Default
         End Try
-        retVal = False
+        retVal = True
         Return retVal
     End Function
 
@@ -1267,13 +1267,13 @@ Public Class IntraDesigner
             fOpen.ShowDialog()
 
             ' FileNames is empty when the dialog is cancelled, which leaves the current label
-            ' untouched. The title is rewritten either way from fileTitleName.
+            ' untouched. The title is rewritten from fileTitleName only when a file is chosen.
             If (fOpen.FileNames.Length > 0) Then
                 fileLabel = fOpen.FileName
                 LoadLabel(fileLabel)
-            End If
 
-            Me.Text = "GalnoRel - " & fileTitleName
+                Me.Text = "GalnoRel - " & fileTitleName
+            End If
         End Using
 
         ' Same repaint of drawn shapes after the dialog closes.
@@ -1581,6 +1581,8 @@ Public Class IntraDesigner
             barcode = Nothing
         End If
 
+        barcodeForm.Dispose()
+
         Return barcode
     End Function
 
@@ -1615,7 +1617,9 @@ Public Class IntraDesigner
 
         workPanel.SuspendLayout()
 
-        For Each c As Control In workPanel.Controls
+        Dim existingControls(workPanel.Controls.Count - 1) As Control
+        workPanel.Controls.CopyTo(existingControls, 0)
+        For Each c As Control In existingControls
             c.SendToBack()
         Next
 
@@ -1644,20 +1648,8 @@ Public Class IntraDesigner
         End If
 
         ' delete control
-        'added cases for decrementing
-        If TypeOf c Is LabelInfo Then
-            _lblCounter -= 1
-
-            _lblCounter = If(_lblCounter < 0, 0, _lblCounter)
-        ElseIf TypeOf c Is ImageInfo Then
-            _imgCounter -= 1
-
-            _imgCounter = If(_imgCounter < 0, 0, _imgCounter)
-        ElseIf TypeOf c Is BarcodeInfo Then
-            _bcCounter -= 1
-
-            _bcCounter = If(_bcCounter < 0, 0, _bcCounter)
-        Else
+        ' The name counters are not lowered, so a later component never reuses a name still in use.
+        If Not (TypeOf c Is LabelInfo OrElse TypeOf c Is ImageInfo OrElse TypeOf c Is BarcodeInfo) Then
             Exit Sub
         End If
 
@@ -1699,6 +1691,8 @@ Public Class IntraDesigner
                 f.Dispose()
                 Me.Refresh()
                 Exit Sub
+            Else
+                f.Dispose()
             End If
         ElseIf TypeOf c Is ImageInfo Then
             Dim f As New ImageProperties(CType(c, ImageInfo), Nothing)
@@ -1710,6 +1704,8 @@ Public Class IntraDesigner
                 f.Dispose()
                 Me.Refresh()
                 Exit Sub
+            Else
+                f.Dispose()
             End If
         ElseIf TypeOf c Is BarcodeInfo Then
             Dim f As New BarcodeProperties(CType(c, BarcodeInfo), GetLabelValuesBuilder.GetBarcodeComponentTemplateNames())
@@ -1735,6 +1731,8 @@ Public Class IntraDesigner
                 ' dispose the form
                 f.Dispose()
                 Me.Refresh()
+            Else
+                f.Dispose()
             End If
         End If
     End Sub
@@ -1811,6 +1809,7 @@ Public Class IntraDesigner
 
             Dim clonedCtrl As Control = DirectCast(clone, Control)
 
+            AddHandler clonedCtrl.MouseUp, AddressOf Control_MouseUp
             AddHandler clonedCtrl.DoubleClick, AddressOf ControlDoubleClickEvent
             AddHandler clonedCtrl.MouseEnter, AddressOf ControlMouseEnterEvent
             'add the control popup for properties
@@ -1818,7 +1817,7 @@ Public Class IntraDesigner
             AddHandler clonedCtrl.MouseMove, AddressOf ControlMouseMoveEvent
 
             'control can disappear inadvertantly out of bounds.
-            If loc.X + 4 + clonedCtrl.Size.Width > workPanel.Size.Width AndAlso loc.Y + 4 + clonedCtrl.Size.Height > workPanel.Size.Height Then
+            If loc.X < 0 OrElse loc.Y < 0 OrElse loc.X + 4 + clonedCtrl.Size.Width > workPanel.Size.Width OrElse loc.Y + 4 + clonedCtrl.Size.Height > workPanel.Size.Height Then
                 clonedCtrl.Location = New Point(0, 0)
             Else
                 clonedCtrl.Location = loc
