@@ -314,7 +314,9 @@ Public Class LabelSelectionControl
         Dim img As Image = CombineImages(2, images.ToArray)
         Dim cell As UltraGridCell = e.Row.Cells("Label_Name")
         cell.ToolTipText = tooltipStr
+        Dim oldImg As Image = TryCast(cell.Appearance.Image, Image)
         cell.Appearance.Image = img
+        If oldImg IsNot Nothing Then oldImg.Dispose()
 
         ' CombineImages never hands back one of its inputs: one image is cloned and several are
         ' drawn into a new bitmap, so the cell keeps no reference to these.
