@@ -347,6 +347,7 @@ Partial Class AddRecipientFlagDialog
         'AddRecipientFlagDialog
         '
         Me.AcceptButton = Me.OkButton
+        MyBase.CancelButton = Me.CancelButton
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(231, 239)

@@ -122,6 +122,7 @@ Partial Class ChangeStatusDialog
         'ChangeStatusDialog
         '
         Me.AcceptButton = Me.OkButton
+        MyBase.CancelButton = Me.CancelButton
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(318, 100)
         Me.Controls.Add(Me.TableLayoutPanel1)

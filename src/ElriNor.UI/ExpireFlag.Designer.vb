@@ -120,6 +120,7 @@ Partial Class ExpireFlag
         'ExpireFlag
         '
         Me.AcceptButton = Me.OkButton
+        MyBase.CancelButton = Me.CancelButton
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.BackColor = System.Drawing.Color.White
         Me.ClientSize = New System.Drawing.Size(262, 97)

@@ -236,6 +236,7 @@ Partial Class IDScanOptions
         'IDScanOptions
         '
         Me.AcceptButton = Me.OkButton
+        MyBase.CancelButton = Me.CancelButton
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.BackColor = System.Drawing.Color.White
         Me.ClientSize = New System.Drawing.Size(292, 328)

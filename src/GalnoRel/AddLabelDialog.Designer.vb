@@ -195,6 +195,7 @@ Partial Class AddLabelDialog
         'AddLabelDialog
         '
         Me.AcceptButton = Me.OkButton
+        MyBase.CancelButton = Me.CancelButton
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(570, 408)
         Me.Controls.Add(Me.gbExistingLabels)

@@ -567,6 +567,7 @@ Partial Class BarcodeProperties
         'BarcodeProperties
         '
         Me.AcceptButton = Me.InsertButton
+        MyBase.CancelButton = Me.CancelButton
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(692, 435)
         Me.Controls.Add(Me.BarcodeProperties_Fill_Panel)

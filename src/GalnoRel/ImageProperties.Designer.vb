@@ -242,6 +242,7 @@ Partial Class ImageProperties
         'ImageProperties
         '
         Me.AcceptButton = Me.OkButton
+        MyBase.CancelButton = Me.CancelButton
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(298, 435)
         Me.Controls.Add(Me.cboRotate)

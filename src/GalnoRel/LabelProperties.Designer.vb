@@ -354,6 +354,7 @@ Partial Class LabelProperties
         'LabelProperties
         '
         Me.AcceptButton = Me.OkButton
+        MyBase.CancelButton = Me.CancelButton
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(294, 406)
         Me.Controls.Add(Me.LabelProperties_Fill_Panel)

@@ -276,6 +276,7 @@ Partial Class LabelSizeDialog
         'LabelSizeDialog
         '
         Me.AcceptButton = Me.OkButton
+        MyBase.CancelButton = Me.CancelButton
         Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
         Me.ClientSize = New System.Drawing.Size(237, 177)
         Me.Controls.Add(Me.layoutMain)
