@@ -177,6 +177,7 @@ Public Class SnapshotDialog
 
     Private Sub ListedDevicesListBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListedDevicesListBox.SelectedIndexChanged
         ' Changes the DeviceID to the new selected item and refreshes the preview.
+        ClosePreviewWindow()
         DeviceID = ListedDevicesListBox.SelectedIndex
         RefreshPreviewWindow()
 
