@@ -79,7 +79,6 @@ Partial Class IntraDesigner
         '
         Me.GalnoRelStatusBar.Location = New System.Drawing.Point(8, 491)
         Me.GalnoRelStatusBar.Name = "GalnoRelStatusBar"
-        _label_PrintCaptions.Control = New System.Windows.Forms.Label()
         _label_PrintCaptions.SizingMode = CType(1, Infragistics.Win.UltraWinStatusBar.PanelSizingMode)
         _label_PrintCaptions.Style = Infragistics.Win.UltraWinStatusBar.PanelStyle.ControlContainer
         _label_PrintCaptions.ToolTipText = "Shows the current coordinates of the mouse"

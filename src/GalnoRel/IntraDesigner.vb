@@ -1617,12 +1617,6 @@ Public Class IntraDesigner
 
         workPanel.SuspendLayout()
 
-        Dim existingControls(workPanel.Controls.Count - 1) As Control
-        workPanel.Controls.CopyTo(existingControls, 0)
-        For Each c As Control In existingControls
-            c.SendToBack()
-        Next
-
         '  add the control to the panel
         workPanel.Controls.Add(controlToAdd)
         _controls.Add(controlToAdd)
@@ -1809,13 +1803,6 @@ Public Class IntraDesigner
 
             Dim clonedCtrl As Control = DirectCast(clone, Control)
 
-            AddHandler clonedCtrl.MouseUp, AddressOf Control_MouseUp
-            AddHandler clonedCtrl.DoubleClick, AddressOf ControlDoubleClickEvent
-            AddHandler clonedCtrl.MouseEnter, AddressOf ControlMouseEnterEvent
-            'add the control popup for properties
-            AddHandler clonedCtrl.MouseLeave, AddressOf ControlMouseLeaveEvent
-            AddHandler clonedCtrl.MouseMove, AddressOf ControlMouseMoveEvent
-
             'control can disappear inadvertantly out of bounds.
             If loc.X < 0 OrElse loc.Y < 0 OrElse loc.X + 4 + clonedCtrl.Size.Width > workPanel.Size.Width OrElse loc.Y + 4 + clonedCtrl.Size.Height > workPanel.Size.Height Then
                 clonedCtrl.Location = New Point(0, 0)
@@ -1823,13 +1810,9 @@ Public Class IntraDesigner
                 clonedCtrl.Location = loc
             End If
 
-            ' add the control to the panel
-            workPanel.Controls.Add(clonedCtrl)
-            _controls.Add(clonedCtrl)
-            ' Brought to the front so the pasted copy sits above the control it was copied
-            ' from.
-            clonedCtrl.BringToFront()
-            pc.WireControl(clonedCtrl)
+            ' AddControl hooks the handlers, adds the copy and brings it above the control it was
+            ' copied from.
+            AddControl(clonedCtrl)
             workPanel.Refresh()
             workPanel.ResumeLayout(False)
 
