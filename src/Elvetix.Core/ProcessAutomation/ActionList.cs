@@ -27,8 +27,7 @@ namespace Elvetix.Core.ProcessAutomation
             set
             {
                 this.RemoveAt(index);
-                _actions.Insert(index, value);
-                this.SetReferencesOnInsert(value, index);
+                this.Insert(index, value);
             }
         }
 
