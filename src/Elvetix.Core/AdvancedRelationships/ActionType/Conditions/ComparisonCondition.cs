@@ -85,26 +85,32 @@ namespace Elvetix.Core.AdvancedRelationships.ActionType.Conditions
                 case ConditionComparisonType.GreaterThan: 
                     double temp;
                     if (double.TryParse(left, out temp) && double.TryParse(right, out temp)) {
-                        // The ordering cases return here directly, so Not is applied in each
-                        // return.
-                        return (Convert.ToDouble(left) > Convert.ToDouble(right)) != this.Not;
+                        bResult = Convert.ToDouble(left) > Convert.ToDouble(right);
+                        break;
                     }
-                    return (String.Compare(left, right) > 0) != this.Not;
+                    bResult = String.Compare(left, right) > 0;
+                    break;
                 case ConditionComparisonType.GreatherThanOrEquals:
                     if (double.TryParse(left, out temp) && double.TryParse(right, out temp)) {
-                        return (Convert.ToDouble(left) >= Convert.ToDouble(right)) != this.Not;
+                        bResult = Convert.ToDouble(left) >= Convert.ToDouble(right);
+                        break;
                     }
-                    return (String.Compare(left, right) >= 0) != this.Not;
+                    bResult = String.Compare(left, right) >= 0;
+                    break;
                 case ConditionComparisonType.LessThan:
                     if (double.TryParse(left, out temp) && double.TryParse(right, out temp)) {
-                        return (Convert.ToDouble(left) < Convert.ToDouble(right)) != this.Not;
+                        bResult = Convert.ToDouble(left) < Convert.ToDouble(right);
+                        break;
                     }
-                    return (String.Compare(left, right) < 0) != this.Not;
+                    bResult = String.Compare(left, right) < 0;
+                    break;
                 case ConditionComparisonType.LessThanOrEquals:
                     if (double.TryParse(left, out temp) && double.TryParse(right, out temp)) {
-                        return (Convert.ToDouble(left) <= Convert.ToDouble(right)) != this.Not;
+                        bResult = Convert.ToDouble(left) <= Convert.ToDouble(right);
+                        break;
                     }
-                    return (String.Compare(left, right) <= 0) != this.Not;
+                    bResult = String.Compare(left, right) <= 0;
+                    break;
                 default:
                     throw new NotImplementedException("Condition Comparison Type: " + this.ComparisonType.ToString() + " not supported.");
             }
