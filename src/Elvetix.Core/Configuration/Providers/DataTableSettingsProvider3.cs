@@ -261,13 +261,7 @@ namespace Elvetix.Core.Configuration.Providers {
 
 							if (!string.IsNullOrEmpty(VarIdColumn))
 							{
-								object varIdObj = null;
-								varIdObj = row[VarIdColumn];
-								if (varIdObj != null && !Convert.IsDBNull(varIdObj))
-								{
-									varId = Convert.ToInt32(varIdObj);
-								}
-
+								varId = GetRowVarId(row);
 							}
 							
 							if (Convert.IsDBNull(dbVal))
