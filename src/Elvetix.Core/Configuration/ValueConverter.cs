@@ -24,10 +24,8 @@ namespace Elvetix.Core.Configuration
                     }
                     else
                     {
-                        Type elementType = convertToType.GetGenericArguments()[0];
-                        result = elementType.IsEnum
-                            ? Enum.Parse(elementType, value, true)
-                            : Convert.ChangeType(value, elementType);
+                        // The value converts as the element type does, enums included.
+                        return TryConvert(convertToType.GetGenericArguments()[0], value, out result);
                     }
                 }
                 else if (convertToType.IsEnum)
