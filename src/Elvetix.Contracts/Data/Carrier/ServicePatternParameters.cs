@@ -309,32 +309,21 @@ namespace Elvetix.Contracts.Data.Carrier
 
             #region Check each pattern for validity
 
-            // When both relationships accept IDs of any size, only two anywhere-patterns can
-            // conflict. Containment or a shared edge is reported as a subset, and any other
-            // pairing is no conflict.
-            if (y.Relationship.IsAnyIdSize && x.Relationship.IsAnyIdSize)
-            {
-                if (x.IsAnyLocation && y.IsAnyLocation)
-                {
-                    if (IsSubset(x.Value, y.Value))
-                    {
-                        return CarrierRelConflictReason.ServicePatternIsSubset;
-                    }
-                    if (HasOverlap(x.Value, y.Value))
-                    {
-                        return CarrierRelConflictReason.ServicePatternIsSubset;
-                    }
-                }
-                return CarrierRelConflictReason.None;
-            }
-
-
+            // Two anywhere-patterns conflict only by containment or a shared edge, which is
+            // reported as a subset; any other pairing of them is no conflict.
             if (x.IsAnyLocation && y.IsAnyLocation)
             {
                 if (IsSubset(x.Value, y.Value) || HasOverlap(x.Value, y.Value))
                 {
                     return CarrierRelConflictReason.ServicePatternIsSubset;
                 }
+                return CarrierRelConflictReason.None;
+            }
+
+            // When both relationships accept IDs of any size, only two anywhere-patterns can
+            // conflict.
+            if (y.Relationship.IsAnyIdSize && x.Relationship.IsAnyIdSize)
+            {
                 return CarrierRelConflictReason.None;
             }
 
