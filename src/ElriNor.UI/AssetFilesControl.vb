@@ -525,7 +525,7 @@ Public Class AssetFilesControl
                         proc.Start()
                     End Using
                 Catch ex As Exception
-                    MessageBox.Show(ex.Message, String.Empty, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    MessageBoxHelper.ShowErrorMessage(Me, "An error occurred opening the file: '" & assetFile.Filepath & "'", ex)
                 End Try
             End If
         End If

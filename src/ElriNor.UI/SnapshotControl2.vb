@@ -428,7 +428,7 @@ Public Class SnapshotControl2
                 AssetManifest.Current.CurrentPhoto = New AssetPhoto(img)
             Catch ex As Exception
                 Me.StartPreview()
-                MessageBox.Show(Me, ex.Message, "Select Existing Image", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBoxHelper.ShowErrorMessage(Me, "An error occurred opening the file: '" & filepath & "'", ex)
             End Try
         End If
     End Sub

@@ -427,7 +427,7 @@ Public Class SnapshotControlAviCap
             AssetManifest.Current.CurrentPhoto = New AssetPhoto(loadedImage)
          Catch ex As Exception
             StartPreview()
-            MessageBox.Show(Me, ex.Message, "Select Existing Image", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+            MessageBoxHelper.ShowErrorMessage(Me, "An error occurred opening the file: '" & filepath & "'", ex)
          End Try
       End If
    End Sub
