@@ -107,8 +107,7 @@ namespace TalriTia.Core.Utils
 					strToMatch = pair.Key;
 				}
 
-				if (strToMatch.Length > 0 &&
-					(pair.Value == null || pair.Value.IndexOf(strToMatch) == -1) &&
+				if ((pair.Value == null || pair.Value.IndexOf(strToMatch) == -1) &&
 					path.IndexOf(strToMatch) >= 0)
 				{
 					return new KeyValuePairObject<string, string>(strToMatch, pair.Value);
