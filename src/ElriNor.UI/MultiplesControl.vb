@@ -101,7 +101,7 @@ Public Class MultiplesControl
         Dim newValue As Integer?
 
         newValue = Nothing
-        If neMultiples IsNot Nothing AndAlso neMultiples.Value.HasValue Then
+        If neMultiples IsNot Nothing AndAlso HasValue Then
             newValue = Convert.ToInt32(neMultiples.Value)
         End If
 
