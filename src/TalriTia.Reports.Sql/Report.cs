@@ -1060,18 +1060,12 @@ namespace TalriTia.Reports.Sql
 
 					case ReportExportFormatType.PeopleSoft:
 						RenderPeopleSoftDataFile(stream);
-						if (stream.CanWrite)
-						{
-							stream.Flush();
-						}
+						stream.Flush();
 						return;
 
 					case ReportExportFormatType.Csv:
 						RenderCsvDataFile(stream);
-						if (stream.CanWrite)
-						{
-							stream.Flush();
-						}
+						stream.Flush();
 						return;
 
 					default:
@@ -1122,8 +1116,8 @@ namespace TalriTia.Reports.Sql
 				return;
 			}
 
-			// Disposing the writer also closes outputStream.
-			using (StreamWriter streamWriter = new StreamWriter(outputStream))
+			// The writer leaves outputStream open; it belongs to the caller.
+			using (StreamWriter streamWriter = new StreamWriter(outputStream, new System.Text.UTF8Encoding(false, true), 1024, true))
 			{
 				if (includeHeaders)
 				{
@@ -1160,7 +1154,7 @@ namespace TalriTia.Reports.Sql
 
 		private static void WritePeopleSoftDataFile(Stream outputStream, DataTable dt)
 		{
-			using (StreamWriter streamWriter = new StreamWriter(outputStream))
+			using (StreamWriter streamWriter = new StreamWriter(outputStream, new System.Text.UTF8Encoding(false, true), 1024, true))
 			{
 				foreach (DataRow dr in dt.Rows)
 				{
