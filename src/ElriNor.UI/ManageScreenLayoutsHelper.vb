@@ -213,13 +213,7 @@ Public Module ManageScreenLayoutsHelper
 		ElseIf Not Convert.IsDBNull(row.Cells("Layout_Image").Value) Then
 			Dim imagebin As Byte() = CType(row.Cells("Layout_Image").Value, Byte())
 
-			If (imagebin IsNot Nothing) AndAlso (imagebin.Length > 0) Then
-				Using ms As New System.IO.MemoryStream(imagebin)
-					Using src As Image = Image.FromStream(ms)
-						bmp = New Bitmap(src)
-					End Using
-				End Using
-			End If
+			bmp = ZenneRixData.BytesToImage(imagebin)
 		Else
 			' It's possible that we have a screen layout that does not have the image stored. This happens
 			' when things are inserted into the database directly, instead of through this program (a somewhat
@@ -251,13 +245,7 @@ Public Module ManageScreenLayoutsHelper
 		' Nothing.
 		If bmpDataColl.Contains(Elvetix.Contracts.Data.Asset.IntraImageType.LayoutData) Then
 			Dim layoutImageBin As Byte() = bmpDataColl(Elvetix.Contracts.Data.Asset.IntraImageType.LayoutData).ImageData
-			If (layoutImageBin IsNot Nothing) AndAlso (layoutImageBin.Length > 0) Then
-				Using ms As New System.IO.MemoryStream(layoutImageBin)
-					Using src As Image = Image.FromStream(ms)
-						Return New Bitmap(src)
-					End Using
-				End Using
-			End If
+			Return ZenneRixData.BytesToImage(layoutImageBin)
 		End If
 
 		Return Nothing
@@ -313,8 +301,8 @@ Public Module ManageScreenLayoutsHelper
 						writer.WriteLayout(layout)
 					Next row
 				Finally
-					' The writer is closed after every selected layout is written, or when writing
-					' fails, so all of them go into one file.
+					' Closed once, after the loop (also when writing fails), so the layouts written share
+					' one file. A row whose layout can't be read is skipped.
 					writer.Close()
 				End Try
 				Return True
