@@ -15,10 +15,6 @@ Public Class SaveScreenLayoutDialog
         Me.txtLayoutName.AccessibleName = "Layout Name"
         Me.txtLayoutDescription.AccessibleName = "Layout Description"
 
-        ' The same localized template that InitResourceStrings puts in the label, so ScreenName
-        ' formats it: "Orders" is placed in the message as <b>'Orders'</b>.
-        _screenText = ResourceValuesContext.Instance.GetString("msg_save_screen_layout", "<b>'{0}'</b>")
-
         Me.IMG_OFFSET = New Size(6, 26) 'X & Y offset to compensate for edge lines
         ' Derived from the group box client size, so it must run after InitializeComponent. A
         ' client width of 406 gives a bounds width of 400.
@@ -27,6 +23,10 @@ Public Class SaveScreenLayoutDialog
                                           Me.gbPreviewImage.ClientSize.Height - 22 - 2) 'Border thickness (22 = group box caption bar height)
 
         InitResourceStrings()
+
+        ' Read after InitResourceStrings, so ScreenName formats the localized template: "Orders"
+        ' is placed in the message as <b>'Orders'</b>.
+        _screenText = DirectCast(Me.lblScreenText.Value, String)
     End Sub
 
     Private Sub InitResourceStrings()
