@@ -505,9 +505,6 @@ Public Class RecipientLocationSelectorControl
     Private Sub toolbarsManager_ToolClick(ByVal sender As Object, ByVal Args As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs)
         If Args.Tool.Key = printLabelsTool.Key Then
 
-            Dim loadingdialog As LabelDialog = New LabelDialog()
-            loadingdialog.Dispose()
-
             Using dialog As LabelDialog = New LabelDialog()
                 dialog.StartPosition = FormStartPosition.CenterParent
                 ZenneRixUiHelper.ApplyControlTheme(dialog)
