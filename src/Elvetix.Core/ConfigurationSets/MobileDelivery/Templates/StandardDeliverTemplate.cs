@@ -16,7 +16,8 @@ INNER JOIN  dbo.Status s
 WHERE   s.HotSyncAction = 1 
         AND ac.ProfileId = @profileid
         AND ac.DestinationId = @clientname";
-            // As in the other templates, the join filters on ProfileId.
+            // As in the other templates, the Status join filters on ProfileId; the summary's
+            // Recipient join does not.
             this.SummaryViewQuery =
 @"SELECT rd.FullName AS [_Name], g.cnt AS [_Count], g.HStatus AS [Status], rd.RecipVar1, g.DestinationId
 FROM
