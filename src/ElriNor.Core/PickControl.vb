@@ -234,7 +234,6 @@ Public Class PickControl
         Dim b As Integer = activeControl.Bottom
         Dim newPos As Point = Control.MousePosition
         If oldPos = newPos Then Exit Sub
-        Dim delta As New Point(newPos.X - oldPos.X, newPos.Y - oldPos.Y)
         ' The pointer is converted to parent coordinates and clamped to 0..parent Width/Height, so
         ' an edge cannot be dragged outside the parent.
         Dim mPos As Point = activeControl.Parent.PointToClient(newPos)
@@ -305,7 +304,7 @@ Public Class PickControl
 
         activeControl.SetBounds(l, t, w, h)
         MoveHandles()
-        ' oldPos is updated only after the bounds are applied, so the next delta is measured from
+        ' oldPos is updated only after the bounds are applied, so the next move is compared with
         ' this step.
         oldPos = newPos
     End Sub

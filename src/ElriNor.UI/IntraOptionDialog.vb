@@ -155,8 +155,8 @@ Public Class IntraOptionDialog
 
     Private Sub IntraOptionDialog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         OptionTree.ExpandAll()
-        ' Selecting this node raises AfterSelect, which shows the first page; without it, the
-        ' holder would show only hidden pages.
+        ' Selecting a node raises AfterSelect, which shows its page (the requested one, else Intra
+        ' Options); without it, the holder would show only hidden pages.
         If (Not m_sSelectedOption Is Nothing) AndAlso m_sSelectedOption.Length > 0 Then
             OptionTree.Nodes(If(m_eSelectedParent = NodeSelectType.System, 1, 0)).Nodes(m_iSelectedNode).Selected = True
         Else

@@ -123,8 +123,8 @@ Public Class SingleSignonControl
     End Sub
 
     Private Sub SingleSignonControl_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
-        ' Stops the polling loop at its next callback. A callback already running is not
-        ' cancelled.
+        ' Disposes the timer, so no further poll is scheduled. A callback already running is not
+        ' cancelled, but it sees _closing and does not reschedule.
         _closing = True
         If loginStatusTimer IsNot Nothing Then loginStatusTimer.Dispose()
     End Sub

@@ -47,7 +47,7 @@ namespace Infragistics.Win.UltraWinTree
         IEnumerator IEnumerable.GetEnumerator() { return list.GetEnumerator(); }
     }
 
-    /// <summary>The tree's root nodes; a key finds the node anywhere in the tree (keys are unique in a tree), else null.</summary>
+    /// <summary>A tree's root nodes or a node's children; a key finds the node anywhere below them (keys are unique in a tree), else null.</summary>
     public class TreeNodesCollection : IEnumerable<UltraTreeNode>
     {
         readonly TreeNodeCollection nodes;
