@@ -15,7 +15,7 @@ Public Class ControlPaneDockInfo
 End Class
 
 ''' <summary>
-''' Windows of the main panel that 018 asks for by name. The receive dock panel is no pane of
+''' Windows of the main panel that ElriNor asks for by name. The receive dock panel is no pane of
 ''' MainPanel (AvailableWindows never holds its bit), so its grid stays out of captured layouts.
 ''' </summary>
 <Flags>
