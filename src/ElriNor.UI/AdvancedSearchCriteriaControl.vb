@@ -71,33 +71,33 @@ Public Class AdvancedSearchCriteriaControl
         ' inserts exactly one of them at a time. TabIndex 2 places each one after the field
         ' selector (0) and the operator selector (1).
         dateTimeValueEditor = New Infragistics.Win.UltraWinEditors.UltraDateTimeEditor()
-        Me.dateTimeValueEditor.Anchor = CType((System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.dateTimeValueEditor.Anchor = System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right
         Me.dateTimeValueEditor.TabIndex = 2
         dateTimeValueEditor.MaskInput = "{date} {time}"
         AddHandler dateTimeValueEditor.KeyDown, AddressOf ValueEditor_KeyDown
 
         textValueEditor = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
-        Me.textValueEditor.Anchor = CType((System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.textValueEditor.Anchor = System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right
         Me.textValueEditor.TabIndex = 2
         textValueEditor.NullText = String.Format("<{0}>", Intra.Resources.Core.ResourceValuesContext.Instance.GetString("set_value"))
         textValueEditor.NullTextAppearance = ZenneRixUiHelper.NullTextAppearance
         AddHandler textValueEditor.KeyDown, AddressOf ValueEditor_KeyDown
 
         numericValueEditor = New Infragistics.Win.UltraWinEditors.UltraNumericEditor()
-        Me.numericValueEditor.Anchor = CType((System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.numericValueEditor.Anchor = System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right
         Me.numericValueEditor.TabIndex = 2
         numericValueEditor.AlwaysInEditMode = True
         AddHandler numericValueEditor.KeyDown, AddressOf ValueEditor_KeyDown
 
         dropDownValueEditor = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
-        Me.dropDownValueEditor.Anchor = CType((System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.dropDownValueEditor.Anchor = System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right
         Me.dropDownValueEditor.TabIndex = 2
         dropDownValueEditor.NullText = String.Format("<{0}>", Intra.Resources.Core.ResourceValuesContext.Instance.GetString("specify_value"))
         dropDownValueEditor.NullTextAppearance = ZenneRixUiHelper.NullTextAppearance
         AddHandler dropDownValueEditor.KeyDown, AddressOf ValueEditor_KeyDown
 
         recipientSelectionValueEditor = New Infragistics.Win.UltraWinEditors.UltraTextEditor()
-        Me.recipientSelectionValueEditor.Anchor = CType((System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
+        Me.recipientSelectionValueEditor.Anchor = System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right
         Me.recipientSelectionValueEditor.TabIndex = 2
         recipientSelectionValueEditor.NullText = String.Format("<{0}>", Intra.Resources.Core.ResourceValuesContext.Instance.GetString("set_value"))
         recipientSelectionValueEditor.NullTextAppearance = ZenneRixUiHelper.NullTextAppearance

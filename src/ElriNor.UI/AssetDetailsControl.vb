@@ -2114,7 +2114,7 @@ Partial Public Class AssetDetailsControl
             For Each tool In miRunReporTool.Tools
                 If tool.Key.StartsWith(KEY_RUN_REPORT_TOOL) Then
                     Dim reportId = DirectCast(tool.SharedProps.Tag, Integer?)
-                    If DirectCast(reportId, Integer?).Equals(defaultReportId) Then
+                    If reportId.Equals(defaultReportId) Then
                         DirectCast(tool, StateButtonTool).Checked = True
                         Exit For
                     End If
