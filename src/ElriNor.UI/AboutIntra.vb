@@ -21,9 +21,7 @@ Public Class AboutIntra
 
         ' First() throws if this assembly carries no TargetFrameworkAttribute. The name shown is
         ' the framework the assembly was built against, not the runtime on the station.
-        Dim nfo As String = Me.GetType().Assembly.GetCustomAttributes(True).OfType(Of System.Runtime.Versioning.TargetFrameworkAttribute)().First().FrameworkDisplayName
-
-        TargetFrameworkVersionOutput.Text = nfo
+        TargetFrameworkVersionOutput.Text = Me.GetType().Assembly.GetCustomAttributes(True).OfType(Of System.Runtime.Versioning.TargetFrameworkAttribute)().First().FrameworkDisplayName
 
         pbLogo.Image = ThemeResourcesV7.GarteTec_Logo_256x256
         BackColor = ZenneRixUiHelper.ThemeColors.Red

@@ -17,8 +17,7 @@ Public Class AboutLogisticsOs
         ' Reads the TargetFrameworkAttribute compiled into this assembly, so this shows the build
         ' target rather than what the machine has installed. First() throws if the attribute is
         ' absent.
-        Dim netFxInstalledOutput As String = Me.GetType.Assembly.GetCustomAttributes(True).OfType(Of System.Runtime.Versioning.TargetFrameworkAttribute)().First().FrameworkDisplayName
-        Me.TargetFrameworkVersionOutput.Text = netFxInstalledOutput
+        Me.TargetFrameworkVersionOutput.Text = Me.GetType.Assembly.GetCustomAttributes(True).OfType(Of System.Runtime.Versioning.TargetFrameworkAttribute)().First().FrameworkDisplayName
 
         Me.OkButton.StyleSetName = "PrimaryButton"
 

@@ -344,8 +344,7 @@ Partial Public Class AssetDetailsControl
     Public Property SelectedAssetHistory() As Integer?
         Get
             If AssetHistoryGrid.ActiveRow Is Nothing Then Return Nothing
-            Dim id = DirectCast(AssetHistoryGrid.ActiveRow.ListObject, AssetHistoryDetailsDto).Id.Value
-            Return id
+            Return DirectCast(AssetHistoryGrid.ActiveRow.ListObject, AssetHistoryDetailsDto).Id.Value
         End Get
         Set(value As Integer?)
             ' Nothing, or an id with no matching row, leaves the grid unchanged. A match clears

@@ -205,8 +205,7 @@ Public Class FlagControl
                 Dim selectedRowIter As RowEnumerator = Me.FlagGrid.Selected.Rows.GetEnumerator
                 While selectedRowIter.MoveNext
                     Dim flag As FlagRecord = selectedRowIter.Current.ListObject
-                    Dim flagId As Integer = flag.Id
-                    flagIds.Add(flagId)
+                    flagIds.Add(flag.Id)
                 End While
                 DeleteFlags(flagIds.ToArray)
         End Select
