@@ -430,11 +430,11 @@ Public Class AdvancedSearchCriteriaControl
                 ' The item value is the number given here, not the display text. Because the
                 ' drop-down editor's Value is what AddClause stores, the clause carries that
                 ' number.
-                vl.ValueListItems.Add(Convert.ToInt32(0), Intra.Resources.Core.ResourceValuesContext.Instance.GetString("desktop_client")).Appearance.Image = SharedResourceHelper.ZenneRixDesktopClient_16x16
-                vl.ValueListItems.Add(Convert.ToInt32(1), Intra.Resources.Core.ResourceValuesContext.Instance.GetString("mobile")).Appearance.Image = SharedResourceHelper.ZenneRixMobileClient_16x16
-                vl.ValueListItems.Add(Convert.ToInt32(6), Intra.Resources.Core.ResourceValuesContext.Instance.GetString("mobile") & " (Android)").Appearance.Image = SharedResourceHelper.Android_16x16
-                vl.ValueListItems.Add(Convert.ToInt32(3), Intra.Resources.Core.ResourceValuesContext.Instance.GetString("web")).Appearance.Image = SharedResourceHelper.Web_Small
-                vl.ValueListItems.Add(Convert.ToInt32(4), Intra.Resources.Core.ResourceValuesContext.Instance.GetString("kiosk")).Appearance.Image = SharedResourceHelper.ZenneRixKioskClient_16x16
+                vl.ValueListItems.Add(Convert.ToInt32(ZenneRixClientType.Desktop), Intra.Resources.Core.ResourceValuesContext.Instance.GetString("desktop_client")).Appearance.Image = SharedResourceHelper.ZenneRixDesktopClient_16x16
+                vl.ValueListItems.Add(Convert.ToInt32(ZenneRixClientType.Mobile), Intra.Resources.Core.ResourceValuesContext.Instance.GetString("mobile")).Appearance.Image = SharedResourceHelper.ZenneRixMobileClient_16x16
+                vl.ValueListItems.Add(Convert.ToInt32(ZenneRixClientType.Mobile_Android), Intra.Resources.Core.ResourceValuesContext.Instance.GetString("mobile") & " (Android)").Appearance.Image = SharedResourceHelper.Android_16x16
+                vl.ValueListItems.Add(Convert.ToInt32(ZenneRixClientType.Web), Intra.Resources.Core.ResourceValuesContext.Instance.GetString("web")).Appearance.Image = SharedResourceHelper.Web_Small
+                vl.ValueListItems.Add(Convert.ToInt32(ZenneRixClientType.Kiosk), Intra.Resources.Core.ResourceValuesContext.Instance.GetString("kiosk")).Appearance.Image = SharedResourceHelper.ZenneRixKioskClient_16x16
             Case SearchFilterFields.ItemVar
                 itemVarId = [field].VarId
                 Dim intVarId = itemVarId.Value
