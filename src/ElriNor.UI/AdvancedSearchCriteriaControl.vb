@@ -355,9 +355,9 @@ Public Class AdvancedSearchCriteriaControl
         ' they are skipped and only selectable fields get a display name for the grid's Field
         ' column.
         For Each inputDataRow As DataRow In fieldDataTable.Rows
-            Dim isEmptyRow As Object = inputDataRow(FIELD_VALUE_COL)
-            If isEmptyRow IsNot Nothing AndAlso Not Convert.IsDBNull(isEmptyRow) Then
-                vlFieldNames.ValueListItems.Add(DirectCast(isEmptyRow, SearchFilterField), CStr(inputDataRow(FIELD_DISPLAY_COL)))
+            Dim fieldValue As Object = inputDataRow(FIELD_VALUE_COL)
+            If fieldValue IsNot Nothing AndAlso Not Convert.IsDBNull(fieldValue) Then
+                vlFieldNames.ValueListItems.Add(DirectCast(fieldValue, SearchFilterField), CStr(inputDataRow(FIELD_DISPLAY_COL)))
             End If
         Next
 
@@ -459,8 +459,8 @@ Public Class AdvancedSearchCriteriaControl
                 Next
             Case SearchFilterFields.HistoryVar
                 itemVarId = [field].VarId
-                Dim itemVarValues = ZenneRixData.GetHistoryVarValues(itemVarId.Value)
-                For Each rowHistoryVariant As DataRowView In itemVarValues
+                Dim historyVarValues = ZenneRixData.GetHistoryVarValues(itemVarId.Value)
+                For Each rowHistoryVariant As DataRowView In historyVarValues
                     vl.ValueListItems.Add(Convert.ToString(rowHistoryVariant.Row("HistoryVarValueName")))
                 Next
             Case SearchFilterFields.Username
@@ -611,17 +611,17 @@ Public Class AdvancedSearchCriteriaControl
     ''' in the drop-down.
     ''' </summary>
     Private Sub fieldSelector_InitializeLayout(sender As Object, e As InitializeLayoutEventArgs) Handles fieldSelector.InitializeLayout
-        Dim fcIn = e.Layout.Bands(0)
+        Dim band = e.Layout.Bands(0)
 
-        fcIn.ColHeadersVisible = False
+        band.ColHeadersVisible = False
         e.Layout.AutoFitStyle = AutoFitStyle.ExtendLastColumn
         e.Layout.Override.BorderStyleCell = UIElementBorderStyle.None
         e.Layout.Override.BorderStyleRow = UIElementBorderStyle.None
 
-        fcIn.Columns(FIELD_DISPLAY_COL).Hidden = False
-        fcIn.Columns(FIELD_VALUE_COL).Hidden = True
+        band.Columns(FIELD_DISPLAY_COL).Hidden = False
+        band.Columns(FIELD_VALUE_COL).Hidden = True
 
-        fcIn.PerformAutoResizeColumns(False, PerformAutoSizeType.VisibleRows, AutoResizeColumnWidthOptions.All)
+        band.PerformAutoResizeColumns(False, PerformAutoSizeType.VisibleRows, AutoResizeColumnWidthOptions.All)
     End Sub
 
     Private Sub fieldSelector_InitializeRow(sender As Object, e As InitializeRowEventArgs) Handles fieldSelector.InitializeRow
@@ -661,9 +661,9 @@ Public Class AdvancedSearchCriteriaControl
                 ZenneRixUiHelper.ApplyControlTheme(recipSelForm)
                 recipSelForm.Text = "Select " & e.Cell.Row.Cells(COL_FIELD).Text
                 If recipSelForm.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
-                    Dim searchedAssetId As String = recipSelForm.SelectedEmpID
-                    Dim searchedAssetName As String = recipSelForm.SelectedFullName
-                    e.Cell.Value = searchedAssetName
+                    Dim selectedEmpId As String = recipSelForm.SelectedEmpID
+                    Dim selectedFullName As String = recipSelForm.SelectedFullName
+                    e.Cell.Value = selectedFullName
                 End If
             End Using
         End If
@@ -974,10 +974,10 @@ Public Class AdvancedSearchCriteriaControl
                     ' NullText gives the title the same wording as the editor's placeholder.
                     recipSelForm.Text = "Select" & " " & textBox.NullText
                     If recipSelForm.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
-                        Dim searchedAssetId As String = recipSelForm.SelectedEmpID
-                        Dim searchedAssetName As String = recipSelForm.SelectedFullName
-                        textBox.Text = searchedAssetName
-                        textBox.Tag = searchedAssetId
+                        Dim selectedEmpId As String = recipSelForm.SelectedEmpID
+                        Dim selectedFullName As String = recipSelForm.SelectedFullName
+                        textBox.Text = selectedFullName
+                        textBox.Tag = selectedEmpId
                     End If
                 End Using
             Case SearchButtonMode.Clear
@@ -1029,12 +1029,12 @@ Public Class AdvancedSearchCriteriaControl
     Private Function AreParenthesesBalanced() As Boolean
         If _lsSearchClauses.Count <= 0 Then Return True
 
-        Dim lsParentheses = 0
+        Dim parenthesesBalance = 0
         For Each clause As Elvetix.Contracts.Data.Search.AdvancedSearchClause In _lsSearchClauses
-            lsParentheses += clause.LeftParentheses
-            lsParentheses -= clause.RightParentheses
+            parenthesesBalance += clause.LeftParentheses
+            parenthesesBalance -= clause.RightParentheses
         Next
-        Return lsParentheses = 0
+        Return parenthesesBalance = 0
     End Function
 
     Private Sub UpdateParenthesesBalancedNotification()

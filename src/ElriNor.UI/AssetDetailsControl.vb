@@ -564,12 +564,12 @@ Partial Public Class AssetDetailsControl
 
             vlStatuses = New ValueList()
             For Each dr As DataRow In statusTable.Rows
-                Dim strID As String = Convert.ToString(dr("StatusName"))
-                vlStatuses.ValueListItems.Add(strID, strID)
+                Dim statusName As String = Convert.ToString(dr("StatusName"))
+                vlStatuses.ValueListItems.Add(statusName, statusName)
                 ' Adopts the list's casing so the DropDownList finds a matching item. For example,
                 ' "delivered" becomes "Delivered" when the list holds "Delivered".
-                If String.Equals(strID, strStatus, StringComparison.CurrentCultureIgnoreCase) Then
-                    strStatus = strID
+                If String.Equals(statusName, strStatus, StringComparison.CurrentCultureIgnoreCase) Then
+                    strStatus = statusName
                 End If
             Next
         End If
@@ -1804,12 +1804,12 @@ Partial Public Class AssetDetailsControl
         lblDownloadLink.Tag = filepath
 
         'Use icon
-        Dim foldername = Path.GetFileName(filepath)
+        Dim fileName = Path.GetFileName(filepath)
         ' Long names are cut to 23 characters plus "...", so a 30-character name shows its first
         ' 23 characters and "...".
         Dim maxLen = 23
-        If foldername.Length > maxLen Then
-            foldername = foldername.Substring(0, maxLen) & "..."
+        If fileName.Length > maxLen Then
+            fileName = fileName.Substring(0, maxLen) & "..."
         End If
 
         'Set image
@@ -1828,7 +1828,7 @@ Partial Public Class AssetDetailsControl
         End Using
         ' The href values "open" and "show" are the LinkRef values handled in
         ' lblOpenLink_LinkClicked.
-        lblDownloadLink.Value = $"<img style=""width:16px; height:16px;"" data=""{base64Icon}""/>Downloaded: {foldername} <a href=""open"">Open</a>, <a href=""show"">Show in folder</a>"
+        lblDownloadLink.Value = $"<img style=""width:16px; height:16px;"" data=""{base64Icon}""/>Downloaded: {fileName} <a href=""open"">Open</a>, <a href=""show"">Show in folder</a>"
         pnlDownloadLink.Visible = True
         lblDownloadLink.Refresh()
 
