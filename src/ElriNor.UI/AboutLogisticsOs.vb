@@ -146,7 +146,7 @@ Public Class AboutLogisticsOs
         Return osStr
     End Function
 
-    Private Sub AboutIntra_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub AboutLogisticsOs_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.VersionOutput.Text = GlobalLibrary.GetAppVersionString()
         ' A Nothing name concatenates as empty. Example: version 6.1.7601.0 gives "Win 7/Server
         ' 2008 R2 v.6.1 Build: 7601 rev. 0".

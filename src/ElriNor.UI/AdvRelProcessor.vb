@@ -187,8 +187,8 @@ Public Module AdvRelProcessor
       Return False
     End If
 
-    For Each args In _advRels
-      If args.Actions.Contains(Of ToDoLookupQueryAction)() Then
+    For Each adv In _advRels
+      If adv.Actions.Contains(Of ToDoLookupQueryAction)() Then
         Return True
       End If
     Next
@@ -1458,8 +1458,8 @@ Public Module AdvRelProcessor
 
       Dim dt As DataTable = New DataTable
 
-      Dim colVal As DataColumn = dt.Columns.Add("DisplayText", GetType(String))
-      Dim colText As DataColumn = dt.Columns.Add("DataValue", GetType(String))
+      Dim colDisplayText As DataColumn = dt.Columns.Add("DisplayText", GetType(String))
+      Dim colDataValue As DataColumn = dt.Columns.Add("DataValue", GetType(String))
       Dim colSeparator As DataColumn = dt.Columns.Add("IsLabel", GetType(Boolean))
 
       For Each kvPair In toks

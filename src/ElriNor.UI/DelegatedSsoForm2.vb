@@ -135,7 +135,7 @@ Public Class DelegatedSsoForm2
 
         Await webView.EnsureCoreWebView2Async(env)
 
-        Dim pos = webView.CoreWebView2.Settings.IsScriptEnabled
+        Dim isScriptEnabled = webView.CoreWebView2.Settings.IsScriptEnabled
 
         ' Clears cookies stored in that profile, so an earlier session is not reused.
         webView.CoreWebView2.CookieManager.DeleteAllCookies()

@@ -79,10 +79,10 @@ Public Class IDScanOptions
                     Case Else
                         ' A name that matches no grid row is dropped, and the match is
                         ' case-sensitive.
-                        Dim tValue As String = s.Substring(0, s.IndexOf("="))
+                        Dim fieldName As String = s.Substring(0, s.IndexOf("="))
                         s = s.Remove(0, s.IndexOf("=") + 1)
                         For Each row As DataRow In v_Ds.Tables(0).Rows
-                            If row("Name").Equals(tValue) Then
+                            If row("Name").Equals(fieldName) Then
                                 row("Value") = s
                                 Exit For
                             End If
