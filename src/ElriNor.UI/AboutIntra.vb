@@ -14,9 +14,9 @@ Public Class AboutIntra
 
         ' Only top-level controls are visited, so a control placed inside a container would miss
         ' this styling.
-        Dim c2 As Control
-        For Each c2 In Me.Controls
-            SetControlAppearance(c2)
+        Dim ctl As Control
+        For Each ctl In Me.Controls
+            SetControlAppearance(ctl)
         Next
 
         ' First() throws if this assembly carries no TargetFrameworkAttribute. The name shown is

@@ -88,13 +88,13 @@ Public Class AssetFilesControl
     Private Sub AssetManifestAllFiles_ListChanged(sender As Object, e As ListChangedEventArgs)
         ' For example, 3 files give the formatted "all_files_count" text with 3, and 0 files give
         ' the plain "all_files" text.
-        Dim l As Integer = AssetManifest.Current.AllFiles.Count
+        Dim fileCount As Integer = AssetManifest.Current.AllFiles.Count
         Dim newText As String = "All Files"
 
-        If l > 0 Then
-            newText = ResourceValuesContext.Instance.GetString("all_files_count", l)
+        If fileCount > 0 Then
+            newText = ResourceValuesContext.Instance.GetString("all_files_count", fileCount)
         Else
-            newText = ResourceValuesContext.Instance.GetString("all_files", l)
+            newText = ResourceValuesContext.Instance.GetString("all_files", fileCount)
         End If
 
         allTabPage.Tab.Text = newText

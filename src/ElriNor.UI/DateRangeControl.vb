@@ -60,14 +60,14 @@ Public Class DateRangeControl
     ''' being checked changes the panels.
     ''' </summary>
     Private Sub DateRangeType_CheckedChanged(sender As Object, e As EventArgs) Handles DateRangeButton.CheckedChanged, NoDateRadioButton.CheckedChanged, DateWithinButton.CheckedChanged
-        Dim rdoButton2 As RadioButton = CType(sender, RadioButton)
-        If (ReferenceEquals(rdoButton2, NoDateRadioButton)) Then
-            If (rdoButton2.Checked) Then
+        Dim senderButton As RadioButton = CType(sender, RadioButton)
+        If (ReferenceEquals(senderButton, NoDateRadioButton)) Then
+            If (senderButton.Checked) Then
                 pnlDateRange.Visible = False
                 pnlWithinLast.Visible = False
             End If
-        ElseIf (ReferenceEquals(rdoButton2, DateWithinButton)) Then
-            If (rdoButton2.Checked) Then
+        ElseIf (ReferenceEquals(senderButton, DateWithinButton)) Then
+            If (senderButton.Checked) Then
                 pnlDateRange.Visible = False
                 ' This centres the panel vertically. For example, a height of 80 and a panel of 29
                 ' gives a Top of 25 after integer division.
@@ -76,7 +76,7 @@ Public Class DateRangeControl
                 neWithinAmount.Focus()
             End If
         Else
-            If (ReferenceEquals(rdoButton2, DateRangeButton) AndAlso rdoButton2.Checked) Then
+            If (ReferenceEquals(senderButton, DateRangeButton) AndAlso senderButton.Checked) Then
                 pnlWithinLast.Visible = False
                 pnlDateRange.Top = (Height - pnlDateRange.Height) \ 2
                 pnlDateRange.Visible = True
@@ -124,13 +124,13 @@ Public Class DateRangeControl
                 Return
             End If
 
-            Dim range1 As SearchDateRange = TryCast(value, SearchDateRange)
-            If range1 IsNot Nothing Then
+            Dim startEndRange As SearchDateRange = TryCast(value, SearchDateRange)
+            If startEndRange IsNot Nothing Then
                 ' From is set before To so that its ValueChanged resets To's minimum before the
                 ' stored end date is written.
                 DateRangeButton.Checked = True
-                FromDateTimePicker.DateTime = range1.StartDate
-                ToDateTimePicker.DateTime = range1.EndDate
+                FromDateTimePicker.DateTime = startEndRange.StartDate
+                ToDateTimePicker.DateTime = startEndRange.EndDate
                 Return
             End If
 
@@ -168,9 +168,9 @@ Public Class DateRangeControl
             Return True
         End If
 
-        Dim range1 As SearchDateRange = TryCast(searchDateRange, SearchDateRange)
-        If (range1 IsNot Nothing) Then
-            Return range1.StartDate <= range1.EndDate
+        Dim startEndRange As SearchDateRange = TryCast(searchDateRange, SearchDateRange)
+        If (startEndRange IsNot Nothing) Then
+            Return startEndRange.StartDate <= startEndRange.EndDate
         End If
 
         Dim range As TimespanRange = TryCast(searchDateRange, TimespanRange)

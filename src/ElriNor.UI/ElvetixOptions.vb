@@ -57,8 +57,8 @@ Partial Public Class ElvetixOptions
             Try
                 ' A resource name the framework does not know as a culture makes GetCultureInfo
                 ' throw, so that language is left out of the list rather than stopping the panel.
-                Dim objTmp As CultureInfo = CultureInfo.GetCultureInfo(info.ToString())
-                cboLanguage.ValueList.ValueListItems.Add(info.ToString(), objTmp.EnglishName)
+                Dim culture As CultureInfo = CultureInfo.GetCultureInfo(info.ToString())
+                cboLanguage.ValueList.ValueListItems.Add(info.ToString(), culture.EnglishName)
             Catch ex As Exception
                 ' pass
             End Try
