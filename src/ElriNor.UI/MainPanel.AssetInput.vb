@@ -52,14 +52,14 @@ Partial Public Class MainPanel
                 Dim id As Integer
                 ' Controls whose names do not parse as a var ID are neither registered nor hidden.
                 If ElvetixVarDescription.TryParseVarId(varName, id) Then
-                    Dim itemvarControl As ElvetixVarDescription = itemVars.Item(id)
+                    Dim varDesc As ElvetixVarDescription = itemVars.Item(id)
                     ' Disabled vars are hidden and kept out of the layout manager. Enabled ones
                     ' are registered under their var ID.
-                    If itemvarControl.Enabled Then
-                        Dim cid As New ElvetixControlID(ElvetixControlIDs.ItemVars, itemvarControl.Id)
+                    If varDesc.Enabled Then
+                        Dim cid As New ElvetixControlID(ElvetixControlIDs.ItemVars, varDesc.Id)
                         Dim item As New ElvetixControl(ctl, cid)
                         ' A var named "Weight" with Id 3 gets "Weight(ItemVar3)".
-                        item.FriendlyName = itemvarControl.Name & "(ItemVar" & itemvarControl.Id.ToString() & ")"
+                        item.FriendlyName = varDesc.Name & "(ItemVar" & varDesc.Id.ToString() & ")"
                         ElvetixLayoutManager.Controls.Add(item)
                     Else
                         ctl.Hide()

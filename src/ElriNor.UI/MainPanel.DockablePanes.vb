@@ -91,9 +91,9 @@ Partial Public Class MainPanel
             scanHistoryDockableControlPane.Control = AssetHistoryControlPanel
 
             ' The history grid is registered with the layout manager under GridID.ScanHistory.
-            Dim ghostControl = New IntraGridControl(GridID.ScanHistory, AssetHistoryControlPanel.HistoryAssetGrid)
-            ghostControl.FriendlyName = ResourceValuesContext.Instance.GetString("scan_history_grid")
-            IntraLayoutManager.Grids.Add(ghostControl)
+            Dim grdCtrl = New IntraGridControl(GridID.ScanHistory, AssetHistoryControlPanel.HistoryAssetGrid)
+            grdCtrl.FriendlyName = ResourceValuesContext.Instance.GetString("scan_history_grid")
+            IntraLayoutManager.Grids.Add(grdCtrl)
         End If
     End Sub
 
@@ -128,9 +128,9 @@ Partial Public Class MainPanel
         todoDockableControlPane.Settings.CaptionAppearance.Image = ZenneRixUiHelper.SelectImage(SharedResourceHelper.ToDo_Light_20x20, SharedResourceHelper.ToDo_Dark_HighContrast_20x20)
         MainPanelDockManager.ControlPanes.Add(todoDockableControlPane)
 
-        Dim objToDoControl = New IntraDockControl(IntraDockControlID.ToDoList, todoDockableControlPane)
-        objToDoControl.FriendlyName = ResourceValuesContext.Instance.GetString("todo")
-        IntraLayoutManager.DockControls.Add(objToDoControl)
+        Dim dockCtrl = New IntraDockControl(IntraDockControlID.ToDoList, todoDockableControlPane)
+        dockCtrl.FriendlyName = ResourceValuesContext.Instance.GetString("todo")
+        IntraLayoutManager.DockControls.Add(dockCtrl)
         Return todoDockableControlPane
     End Function
 
@@ -190,9 +190,9 @@ Partial Public Class MainPanel
         itemVarsDockableControlPane.Settings.CaptionAppearance.Image = ThemeIconHelper.DockTab_PaneCaption_Icon("{mao-inventory-2}")
         MainPanelDockManager.ControlPanes.Add(itemVarsDockableControlPane)
 
-        Dim varControl = New IntraDockControl(IntraDockControlID.ItemVars, itemVarsDockableControlPane)
-        varControl.FriendlyName = ResourceValuesContext.Instance.GetString("itemvars")
-        IntraLayoutManager.DockControls.Add(varControl)
+        Dim dockCtrl = New IntraDockControl(IntraDockControlID.ItemVars, itemVarsDockableControlPane)
+        dockCtrl.FriendlyName = ResourceValuesContext.Instance.GetString("itemvars")
+        IntraLayoutManager.DockControls.Add(dockCtrl)
         Return itemVarsDockableControlPane
     End Function
 

@@ -11,7 +11,7 @@ Partial Class MainPanel
         ' The pane key is compared case-insensitively. Hiding the snapshot pane marks the snapshot
         ' control as not visible.
         If String.Equals(e.Pane.Key, "Snapshot", StringComparison.OrdinalIgnoreCase) = True Then
-            _snapshotControl2.IsControlVisible = False
+            _snapshotControl.IsControlVisible = False
         End If
     End Sub
 

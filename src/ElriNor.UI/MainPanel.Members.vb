@@ -149,29 +149,29 @@ Partial Public Class MainPanel
     ''' setting says. False when the control cannot be built (no camera support).
     ''' </summary>
     Private Function InitSnapshotControl() As Boolean
-        If _snapshotControl2 Is Nothing Then
+        If _snapshotControl Is Nothing Then
             Try
                 If ZenneRixData.GetClientSettings.Misc.WebCameraType = WebCameraType.AviCap Then
-                    _snapshotControl2 = New SnapshotControlAviCap()
+                    _snapshotControl = New SnapshotControlAviCap()
                 Else
-                    _snapshotControl2 = New SnapshotControl2()
+                    _snapshotControl = New SnapshotControl2()
                 End If
             Catch ex As Exception
                 LoggingHandler.HandleError(ex)
                 Return False
             End Try
-            ZenneRixUiHelper.ApplyControlTheme(_snapshotControl2)
-            _snapshotControl2.Name = "Snapshot"
-            _snapshotControl2.Dock = DockStyle.Fill
+            ZenneRixUiHelper.ApplyControlTheme(_snapshotControl)
+            _snapshotControl.Name = "Snapshot"
+            _snapshotControl.Dock = DockStyle.Fill
 
             InitSnapshotControlDock()
-            snapshotDockableControlPane.Control = _snapshotControl2
+            snapshotDockableControlPane.Control = _snapshotControl
         End If
         Return True
     End Function
 
     Private Sub DisableSnapshotControl()
-        If _snapshotControl2 IsNot Nothing Then _snapshotControl2.IsControlVisible = False
+        If _snapshotControl IsNot Nothing Then _snapshotControl.IsControlVisible = False
         If snapshotDockableControlPane IsNot Nothing Then snapshotDockableControlPane.Closed = True
     End Sub
 #End Region

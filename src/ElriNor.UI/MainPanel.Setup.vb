@@ -195,10 +195,10 @@ Partial Public Class MainPanel
             assetFilesControl = Nothing
         End If
 
-        If _snapshotControl2 IsNot Nothing Then
+        If _snapshotControl IsNot Nothing Then
             snapshotDockableControlPane.Control = Nothing
-            _snapshotControl2.Dispose()
-            _snapshotControl2 = Nothing
+            _snapshotControl.Dispose()
+            _snapshotControl = Nothing
         End If
 
         If ctlSigCapture IsNot Nothing Then
@@ -335,7 +335,7 @@ Partial Public Class MainPanel
     ''' </summary>
     Public ReadOnly Property AvailableWindows As SpeedConsoleWindows
         Get
-            Dim availableWindows1 = SpeedConsoleWindows.None
+            Dim dockedWindows = SpeedConsoleWindows.None
 
             For Each pane As DockableControlPane In MainPanelDockManager.ControlPanes
 
@@ -344,11 +344,11 @@ Partial Public Class MainPanel
                 If dockInfo IsNot Nothing Then
                     Dim win = dockInfo.Window
                     If pane.DockAreaPane IsNot Nothing AndAlso Not pane.Closed Then
-                        availableWindows1 = availableWindows1 Or win
+                        dockedWindows = dockedWindows Or win
                     End If
                 End If
             Next
-            Return availableWindows1
+            Return dockedWindows
         End Get
     End Property
 
@@ -419,7 +419,7 @@ Partial Public Class MainPanel
             ' This mirrors the PaneDisplayed handler, so the snapshot control learns it is visible
             ' even when the pane is shown through this path.
             If dockInfo.Window = SpeedConsoleWindows.Snapshot Then
-                _snapshotControl2.IsControlVisible = True
+                _snapshotControl.IsControlVisible = True
             End If
         End If
     End Sub
@@ -462,7 +462,7 @@ Partial Public Class MainPanel
                 ' snapshot control is not touched. IDs not listed here also leave it unset.
                 If InitSnapshotControl() Then
                     e.ControlPane = snapshotDockableControlPane
-                    _snapshotControl2.IsControlVisible = True
+                    _snapshotControl.IsControlVisible = True
                 End If
 
             Case IntraDockControlID.Carriers
@@ -488,7 +488,7 @@ Partial Public Class MainPanel
     Private Sub MainPanelDockManager_PaneDisplayed(sender As Object, e As PaneDisplayedEventArgs)
         ' The pane key is matched ignoring case.
         If String.Equals(e.Pane.Key, "Snapshot", StringComparison.OrdinalIgnoreCase) Then
-            _snapshotControl2.IsControlVisible = True
+            _snapshotControl.IsControlVisible = True
         End If
     End Sub
 

@@ -78,7 +78,7 @@ Partial Public Class MainPanel
     ''' Declared as the base type, so any subclass can be stored here, but calls through this
     ''' field see only base members.
     ''' </summary>
-    Private _snapshotControl2 As SnapshotControlBase
+    Private _snapshotControl As SnapshotControlBase
 
     Private carrierBarChartControl As CarrierBarChartControl
 
