@@ -318,19 +318,19 @@ Public Class ManageScreenLayoutsDialog
 		Dim grid As UltraWinGrid.UltraGrid = DirectCast(sender, UltraWinGrid.UltraGrid)
 
 		If e.Button = MouseButtons.Right Then
-			Dim dataRow As UltraWinGrid.UltraGridRow = TalriTia.Infragistics.Win.UltraWinGrid.UltraGridHelper.GetLastEnteredRow(grid)
-			Dim isDataRow As Boolean = (dataRow IsNot Nothing AndAlso dataRow.IsDataRow)
-			Dim isGroupByRow As Boolean = (dataRow IsNot Nothing AndAlso dataRow.IsGroupByRow)
+			Dim lastEnteredRow As UltraWinGrid.UltraGridRow = TalriTia.Infragistics.Win.UltraWinGrid.UltraGridHelper.GetLastEnteredRow(grid)
+			Dim isDataRow As Boolean = (lastEnteredRow IsNot Nothing AndAlso lastEnteredRow.IsDataRow)
+			Dim isGroupByRow As Boolean = (lastEnteredRow IsNot Nothing AndAlso lastEnteredRow.IsGroupByRow)
 
 			If isDataRow Then
 				' If we right clicked on a layout that is not selected, select it
-				If Not dataRow.IsActiveRow AndAlso Not dataRow.Selected Then
+				If Not lastEnteredRow.IsActiveRow AndAlso Not lastEnteredRow.Selected Then
 					grid.Selected.Rows.Clear()
-					dataRow.Selected = True
+					lastEnteredRow.Selected = True
 					grid.Refresh()
 				End If
 
-				grid.ActiveRow = dataRow
+				grid.ActiveRow = lastEnteredRow
 			End If
 
 			' Export and delete work on a layout or a whole screen group. Copy needs a single

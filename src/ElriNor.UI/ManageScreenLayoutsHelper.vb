@@ -369,11 +369,11 @@ Public Module ManageScreenLayoutsHelper
 		Dim elvetixLayoutInsertRec As New ScreenLayoutRecord(drLayout)
 
 		' Get a new primary key.
-		Dim ms1 As Double = ZenneRixData.GetMaxValue(drLayout.Table, "Layout_ID")
+		Dim layoutId As Double = ZenneRixData.GetMaxValue(drLayout.Table, "Layout_ID")
 		' Worked number: if the highest Layout_ID in the table is 41, the new row gets 42. The
 		' id is set after the ScreenLayoutRecord is built and before Rows.Add.
-		ms1 += 1
-		drLayout("Layout_ID") = Convert.ToInt32(ms1)
+		layoutId += 1
+		drLayout("Layout_ID") = Convert.ToInt32(layoutId)
 		drLayout.Table.Rows.Add(drLayout)
 		Return drLayout
 	End Function

@@ -16,8 +16,8 @@ Public Module ScreenLayoutHelper
     Public Function GetActiveScreenLayoutId() As Integer?
         Dim iScreenLayoutID As Integer?
 
-        Dim proc As Elvetix.Core.Configuration.Settings.IClientPerScreenSettings = ZenneRixData.GetClientSettingsPerScreen(AssetManifest.Current.Mode)
-        iScreenLayoutID = proc.DefaultScreenLayout
+        Dim screenSettings As Elvetix.Core.Configuration.Settings.IClientPerScreenSettings = ZenneRixData.GetClientSettingsPerScreen(AssetManifest.Current.Mode)
+        iScreenLayoutID = screenSettings.DefaultScreenLayout
 
         Return iScreenLayoutID
     End Function
