@@ -116,10 +116,10 @@ Public Class SearchOutputControl
             ' it.
             Me.Clear()
             If value IsNot Nothing Then
-                For Each index As SearchOutputField In value
+                For Each outputField As SearchOutputField In value
                     ' Unknown or disabled fields are skipped without error.
-                    If _hshOutputControls.ContainsKey(index) AndAlso _hshOutputControls(index).Enabled Then
-                        _hshOutputControls(index).Checked = True
+                    If _hshOutputControls.ContainsKey(outputField) AndAlso _hshOutputControls(outputField).Enabled Then
+                        _hshOutputControls(outputField).Checked = True
                     End If
                 Next
             End If

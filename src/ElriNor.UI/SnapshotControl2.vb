@@ -203,23 +203,23 @@ Public Class SnapshotControl2
         _takePhotoPopupMenu.Tools.AddTool(devicePopupMenu.Key)
         _getPhotoPopupMenu.Tools.AddTool(devicePopupMenu.Key)
 
-        Dim noneDeviceButtonTool As New StateButtonTool("Dev.None")
-        noneDeviceButtonTool.OptionSet = deviceSelectionOptionSet
-        noneDeviceButtonTool.SharedProps.Caption = "<" & ResourceValuesContext.Instance.GetString("none") & ">"
-        noneDeviceButtonTool.Checked = True
-        UltraToolbarsManager1.Tools.Add(noneDeviceButtonTool)
-        devicePopupMenu.Tools.AddTool(noneDeviceButtonTool.Key)
+        Dim deviceButtonTool As New StateButtonTool("Dev.None")
+        deviceButtonTool.OptionSet = deviceSelectionOptionSet
+        deviceButtonTool.SharedProps.Caption = "<" & ResourceValuesContext.Instance.GetString("none") & ">"
+        deviceButtonTool.Checked = True
+        UltraToolbarsManager1.Tools.Add(deviceButtonTool)
+        devicePopupMenu.Tools.AddTool(deviceButtonTool.Key)
 
         For Each item As Webcam In Me.pbPreview.AvailableCams
             Dim itemDirectShow As WebcamDirectShow = CType(item, WebcamDirectShow)
             ' The "Dev." prefix is four characters. ToolClick strips it with Substring(4) to get
             ' the device index back.
-            noneDeviceButtonTool = New StateButtonTool("Dev." & itemDirectShow.Index.ToString)
-            noneDeviceButtonTool.SharedProps.Tag = itemDirectShow
-            noneDeviceButtonTool.SharedProps.Caption = itemDirectShow.Name
-            noneDeviceButtonTool.OptionSet = deviceSelectionOptionSet
-            UltraToolbarsManager1.Tools.Add(noneDeviceButtonTool)
-            devicePopupMenu.Tools.AddTool(noneDeviceButtonTool.Key)
+            deviceButtonTool = New StateButtonTool("Dev." & itemDirectShow.Index.ToString)
+            deviceButtonTool.SharedProps.Tag = itemDirectShow
+            deviceButtonTool.SharedProps.Caption = itemDirectShow.Name
+            deviceButtonTool.OptionSet = deviceSelectionOptionSet
+            UltraToolbarsManager1.Tools.Add(deviceButtonTool)
+            devicePopupMenu.Tools.AddTool(deviceButtonTool.Key)
         Next
 
 

@@ -289,13 +289,13 @@ Public Class SnapshotControlAviCap
       UltraToolbarsManager1.Tools.Add(attachToSelectedAssetsTool)
       addAsAttachmentPopupMenu.Tools.AddTool(attachToSelectedAssetsTool.Key)
       ' ... Attach To All Assets
-      Dim attachToAllAssetsCsvTool As New ButtonTool("AttachToAllAssets")
-      With attachToAllAssetsCsvTool.SharedProps
+      Dim attachToAllAssetsTool As New ButtonTool("AttachToAllAssets")
+      With attachToAllAssetsTool.SharedProps
          .Caption = "Attach to All Assets"
          .AppearancesSmall.Appearance.Image = ZenneRixUiHelper.SelectImage(ApplyToAllAssets_Dark_Small, ApplyToAllAssets_Dark_HighContrast_16x16)
       End With
-      UltraToolbarsManager1.Tools.Add(attachToAllAssetsCsvTool)
-      addAsAttachmentPopupMenu.Tools.AddTool(attachToAllAssetsCsvTool.Key)
+      UltraToolbarsManager1.Tools.Add(attachToAllAssetsTool)
+      addAsAttachmentPopupMenu.Tools.AddTool(attachToAllAssetsTool.Key)
 
       ' Create Live Camera Toolbar
       Dim toolbar As UltraToolbar = New UltraToolbar("toolbar")
