@@ -268,8 +268,7 @@ Partial Public Class MainPanel
   End Sub
 
   Public Sub SwitchLabelText(ByVal mode As Contracts.Data.Asset.DesktopClientProcessType)
-    Dim tabText As String = ZenneRixData.GetClientSettingsPerScreen(mode).ScreenName
-    lblMode.Text = tabText
+    lblMode.Text = ZenneRixData.GetClientSettingsPerScreen(mode).ScreenName
 
     ' Refresh repaints at once rather than waiting for the next paint cycle.
     Me.Refresh()

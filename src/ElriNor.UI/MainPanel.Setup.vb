@@ -377,9 +377,7 @@ Partial Public Class MainPanel
         End Select
         ' The Init call above runs first so the pane exists before the lookup. If no pane is
         ' found, ShowControlPane does nothing.
-        Dim pane As DockableControlPane = GetControlPane(window)
-
-        ShowControlPane(pane, bPin)
+        ShowControlPane(GetControlPane(window), bPin)
 
     End Sub
 

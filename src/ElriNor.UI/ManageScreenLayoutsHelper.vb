@@ -38,8 +38,7 @@ Public Module ManageScreenLayoutsHelper
            ' Every file is read and parsed before any row is added, so a file that fails to read
            ' stops the import with nothing added. A file that yields Nothing is skipped.
            For Each filepath As String In filepaths
-               Dim reader_txt As String = System.IO.File.ReadAllText(filepath)
-               Dim layouts As ElvetixLayoutManager.ElvetixLayout() = reader.ReadLayouts(reader_txt)
+               Dim layouts As ElvetixLayoutManager.ElvetixLayout() = reader.ReadLayouts(System.IO.File.ReadAllText(filepath))
                If layouts IsNot Nothing Then layoutList.AddRange(layouts)
            Next
 
@@ -179,8 +178,7 @@ Public Module ManageScreenLayoutsHelper
 	Public Function GetLayoutType(ByVal row As UltraGridRow) As ElvetixLayoutManager.LayoutType
 		' Layout_Screen holds the integer value of the LayoutType enum, as written in
 		' AddScreenLayoutInternal.
-		Dim type As ElvetixLayoutManager.LayoutType = CType(Convert.ToInt32(row.Cells("Layout_Screen").Value), ElvetixLayoutManager.LayoutType)
-		Return type
+		Return CType(Convert.ToInt32(row.Cells("Layout_Screen").Value), ElvetixLayoutManager.LayoutType)
 	End Function
 
 
@@ -244,8 +242,7 @@ Public Module ManageScreenLayoutsHelper
 		' The result is looked up by image type. If it is missing or empty, the method returns
 		' Nothing.
 		If bmpDataColl.Contains(Elvetix.Contracts.Data.Asset.IntraImageType.LayoutData) Then
-			Dim layoutImageBin As Byte() = bmpDataColl(Elvetix.Contracts.Data.Asset.IntraImageType.LayoutData).ImageData
-			Return ZenneRixData.BytesToImage(layoutImageBin)
+			Return ZenneRixData.BytesToImage(bmpDataColl(Elvetix.Contracts.Data.Asset.IntraImageType.LayoutData).ImageData)
 		End If
 
 		Return Nothing

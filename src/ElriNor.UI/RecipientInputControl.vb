@@ -97,8 +97,7 @@ Public Class RecipientInputControl
                     selectorForm.Text = "Select " & txtBox.NullText
                     ' A cancelled dialog leaves EmpId unchanged.
                     If selectorForm.ShowDialog(Me) = DialogResult.OK Then
-                        Dim empFound As String = selectorForm.SelectedEmpID
-                        EmpId = empFound
+                        EmpId = selectorForm.SelectedEmpID
                     End If
                 End Using
 

@@ -14,12 +14,8 @@ Public Module ScreenLayoutHelper
     ''' Gets the active screen layout ID for the Current Asset Manifest mode.
     ''' </summary>
     Public Function GetActiveScreenLayoutId() As Integer?
-        Dim iScreenLayoutID As Integer?
-
         Dim screenSettings As Elvetix.Core.Configuration.Settings.IClientPerScreenSettings = ZenneRixData.GetClientSettingsPerScreen(AssetManifest.Current.Mode)
-        iScreenLayoutID = screenSettings.DefaultScreenLayout
-
-        Return iScreenLayoutID
+        Return screenSettings.DefaultScreenLayout
     End Function
 
     ''' <summary>
@@ -117,8 +113,7 @@ Public Module ScreenLayoutHelper
             Return layout
         End If
 
-        Dim defaultLayout = GetDefaultLayout(type)
-        layout.Merge(defaultLayout)
+        layout.Merge(GetDefaultLayout(type))
 
         Return layout
     End Function
