@@ -336,12 +336,11 @@ Public Class ToDoControl
         ' Only left clicks on AssetID link cells open the details dialog.
         If System.Windows.Forms.Control.MouseButtons = System.Windows.Forms.MouseButtons.Left Then
 
-            Dim col = TalriTia.Infragistics.Win.UltraWinGrid.UltraGridHelper.GetClickedLinkCell(DirectCast(sender, UltraGrid))
-            If col IsNot Nothing Then
+            Dim cell = TalriTia.Infragistics.Win.UltraWinGrid.UltraGridHelper.GetClickedLinkCell(DirectCast(sender, UltraGrid))
+            If cell IsNot Nothing Then
 
-                If String.Equals(col.Column.Key, "AssetID", StringComparison.OrdinalIgnoreCase) Then
-                    Dim lAssetId As String = col.Text
-                    IntraRuntimeHelper.ShowAssetDetailsDialog(Me, lAssetId, False)
+                If String.Equals(cell.Column.Key, "AssetID", StringComparison.OrdinalIgnoreCase) Then
+                    IntraRuntimeHelper.ShowAssetDetailsDialog(Me, cell.Text, False)
                 End If
             End If
         End If
