@@ -1,2 +1,2 @@
-// ToSecureString is Elvetix.Core.Utilities.StringEx.ToSecureString (017); PFXCertificateBuilder calls it as an extension.
+// ToSecureString is Elvetix.Core.Utilities.StringEx.ToSecureString; PFXCertificateBuilder calls it as an extension.
 global using static Elvetix.Core.Utilities.StringEx;
