@@ -67,16 +67,16 @@ namespace TalriTia.Core.Reflection
         /// </summary>
         public static List<string> GetAllClasses( Assembly assembly, string ns )
         {
-            List<string> nameSpaces = new List<string>( );
+            List<string> typeNames = new List<string>( );
             List<string> classes = new List<string>( );
 
             foreach ( Type type in assembly.GetTypes( ) )
             {
                 if ( type.Namespace == ns )
-                    nameSpaces.Add( type.Name );
+                    typeNames.Add( type.Name );
             }
 
-            foreach ( string name in nameSpaces )
+            foreach ( string name in typeNames )
             {
                 classes.Add( name );
             }

@@ -40,7 +40,7 @@ namespace TalriTia.Core.Web.RssReader
 			tmp = tmp.Replace("%ManagingEditor%", WebUtility.HtmlEncode(Feed.ManagingEditor));
 
 			string htmlItems = "";
-			string itemPrefix = "";
+			string itemHtml = "";
 
 			int itemCount = maxItems;
 			if (itemCount == 0 || itemCount > Feed.Items.Count)
@@ -50,31 +50,31 @@ namespace TalriTia.Core.Web.RssReader
 
 			for (int i = 0; i < itemCount; i++)
 			{
-				itemPrefix = ItemPrefix;
+				itemHtml = ItemPrefix;
 
 				//Process fields
-				itemPrefix = itemPrefix.Replace("%Title%", WebUtility.HtmlEncode(Feed.Items[i].Title));
-				itemPrefix = itemPrefix.Replace("%Description%", WebUtility.HtmlEncode(Feed.Items[i].Description));
-				itemPrefix = itemPrefix.Replace("%Link%", WebUtility.HtmlEncode(Feed.Items[i].Link));
-				itemPrefix = itemPrefix.Replace("%Author%", WebUtility.HtmlEncode(Feed.Items[i].Author));
-				itemPrefix = itemPrefix.Replace("%Comments%", WebUtility.HtmlEncode(Feed.Items[i].Comments));
-				itemPrefix = itemPrefix.Replace("%Pubdate%", WebUtility.HtmlEncode(Feed.Items[i].Pubdate));
-				itemPrefix = itemPrefix.Replace("%Guid%", WebUtility.HtmlEncode(Feed.Items[i].Guid));
+				itemHtml = itemHtml.Replace("%Title%", WebUtility.HtmlEncode(Feed.Items[i].Title));
+				itemHtml = itemHtml.Replace("%Description%", WebUtility.HtmlEncode(Feed.Items[i].Description));
+				itemHtml = itemHtml.Replace("%Link%", WebUtility.HtmlEncode(Feed.Items[i].Link));
+				itemHtml = itemHtml.Replace("%Author%", WebUtility.HtmlEncode(Feed.Items[i].Author));
+				itemHtml = itemHtml.Replace("%Comments%", WebUtility.HtmlEncode(Feed.Items[i].Comments));
+				itemHtml = itemHtml.Replace("%Pubdate%", WebUtility.HtmlEncode(Feed.Items[i].Pubdate));
+				itemHtml = itemHtml.Replace("%Guid%", WebUtility.HtmlEncode(Feed.Items[i].Guid));
 
-				htmlItems += itemPrefix;
+				htmlItems += itemHtml;
 
-				itemPrefix = ItemSuffix;
+				itemHtml = ItemSuffix;
 
 				//Process fields!
-				itemPrefix = itemPrefix.Replace("%Title%", WebUtility.HtmlEncode(Feed.Items[i].Title));
-				itemPrefix = itemPrefix.Replace("%Description%", WebUtility.HtmlEncode(Feed.Items[i].Description));
-				itemPrefix = itemPrefix.Replace("%Link%", WebUtility.HtmlEncode(Feed.Items[i].Link));
-				itemPrefix = itemPrefix.Replace("%Author%", WebUtility.HtmlEncode(Feed.Items[i].Author));
-				itemPrefix = itemPrefix.Replace("%Comments%", WebUtility.HtmlEncode(Feed.Items[i].Comments));
-				itemPrefix = itemPrefix.Replace("%Pubdate%", WebUtility.HtmlEncode(Feed.Items[i].Pubdate));
-				itemPrefix = itemPrefix.Replace("%Guid%", WebUtility.HtmlEncode(Feed.Items[i].Guid));
+				itemHtml = itemHtml.Replace("%Title%", WebUtility.HtmlEncode(Feed.Items[i].Title));
+				itemHtml = itemHtml.Replace("%Description%", WebUtility.HtmlEncode(Feed.Items[i].Description));
+				itemHtml = itemHtml.Replace("%Link%", WebUtility.HtmlEncode(Feed.Items[i].Link));
+				itemHtml = itemHtml.Replace("%Author%", WebUtility.HtmlEncode(Feed.Items[i].Author));
+				itemHtml = itemHtml.Replace("%Comments%", WebUtility.HtmlEncode(Feed.Items[i].Comments));
+				itemHtml = itemHtml.Replace("%Pubdate%", WebUtility.HtmlEncode(Feed.Items[i].Pubdate));
+				itemHtml = itemHtml.Replace("%Guid%", WebUtility.HtmlEncode(Feed.Items[i].Guid));
 
-				htmlItems += itemPrefix;
+				htmlItems += itemHtml;
 			}
 
 			tmp = tmp.Replace("%Items%", htmlItems);
