@@ -614,14 +614,14 @@ namespace TalriTia.Windows.Web.IIS
         public void SetAspNetVersion(string version)
         {
             // http://smallbasic.wordpress.com/2009/12/16/scripting-aspnet_regiis-exe/
-            string aspNetVersion = GetAspNetRegIISPath();
+            string aspNetRegIISPath = GetAspNetRegIISPath();
 
             // http://msdn.microsoft.com/en-us/library/system.diagnostics.process.aspx
             Process proc = new Process();
 
             proc.StartInfo.UseShellExecute = true;
             proc.StartInfo.WindowStyle = ProcessWindowStyle.Hidden;
-            proc.StartInfo.FileName = aspNetVersion;
+            proc.StartInfo.FileName = aspNetRegIISPath;
 
             // Quotes are stripped from the name so it cannot end the quoted -s argument early.
             string args = string.Format("-s \"/W3SVC/{0}/Root/{1}\"", WebSite.Id, Name.Replace("\"", string.Empty));
@@ -636,7 +636,7 @@ namespace TalriTia.Windows.Web.IIS
         {
             get
             {
-                string aspNetVersion = GetAspNetRegIISPath();
+                string aspNetRegIISPath = GetAspNetRegIISPath();
 
                 Process proc = new Process();
                 // Redirecting stdout requires UseShellExecute false.
@@ -644,7 +644,7 @@ namespace TalriTia.Windows.Web.IIS
                 proc.StartInfo.CreateNoWindow = true;
                 proc.StartInfo.RedirectStandardOutput = true;
                 proc.StartInfo.WindowStyle = ProcessWindowStyle.Hidden;
-                proc.StartInfo.FileName = aspNetVersion;
+                proc.StartInfo.FileName = aspNetRegIISPath;
 
                 proc.StartInfo.Arguments = "-lk";
 

@@ -20,10 +20,10 @@ namespace TalriTia.Windows.Runtime.Remoting.Services
         public void MarshaledObject(object obj, ObjRef @or)
         {
             // With no value in the call context, the ObjRef is left as it is.
-            object serverAddjurl = CallContext.GetData("X-ServerAddress");
-            if (serverAddjurl != null)
+            object serverAddress = CallContext.GetData("X-ServerAddress");
+            if (serverAddress != null)
             {
-                var builder = new UriBuilder(serverAddjurl.ToString());
+                var builder = new UriBuilder(serverAddress.ToString());
                 for (int j = 0; j < @or.ChannelInfo.ChannelData.Length; j++)
                 {
                     object data = @or.ChannelInfo.ChannelData[j]; 
