@@ -182,15 +182,15 @@ namespace TalriTia.Infragistics.Win.PopupControl
             if (e.Row.IsDataRow)
             {
                 var cell = e.Row.Cells[this.DisplayMember];
-                object imageMember = null;
+                object image = null;
                 // With no IconMember the image is set to null, clearing any image left on a reused
                 // row.
                 if (!string.IsNullOrEmpty(IconMember))
                 {
-                    imageMember = e.Row.Cells[IconMember].Value;
+                    image = e.Row.Cells[IconMember].Value;
                 }
 
-                cell.Appearance.Image = imageMember;
+                cell.Appearance.Image = image;
             }
         }
 
