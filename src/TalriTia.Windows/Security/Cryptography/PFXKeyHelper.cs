@@ -55,7 +55,7 @@ namespace TalriTia.Windows.Security.Cryptography
         {
             var param = new CspParameters()
             {
-                KeyNumber = 2,
+                KeyNumber = (int)KeyType.Signature,
                 KeyContainerName = WindowsIdentity.GetCurrent().Name,
 
             };
