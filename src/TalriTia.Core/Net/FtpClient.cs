@@ -137,9 +137,7 @@ namespace TalriTia.Core.Net
         {
             try
             {
-                string request = fileToDownload;
-
-                FtpWebRequest ftp = CreateFtpRequest( request, WebRequestMethods.Ftp.DownloadFile );
+                FtpWebRequest ftp = CreateFtpRequest( fileToDownload, WebRequestMethods.Ftp.DownloadFile );
 
                 // Save file from FTP to local file system
                 FileStream outStream = File.Create( destinationFilepath );
@@ -167,9 +165,7 @@ namespace TalriTia.Core.Net
         {
             try
             {
-                string request = ftpFolder;
-
-                FtpWebRequest reqFTP = CreateFtpRequest( request, WebRequestMethods.Ftp.ListDirectoryDetails );
+                FtpWebRequest reqFTP = CreateFtpRequest( ftpFolder, WebRequestMethods.Ftp.ListDirectoryDetails );
 
                 // Grab the response, a name of each item in the directory, "." for current dir, and ".." for parent.
                 var result = reqFTP.GetResponse( ) as FtpWebResponse;

@@ -155,8 +155,7 @@ namespace TalriTia.Core.Security.Cryptography
             // Decryption happens lazily as the returned stream is read, so errors from a wrong key
             // or IV show up while reading, not here. Disposing the returned stream also closes
             // inStream.
-            CryptoStream symmetricDecryptedStream = new CryptoStream( inStream, encryptionSymmetric.CreateDecryptor( ), CryptoStreamMode.Read );
-            return symmetricDecryptedStream;
+            return new CryptoStream( inStream, encryptionSymmetric.CreateDecryptor( ), CryptoStreamMode.Read );
         }
     }
 }
