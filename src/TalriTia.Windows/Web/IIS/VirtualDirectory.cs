@@ -56,8 +56,7 @@ namespace TalriTia.Windows.Web.IIS
             // and addresses a nested entry under ROOT.
             virtualPath = virtualPath.Trim('/');
 
-            string path = string.Format("IIS://{0}/W3SVC/{1}/ROOT/{2}", iisServer, siteID, virtualPath);
-            return path;
+            return string.Format("IIS://{0}/W3SVC/{1}/ROOT/{2}", iisServer, siteID, virtualPath);
         }
 
         #endregion
@@ -708,8 +707,7 @@ namespace TalriTia.Windows.Web.IIS
             List<VirtualDirectory> paths = new List<VirtualDirectory>();
             foreach (WebSite site in sites)
             {
-                List<VirtualDirectory> sitePaths = site.VirtualDirectories;
-                paths.AddRange(sitePaths);
+                paths.AddRange(site.VirtualDirectories);
             }
             return paths;
         }
@@ -988,8 +986,7 @@ namespace TalriTia.Windows.Web.IIS
                 // next read reloads it from the metabase.
                 if (_defaultDocuments.Changed)
                 {
-                    string str = _defaultDocuments.GetDocumentListString();
-                    SetDefaultDocuments(str);
+                    SetDefaultDocuments(_defaultDocuments.GetDocumentListString());
                     // drop the default documents, as they have been applied.
                     _defaultDocuments = null;
                 }
