@@ -352,8 +352,7 @@ namespace TalriTia.Reports.Sql
 			var list = new List<ReportParameterFieldDefinition>();
 			foreach (ReportParameterInfoEx parameter in Parameters)
 			{
-				var parameterDefinition = CreateReportParameterDefinition(parameter);
-				list.Add(parameterDefinition);
+				list.Add(CreateReportParameterDefinition(parameter));
 			}
 			return list.ToArray();
 		}
@@ -742,8 +741,7 @@ namespace TalriTia.Reports.Sql
 			{
 				foreach (XmlNode element in elements)
 				{
-					var name = element.Attributes["Name"].Value;
-					references.Add(name);
+					references.Add(element.Attributes["Name"].Value);
 				}
 			}
 
@@ -761,8 +759,7 @@ namespace TalriTia.Reports.Sql
 			{
 				foreach (XmlNode element in elements)
 				{
-					var name = element.Attributes["Name"].Value;
-					references.Add(name);
+					references.Add(element.Attributes["Name"].Value);
 				}
 			}
 
@@ -991,8 +988,7 @@ namespace TalriTia.Reports.Sql
 					if (datasetInfo.TryGenerateQuery(reportParameters, out query))
 					{
 						object dataObject = OnDataSetRequired(reportParameters, datasetInfo, query);
-						var dataSource = new ReportDataSource(datasetInfo.Name, dataObject);
-						LocalReport.DataSources.Add(dataSource);
+						LocalReport.DataSources.Add(new ReportDataSource(datasetInfo.Name, dataObject));
 					}
 				}
 			}

@@ -220,8 +220,7 @@ namespace TalriTia.Reports.Sql
 
 		public static PermissionSet GetUnrestrictedPermissions()
 		{
-			PermissionSet permissions = new PermissionSet(PermissionState.Unrestricted);
-			return permissions;
+			return new PermissionSet(PermissionState.Unrestricted);
 		}
 
 		public static PermissionSet GetDefaultPermissions()

@@ -60,8 +60,7 @@ namespace TalriTia.Reports.Sql
 				{
 					this.ReportDocument.WriteTo(xw);
 					xw.Flush();
-					var t = sw.GetStringBuilder().ToString();
-					return t;
+					return sw.GetStringBuilder().ToString();
 				}
 			}
 		}
