@@ -292,9 +292,7 @@ namespace TalriTia.Infragistics.Win.Editors
 
 		protected bool SetCheckState2(int index, bool bCheckState)
 		{
-			UltraGridRow dr = GetUltraGridRow(index);
-
-			return SetCheckState2(dr, bCheckState);
+			return SetCheckState2(GetUltraGridRow(index), bCheckState);
 		}
 		protected bool SetCheckState2(UltraGridRow row, bool bCheckState)
 		{
@@ -310,15 +308,12 @@ namespace TalriTia.Infragistics.Win.Editors
 
 		protected bool SetCheckState(int index, bool bCheckState)
 		{
-			System.Data.DataRow dr = GetDataRow(index);
-
-			return SetCheckState(dr, bCheckState);
+			return SetCheckState(GetDataRow(index), bCheckState);
 		}
 
 		protected bool SetCheckStateByValue(int value, bool bCheckState)
 		{
-			System.Data.DataRow dr = FindDataRow(value);
-			return SetCheckState(dr, bCheckState);
+			return SetCheckState(FindDataRow(value), bCheckState);
 		}
 
 		protected bool SetCheckState(System.Data.DataRow dr, bool bCheckState)

@@ -367,9 +367,7 @@ namespace TalriTia.Infragistics.Win.UltraWinGrid
                 return null;
             }
 
-            UltraGridCell cell = (UltraGridCell)(lastEnteredElement.GetContext(typeof(UltraGridCell)));
-
-            return cell;
+            return (UltraGridCell)(lastEnteredElement.GetContext(typeof(UltraGridCell)));
         }
 
         public static ColumnHeader GetLastEnteredColumnHeader(UltraGrid grid)
@@ -381,9 +379,7 @@ namespace TalriTia.Infragistics.Win.UltraWinGrid
                 return null;
             }
 
-            ColumnHeader header = (ColumnHeader)(lastEnteredElement.GetContext(typeof(ColumnHeader)));
-
-            return header;
+            return (ColumnHeader)(lastEnteredElement.GetContext(typeof(ColumnHeader)));
         }
 
         public static UltraGridRow GetLastEnteredRow(UltraGrid grid)
@@ -395,9 +391,7 @@ namespace TalriTia.Infragistics.Win.UltraWinGrid
                 return null;
             }
 
-            UltraGridRow row = (UltraGridRow)(lastEnteredElement.GetContext(typeof(UltraGridRow)));
-
-            return row;
+            return (UltraGridRow)(lastEnteredElement.GetContext(typeof(UltraGridRow)));
         }
 
         public static UltraGridRow[] GetGroupByChildDataRows(UltraGridGroupByRow groupByRow)
