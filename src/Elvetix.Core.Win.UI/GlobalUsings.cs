@@ -1,4 +1,4 @@
-// Names this part uses for classes that exist under the other prefix.
+// Names this project uses for classes that exist under the other prefix.
 global using ElvetixServiceProxyProperties = Elvetix.Desktop.Core.Legacy.IntraServiceProxyProperties;
 global using ElvetixAuthenticationStatus = Elvetix.Contracts.Data.Security.IntraAuthenticationStatus;
 global using ElvetixAuthorizationFailureReason = Elvetix.Contracts.Data.Security.IntraAuthorizationFailureReason;
@@ -10,6 +10,6 @@ global using IntraLoginWebClient = Elvetix.Desktop.WebClient.Legacy.Clients.Elve
 global using DefaultableBoolean = Infragistics.Win.DefaultableBoolean;
 
 // AddNewRecipientDialog and ZenneRixUiHelper import these namespaces but use nothing from them; they
-// hold no type in any part.
+// hold no type in any project.
 namespace Elvetix.Core.Config { }
 namespace Elvetix.Contracts.Common.Response.Status { }
