@@ -143,16 +143,16 @@ namespace Elvetix.Core.Win.UI.Controls {
 
             // And set the default display action from UltraValidator.
             UltraValidator1.NotificationSettings.Action = NotificationAction.DisplayImmediate;
-            var tmpSettings = UltraValidator1.GetValidationSettings(txtEmpID);
-            tmpSettings.ValidationPropertyName = "Text";
-            tmpSettings.ValidationTrigger = ValidationTrigger.PropertyChanged;
+            var empIdSettings = UltraValidator1.GetValidationSettings(txtEmpID);
+            empIdSettings.ValidationPropertyName = "Text";
+            empIdSettings.ValidationTrigger = ValidationTrigger.PropertyChanged;
 
-            var tmpSettings2 = UltraValidator1.GetValidationSettings(txtLastName);
-            tmpSettings2.ValidationTrigger = ValidationTrigger.PropertyChanged;
+            var lastNameSettings = UltraValidator1.GetValidationSettings(txtLastName);
+            lastNameSettings.ValidationTrigger = ValidationTrigger.PropertyChanged;
             // The last name is the only required field; the ID may be blank.
-            tmpSettings2.IsRequired = true;
+            lastNameSettings.IsRequired = true;
             // Whitespace-only text counts as empty, so a name of spaces fails.
-            tmpSettings2.EmptyValueCriteria = EmptyValueCriteria.WhenTrimmedTextIsEmpty;
+            lastNameSettings.EmptyValueCriteria = EmptyValueCriteria.WhenTrimmedTextIsEmpty;
         }
 
         #endregion

@@ -24,8 +24,8 @@ namespace Elvetix.Core.Win.UI.FontIcons {
 				for(int fontSize = size; ; ) {
 					using(Font font = new Font(fontFamily, fontSize, GraphicsUnit.Pixel))
 					using(Brush textBrush = new SolidBrush(foreColor)) {
-						SizeF size2 = g.MeasureString(text, font);
-						if(size2.Width > size || size2.Height > size) {
+						SizeF textSize = g.MeasureString(text, font);
+						if(textSize.Width > size || textSize.Height > size) {
 							fontSize--;
 							// If nothing fits even at one pixel, the loop ends and the bitmap
 							// stays blank.
@@ -35,8 +35,8 @@ namespace Elvetix.Core.Win.UI.FontIcons {
 						}
 						// Centres the measured box, so a 20-pixel glyph in a 32-pixel image starts
 						// at 6.
-						float x = ((float)size - size2.Width) / 2;
-						float y = ((float)size - size2.Height) / 2;
+						float x = ((float)size - textSize.Width) / 2;
+						float y = ((float)size - textSize.Height) / 2;
 						g.DrawString(text, font, textBrush, new PointF(x, y));
 					}
 					break;
