@@ -8,7 +8,7 @@ Imports Xunit
 
 Namespace Receive
     ''' <summary>
-    ''' The scan screen (021 MainPanel) as 018's MainForm.AddMainPanel builds it,
+    ''' The scan screen (MainPanel) as ElriNor's MainForm.AddMainPanel builds it,
     ''' after a login and LoadAllData against the stand-in server.
     ''' </summary>
     <Collection("Client")>
@@ -97,7 +97,7 @@ Namespace Receive
         Public Sub AnItemDeliveredFromTheToDoListIsNotListedAgain()
             WithMainPanel(
                 Sub(panel, session)
-                    AssetManifest.Current.ToDos.Enabled = ZenneRixData.GetClientSettings().ToDo.Enabled ' as 018's MainForm.PreLoad
+                    AssetManifest.Current.ToDos.Enabled = ZenneRixData.GetClientSettings().ToDo.Enabled ' as ElriNor's MainForm.PreLoad
                     AssetManifest.Current.DestinationId = "1001"
                     Scan(panel, "TDO-A-1")
                     Scan(panel, "TDO-A-2")

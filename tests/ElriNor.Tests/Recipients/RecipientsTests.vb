@@ -25,7 +25,7 @@ Namespace Recipients
             End Using
         End Sub
 
-        ' 021's add-recipient dialog refuses OK with the name left empty and stays open, as its
+        ' ElriNor.UI's add-recipient dialog refuses OK with the name left empty and stays open, as its
         ' validator is set up (the name is required; only a null value counts as empty).
         <Fact>
         Public Sub AddNewRecipientDialog_WithEmptyName_StaysOpen()

@@ -6,7 +6,7 @@ Imports Xunit
 
 Namespace UI
     ''' <summary>
-    ''' The scan screen as 018's MainForm.AddMainPanel builds it, after a login and LoadAllData against
+    ''' The scan screen as ElriNor's MainForm.AddMainPanel builds it, after a login and LoadAllData against
     ''' the stand-in server.
     ''' </summary>
     <Collection("Client")>

@@ -6,7 +6,7 @@ Imports ElriNor.StandinServer
 
 Namespace UI
     ''' <summary>
-    ''' The stand-in server on a free local port, and the client set up for it the way 018's command-line
+    ''' The stand-in server on a free local port, and the client set up for it the way ElriNor's command-line
     ''' login does (LoginForm2.SetupProxies with the build's transport, then LoginHelper.TryLogin).
     ''' </summary>
     Public NotInheritable Class StandinSession
@@ -43,14 +43,14 @@ Namespace UI
             Global.ElriNor.UI.AdvRelProcessor.MainForm = New Form()
         End Sub
 
-        ''' <summary>Logs in as 018's command-line login does and loads the data.</summary>
+        ''' <summary>Logs in as ElriNor's command-line login does and loads the data.</summary>
         Public Sub LogIn()
             Assert.True(Global.Elvetix.Core.Win.UI.LoginHelper.TryLogin(Nothing, Props, False))
             Global.ElriNor.Core.ZenneRixData.LoadAllData()
         End Sub
 
         ''' <summary>
-        ''' Logs in, loads the data and shows the scan screen on a form as 018's MainForm does (the form is
+        ''' Logs in, loads the data and shows the scan screen on a form as ElriNor's MainForm does (the form is
         ''' the rule processor's main form), in Receive mode; then runs the test.
         ''' </summary>
         Public Shared Sub WithMainPanel(test As Action(Of Global.ElriNor.UI.MainPanel, StandinSession))

@@ -14,7 +14,7 @@ using Xunit;
 
 namespace Elvetix.Tests.Server
 {
-    // The desktop program's web client (004) against the stand-in server, started here on a free
+    // The desktop program's web client (Elvetix.Desktop.WebClient.Legacy) against the stand-in server, started here on a free
     // local port with its HTTPS certificate set up by start-server.sh --certs.
     public class StandinServerTests : IDisposable
     {
