@@ -1,5 +1,5 @@
-// Stand-in for BarcodeNETWorkShop's BarcodeNETWindows (the barcode image maker 011 GlobalLibrary uses).
-// Only the members 011 calls. The licence fields are kept as given; the barcode is drawn with ZXing.Net
+// Stand-in for BarcodeNETWorkShop's BarcodeNETWindows (the barcode image maker ElriNor.Core's GlobalLibrary uses).
+// Only the members GlobalLibrary calls. The licence fields are kept as given; the barcode is drawn with ZXing.Net
 // as Code 128 whatever BarcodeType says, and the file bytes are PNG whatever format is asked for.
 using System.Drawing;
 using System.Drawing.Imaging;

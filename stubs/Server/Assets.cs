@@ -41,7 +41,7 @@ namespace ElriNor.StandinServer
             Route("api/AssetDetails", AssetDetails);
             Route("api/AssetFiles", UploadFile);
             Route("api/AssetFiles/ImageLinks", ImageLinks);
-            // The links the server hands out are fetched as they are (019 ImageDownloader sends no credentials): the file's guid is the key.
+            // The links the server hands out are fetched as they are (ImageDownloader sends no credentials): the file's guid is the key.
             Route("api/AssetFiles/Download", Download, true);
         }
 
@@ -313,7 +313,7 @@ namespace ElriNor.StandinServer
             });
         }
 
-        /// <summary>The images of one history entry: signature and photos (attachments are listed with the item's details; 021 AssetDetailsControl shows every link but the signature as a photo).</summary>
+        /// <summary>The images of one history entry: signature and photos (attachments are listed with the item's details; AssetDetailsControl shows every link but the signature as a photo).</summary>
         Reply ImageLinks(Call c)
         {
             int ahId;

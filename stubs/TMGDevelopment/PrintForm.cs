@@ -1,5 +1,5 @@
-// Stand-in for TMGDevelopment's PrintForm component (TMGDevelopment.Windows.Forms), used by 022
-// IntraDesigner (label printing, previews) and 018 MainForm. A PrintDocument that prints its
+// Stand-in for TMGDevelopment's PrintForm component (TMGDevelopment.Windows.Forms), used by GalnoRel's
+// IntraDesigner (label printing, previews) and ElriNor's MainForm. A PrintDocument that prints its
 // BodyContainer and the controls in it through System.Drawing.Printing: each visible control is drawn
 // with DrawToBitmap at its place (one control pixel is one page unit, a hundredth of an inch), then
 // PostDraw is raised for it with the graphics set to the control's own coordinates. Only the members

@@ -1,4 +1,4 @@
-// Stand-in for TMGDevelopment.Printing's print method adapters, used by 022 IntraDesigner to tell
+// Stand-in for TMGDevelopment.Printing's print method adapters, used by GalnoRel's IntraDesigner to tell
 // PrintForm which of its own control types it may draw. PrintMethodPrint draws a control by its own
 // painting (DrawToBitmap in PrintForm). Only the members the callers use are here.
 using System;

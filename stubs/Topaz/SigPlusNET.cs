@@ -1,4 +1,4 @@
-// Stand-in for Topaz Systems' SigPlusNET control (namespace Topaz), the signature pad used by 021
+// Stand-in for Topaz Systems' SigPlusNET control (namespace Topaz), the signature pad used by ElriNor.UI's
 // TopazSignatureCapPadControl. A pad is a device these machines lack: here the control itself is the
 // pad. While the tablet is on (state 1) and the control is enabled, mouse strokes over it are taken
 // as pen strokes, drawn on the control and counted as tablet points; GetSigImage renders them at the

@@ -1,4 +1,4 @@
-// Stand-in for the DirectShow webcam library used by 001 WebcamControl (Webcam, WebcamDirectShow,
+// Stand-in for the DirectShow webcam library used by WebcamControl (Webcam, WebcamDirectShow,
 // WebcamManager, TakePictureWithPreview). A webcam is a device these machines lack: the manager finds
 // one camera whose frames are generated images (a moving band and the time of the frame), so the
 // control's preview and take-photo work. Only the members the caller uses are here.

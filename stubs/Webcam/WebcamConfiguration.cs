@@ -1,5 +1,5 @@
 // Stand-in for the webcam library's WebcamConfiguration (a capture format: frame size and bits per
-// pixel), used by 001 WebcamControl. Only the members the caller uses are here.
+// pixel), used by WebcamControl. Only the members the caller uses are here.
 using System.Drawing;
 using System.Drawing.Imaging;
 

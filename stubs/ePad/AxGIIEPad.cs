@@ -1,5 +1,5 @@
 // Stand-in for the GIIEPad ActiveX control's interop wrapper (AxGIIEPADLib.AxGIIEPad), through which
-// 019 EPadInkSigCapControl reads an ePad-Ink signature pad. There is no COM and no pad here: the
+// EPadInkSigCapControl reads an ePad-Ink signature pad. There is no COM and no pad here: the
 // control offers one provider ("ePad-Ink") with one device. The pad is a device of its own: while a
 // connection is open, a small "ePad" window is its writing surface (the control on the form is too small
 // to write on, but strokes over it count too). Mouse strokes raise PadData with the pen position in

@@ -1,5 +1,5 @@
 // Stand-in for iTextSharp's barcodes (iTextSharp.text.pdf.Barcode, Barcode128, BarcodePDF417), used by
-// 015 BarcodeInfo to preview Code 128 and PDF417. The served iTextSharp port draws with SkiaSharp, so
+// BarcodeInfo to preview Code 128 and PDF417. The served iTextSharp port draws with SkiaSharp, so
 // here the symbols are encoded by ZXing.Net and drawn as iTextSharp's CreateDrawingImage does: one pixel
 // per module, no quiet zone. Only the members the caller uses are here.
 using System;

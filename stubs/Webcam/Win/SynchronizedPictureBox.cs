@@ -1,4 +1,4 @@
-// Stand-in for the webcam library's SynchronizedPictureBox, the preview box of 001 WebcamControl: it
+// Stand-in for the webcam library's SynchronizedPictureBox, the preview box of WebcamControl: it
 // shows DisplayBitmap, which the camera's capture thread draws into under a lock, and can show the frame
 // rate. Only the members the caller uses are here.
 using System;
