@@ -150,7 +150,7 @@ namespace Infragistics.Win
         public void ResetBackColor2() { BackColor2 = Color.Empty; }
         public void ResetForeColor() { ForeColor = Color.Empty; }
         public void ResetBorderColor() { BorderColor = Color.Empty; }
-        public object Clone() { var c = (Appearance)MemberwiseClone(); return c; }
+        public object Clone() { return MemberwiseClone(); }
     }
 
     /// <summary>Named appearances of a control.</summary>
