@@ -1,4 +1,4 @@
-// Names the 004 files use for types that 009 and 004 itself define under another prefix.
+// Names the Elvetix.Desktop.WebClient.Legacy files use for types that Elvetix.Contracts and this project itself define under another prefix.
 global using IElvetixSpeedConsoleService = Elvetix.Contracts.Services.IIntraSpeedConsoleService;
 global using IElvetixLoginDataService = Elvetix.Contracts.Services.IIntraLoginDataService;
 global using IElvetixKioskPrintAgentService = Elvetix.Contracts.Services.IIntraKioskPrintAgentService;
@@ -11,7 +11,7 @@ global using ElvetixValueListItem = Elvetix.Contracts.Data.IntraValueListItem;
 global using ElvetixValueListType = Elvetix.Contracts.Data.IntraValueListType;
 global using ElvetixSystemUser = Elvetix.Contracts.Data.SystemUsers.IntraSystemUser;
 
-// Namespaces the 004 files import but take no type from; they exist nowhere else.
+// Namespaces the Elvetix.Desktop.WebClient.Legacy files import but take no type from; they exist nowhere else.
 namespace Elvetix.Contracts.Scheduler { }
 namespace Elvetix.Contracts.Dtos { }
 namespace Elvetix.Contracts.Reporting { }

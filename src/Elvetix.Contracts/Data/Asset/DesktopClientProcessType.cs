@@ -18,7 +18,7 @@ namespace Elvetix.Contracts.Data.Asset
         Pickup = 3,
         [EnumMember]
         SearchUpdate = 4,
-        // Other names the client uses for the same screens (see 011 GetClientSettingsPerScreen).
+        // Other names the client uses for the same screens (see ElriNor.Core's GetClientSettingsPerScreen).
         ToDo = Pickup,
         ToDos = Pickup,
         TaskList = Pickup,
@@ -30,7 +30,7 @@ namespace Elvetix.Contracts.Data.Asset
         SortBagOut = Sort,
         GenBoxing = Sort,
         AssetDetailsUpdate = SearchUpdate,
-        // The scan history's names for the receive and to-do screens (021 ScanHistoryControl).
+        // The scan history's names for the receive and to-do screens (ElriNor.UI's ScanHistoryControl).
         Label = Receive,
         Inventory = Pickup,
         [EnumMember]
