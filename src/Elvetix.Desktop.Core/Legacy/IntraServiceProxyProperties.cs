@@ -82,9 +82,7 @@ namespace Elvetix.Desktop.Core.Legacy
             string serialized = JsonConvert.SerializeObject(this);
             // ServerUrl is read-only and only serialized, so the copy recomputes it from
             // ServerName and ServerPort.
-            var clonedDetails = JsonConvert.DeserializeObject<IntraServiceProxyProperties>(serialized);
-
-            return clonedDetails;
+            return JsonConvert.DeserializeObject<IntraServiceProxyProperties>(serialized);
         }
     }
 }
