@@ -259,8 +259,7 @@ namespace Elvetix.Wcf.Client
                 Port = port,
                 Scheme = Uri.UriSchemeHttps
             };
-            var uri = uriBuilder.Uri;
-            return uri;
+            return uriBuilder.Uri;
         }
 
         private static ClientBase<IIntraSpeedConsoleService> InitSpeedConsoleServiceClient()
@@ -326,9 +325,7 @@ namespace Elvetix.Wcf.Client
         public static string GetClientPath()
         {
             var assembly = Assembly.GetEntryAssembly();
-            var filepath = Path.GetDirectoryName(assembly.Location);
-
-            return filepath;
+            return Path.GetDirectoryName(assembly.Location);
         }
 
         public static string GetInstanceName()
@@ -353,9 +350,8 @@ namespace Elvetix.Wcf.Client
             var instance = GetInstanceName();
             var clientType = ClientType;
 
-            var clientInfo = new ZenneRixClientIdentificationInfo(Username, Password, Dns.GetHostName(), ProfileID, path, instance, AccessToken, clientType,
+            return new ZenneRixClientIdentificationInfo(Username, Password, Dns.GetHostName(), ProfileID, path, instance, AccessToken, clientType,
                 ServerPrincipalName);
-            return clientInfo;
         }
 
         private static ClientBase<IIntraStreamService> InitStreamServiceClient()
