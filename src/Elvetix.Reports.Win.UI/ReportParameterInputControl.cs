@@ -314,8 +314,7 @@ namespace Elvetix.Reports.Win.UI
                             {
                                 // The text may carry an offset; the result is shown in local time.
                                 // DateTimeOffset.Parse throws on text it can't parse.
-                                DateTime dateTime = DateTimeOffset.Parse(values[0]).LocalDateTime;
-                                cell.Value = dateTime;
+                                cell.Value = DateTimeOffset.Parse(values[0]).LocalDateTime;
                             }
 
                             break;

@@ -122,8 +122,7 @@ namespace Elvetix.Reports.Win.UI.SSRS
                 // Odd pixel offsets are rounded up to even, e.g. 1.0 inch at 96 DPI gives 96 and
                 // stays 96, while 0.5 inch at 150 DPI gives 75 and becomes 76.
                 if (leftPosition % 2 == 1) leftPosition += 1;
-                Rectangle reportView = new Rectangle(leftPosition, 0, pnlReportViewer.ClientRectangle.Width - leftPosition, pnlReportViewer.ClientRectangle.Height);
-                this.reportViewer1.Bounds = reportView;
+                this.reportViewer1.Bounds = new Rectangle(leftPosition, 0, pnlReportViewer.ClientRectangle.Width - leftPosition, pnlReportViewer.ClientRectangle.Height);
             }
         }
 
@@ -220,8 +219,7 @@ namespace Elvetix.Reports.Win.UI.SSRS
         void AutoResizeLeftMargin()
         {
             // Page settings are in hundredths of an inch, so a margin of 100 becomes 1.0 inch.
-            float leftMargin = _report.LocalReport.GetDefaultPageSettings().Margins.Left / 100f;
-            this.LeftMargin = leftMargin;
+            this.LeftMargin = _report.LocalReport.GetDefaultPageSettings().Margins.Left / 100f;
         }
 
         void AutoResizeWidth()
@@ -261,8 +259,7 @@ namespace Elvetix.Reports.Win.UI.SSRS
 			if (RefreshParameterDefinitionsOnLoad)
 			{
 				this.Report.SetParametersFromStandard(this.StandardParameters);
-				var fieldDefinitions = Report.CreateReportParameterDefinitions();
-				this.reportParameterInputControl1.ReportParameterDefinitions = fieldDefinitions;
+				this.reportParameterInputControl1.ReportParameterDefinitions = Report.CreateReportParameterDefinitions();
 			}
 
             // When a report has no visible parameters, the panel is hidden and the report runs at
@@ -310,10 +307,9 @@ namespace Elvetix.Reports.Win.UI.SSRS
             {
 				// This is set before the work runs, so it stays true even if an exception occurs.
 				this.IsReportLoaded = true;
-				var inputParameters = this.ReportParameterInputValues;
 				// Standard parameters are applied after the user's input values, so they take
 				// precedence where the two overlap.
-				Report.SetReportParameters(inputParameters);				
+				Report.SetReportParameters(this.ReportParameterInputValues);				
 				this.Report.SetParametersFromStandard(this.StandardParameters);
 				Report.RefreshDataSets();
 				if (refreshReportControl)
