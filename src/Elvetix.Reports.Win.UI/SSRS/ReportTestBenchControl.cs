@@ -277,8 +277,7 @@ namespace Elvetix.Reports.Win.UI.SSRS {
                 filepath = Convert.ToString(gridReports.ActiveRow.Cells[COL_FILEPATH].Value);
             }
 
-            DataSet ds = CreateDataSource();
-            gridReports.DataSource = ds;
+            gridReports.DataSource = CreateDataSource();
 
             if (!String.IsNullOrEmpty(filepath)) {
                 this.ActiveReportPath = filepath;
@@ -481,8 +480,7 @@ namespace Elvetix.Reports.Win.UI.SSRS {
         public void RunActiveReport() {
             UltraGridRow row = ActiveReportRow;
             if (row == null) return;
-            string reportFilepath = Convert.ToString(row.Cells[COL_FILEPATH].Value);
-            RunReport(reportFilepath);
+            RunReport(Convert.ToString(row.Cells[COL_FILEPATH].Value));
         }
 
         private void btnRun_Click(object sender, EventArgs e) {
@@ -741,8 +739,7 @@ namespace Elvetix.Reports.Win.UI.SSRS {
             if (activeRow == null) {
                 return;
             }
-            string filepath = Convert.ToString(activeRow.Cells[COL_FILEPATH].Value);
-            EditReport(filepath);
+            EditReport(Convert.ToString(activeRow.Cells[COL_FILEPATH].Value));
         }
         #endregion // EditReport
 
