@@ -465,10 +465,10 @@ namespace Elvetix.Reports.Win.UI.SSRS {
 
             ReportRunner.GetReportFilesSsrs(-1, ref standardReportParams);
 
-            ReportExportFormatType reportType = ReportExportFormatType.Excel;
+            ReportExportFormatType exportFormat = ReportExportFormatType.Excel;
             // PromptAndRunSsrsReport updates the values through ref, and they are remembered only
             // when it returns true.
-            if (ReportRunner.PromptAndRunSsrsReport(reportFiles, standardReportParams, ref preExistingInputParameterValues, ref reportType, true, true, true)) {
+            if (ReportRunner.PromptAndRunSsrsReport(reportFiles, standardReportParams, ref preExistingInputParameterValues, ref exportFormat, true, true, true)) {
                 if (_hshReportParameterHistory.ContainsKey(reportFilepath)) {
                     _hshReportParameterHistory[reportFilepath] = preExistingInputParameterValues;
                 } else {
