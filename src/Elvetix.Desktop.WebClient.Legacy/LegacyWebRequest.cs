@@ -303,8 +303,7 @@ namespace Elvetix.Desktop.WebClient.Legacy
             {
                 using (var reader = new StreamReader(response.GetResponseStream()))
                 {
-                    string str = reader.ReadToEnd();
-                    return str;
+                    return reader.ReadToEnd();
                 }
             }
             catch (Exception)
@@ -524,8 +523,7 @@ namespace Elvetix.Desktop.WebClient.Legacy
         private static T ParseXmlResponse<T>(HttpWebResponse response)
         {
             var xmlSerializer = new DataContractSerializer(typeof(T));
-            var result = xmlSerializer.ReadObject(response.GetResponseStream());
-            return (T)result;
+            return (T)xmlSerializer.ReadObject(response.GetResponseStream());
         }
 
         private static T ParseJsonResponse<T>(HttpWebResponse response, params JsonConverter[] converters)

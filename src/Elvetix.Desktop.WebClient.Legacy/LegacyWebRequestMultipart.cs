@@ -164,8 +164,7 @@ namespace Elvetix.Desktop.WebClient.Legacy
 			// characters. Being random, it is unlikely to occur inside any part content.
 			string boundary = string.Format("----------{0:N}", Guid.NewGuid());
 
-			string contentType = "multipart/form-data; boundary=" + boundary;
-			_request.ContentType = contentType;
+			_request.ContentType = "multipart/form-data; boundary=" + boundary;
 
 			var penc = Encoding.UTF8;
 
@@ -328,9 +327,8 @@ namespace Elvetix.Desktop.WebClient.Legacy
 				typeof(System.Runtime.CompilerServices.CompilerGeneratedAttribute), false).Count() > 0;
 
 			bool nameContainsAnonymousType = type.FullName.Contains("AnonymousType");
-			bool isAnonymousType = hasCompilerGeneratedAttribute && nameContainsAnonymousType;
 
-			return isAnonymousType;
+			return hasCompilerGeneratedAttribute && nameContainsAnonymousType;
 		}
 
 		private static bool IsSucccessStatusCode(HttpStatusCode statusCode)
@@ -365,20 +363,17 @@ namespace Elvetix.Desktop.WebClient.Legacy
 		/// </summary>
 		public T ParseResponse<T>(HttpWebResponse response)
 		{
-			T ret;
 			if (typeof(T) == typeof(object))
 			{
 				response.Close();
-				ret = default(T);
-				return ret;
+				return default(T);
 			}
 			if (typeof(T) == typeof(string))
 			{
 				using (var streamReader = new StreamReader(response.GetResponseStream()))
 				{
-					ret = (T)(object)streamReader.ReadToEnd();
+					return (T)(object)streamReader.ReadToEnd();
 				}
-				return ret;
 			}
 			if (typeof(T) == typeof(byte[]))
 				throw new NotSupportedException();
@@ -387,13 +382,11 @@ namespace Elvetix.Desktop.WebClient.Legacy
 
 			if (IsXmlResponse(response))
 			{
-				ret = ParseXmlResponse<T>(response);
-				return ret;
+				return ParseXmlResponse<T>(response);
 			}
 			else if (IsJsonResponse(response))
 			{
-				ret = ParseJsonResponse<T>(response, _responseJsonConverters);
-				return ret;
+				return ParseJsonResponse<T>(response, _responseJsonConverters);
 			}
 			throw new NotSupportedException();
 		}
@@ -438,26 +431,22 @@ namespace Elvetix.Desktop.WebClient.Legacy
 
 		private static bool IsXmlResponse(HttpWebResponse response)
 		{
-			var rt = IsContentXml(response.ContentType);
-			return rt;
+			return IsContentXml(response.ContentType);
 		}
 
 		private static bool IsJsonResponse(HttpWebResponse response)
 		{
-			var rt = IsContentJson(response.ContentType);
-			return rt;
+			return IsContentJson(response.ContentType);
 		}
 
 		private static bool IsXmlRequest(HttpWebRequest request)
 		{
-			var rt = IsContentXml(request.ContentType);
-			return rt;
+			return IsContentXml(request.ContentType);
 		}
 
 		private static bool IsJsonRequest(HttpWebRequest request)
 		{
-			var rt = IsContentJson(request.ContentType);
-			return rt;
+			return IsContentJson(request.ContentType);
 		}
 	}
 }
