@@ -40,25 +40,25 @@ namespace Elvetix.Desktop.WebClient.Legacy
 
         public static LegacyWebRequest Create(IntraRequestProperties properties, string path, params QueryParameter[] queryParameters)
         {
-            var client = new LegacyWebRequest();
-            client.Properties = properties;
+            var request = new LegacyWebRequest();
+            request.Properties = properties;
             // CombineUrl always yields https with a trailing slash on the path. The path must not
             // be null.
-            client._request = (HttpWebRequest)HttpWebRequest.Create(CombineUrl(properties.ServerUrl, path, queryParameters));
+            request._request = (HttpWebRequest)HttpWebRequest.Create(CombineUrl(properties.ServerUrl, path, queryParameters));
 
             if (properties.Timeout.HasValue)
             {
                 // Timeout is in whole milliseconds with the fraction dropped, e.g. 2.7 ms becomes
                 // 2.
-                client._request.Timeout = (int)properties.Timeout.Value.TotalMilliseconds;
+                request._request.Timeout = (int)properties.Timeout.Value.TotalMilliseconds;
             }
 
             // Defaults to a JSON body and JSON Accept with no converters. Later calls to SendsXml
             // or ReceivesXml replace these.
-            client.SendsJson();
-            client.ReceivesJson();
+            request.SendsJson();
+            request.ReceivesJson();
 
-            return client;
+            return request;
         }
 
         public int? ApiVersion { get; set; }

@@ -94,9 +94,9 @@ namespace Elvetix.Desktop.WebClient.Legacy
 					// added here.
 					if (!string.IsNullOrEmpty(Properties.Username) && !string.IsNullOrEmpty(Properties.Password))
 					{
-						string x = Properties.Username + ":";
-						x += Properties.Password;
-						_request.Headers.Add("X-BRIVOBEX-Authorization", "Basic " + Convert.ToBase64String(Encoding.UTF8.GetBytes(x)));
+						string credString = Properties.Username + ":";
+						credString += Properties.Password;
+						_request.Headers.Add("X-BRIVOBEX-Authorization", "Basic " + Convert.ToBase64String(Encoding.UTF8.GetBytes(credString)));
 						_request.UseDefaultCredentials = false;
 					}
 					break;
@@ -166,7 +166,7 @@ namespace Elvetix.Desktop.WebClient.Legacy
 
 			_request.ContentType = "multipart/form-data; boundary=" + boundary;
 
-			var penc = Encoding.UTF8;
+			var encoding = Encoding.UTF8;
 
 			HttpWebResponse response = null;
 			using (Stream stream = _request.GetRequestStream())
@@ -178,7 +178,7 @@ namespace Elvetix.Desktop.WebClient.Legacy
 				{
 					if (doNewLineAtStart)
 					{
-						stream.Write(penc.GetBytes("\r\n"), 0, penc.GetByteCount("\r\n"));
+						stream.Write(encoding.GetBytes("\r\n"), 0, encoding.GetByteCount("\r\n"));
 					}
 					doNewLineAtStart = true;
 					if (part is StreamContent)
@@ -196,7 +196,7 @@ namespace Elvetix.Desktop.WebClient.Legacy
 							headerContent += kv.Key + ": " + kv.Value + "\r\n";
 						}
 						headerContent += "\r\n";
-						byte[] headerBytes = penc.GetBytes(headerContent);
+						byte[] headerBytes = encoding.GetBytes(headerContent);
 						stream.Write(headerBytes, 0, headerBytes.Length);
 						// Copying starts at the stream's current position, so the caller must
 						// position it first. The stream is not disposed here.
@@ -214,7 +214,7 @@ namespace Elvetix.Desktop.WebClient.Legacy
 						}
 						headerContent += "\r\n";
 						headerContent += scontent.Content;
-						byte[] headerBytes = penc.GetBytes(headerContent);
+						byte[] headerBytes = encoding.GetBytes(headerContent);
 						stream.Write(headerBytes, 0, headerBytes.Length);
 					}
 					else
@@ -224,9 +224,9 @@ namespace Elvetix.Desktop.WebClient.Legacy
 				}
 				// The leading CRLF ends the last part's body, and the trailing "--" closes the
 				// multipart body. With no parts, the body holds only this closing delimiter.
-				string stickBackOnMe = "\r\n--" + boundary + "--\r\n";
-				byte[] stickAndStamp = penc.GetBytes(stickBackOnMe);
-				stream.Write(stickAndStamp, 0, stickAndStamp.Length);
+				string closingBoundary = "\r\n--" + boundary + "--\r\n";
+				byte[] closingBoundaryBytes = encoding.GetBytes(closingBoundary);
+				stream.Write(closingBoundaryBytes, 0, closingBoundaryBytes.Length);
 			}
 
 			try
