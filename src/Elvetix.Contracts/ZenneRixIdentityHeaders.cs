@@ -26,43 +26,37 @@ namespace Elvetix.Contracts
             // mustUnderstand is false and relay is true, so receivers that ignore these headers
             // accept the message and pass the header on.
             var pIdHdr = new MessageHeader<int>(profileID, false, Actor, true);
-            var untypedHeader = pIdHdr.GetUntypedHeader(ProfileIdHeaderName, BRIVOBEXIdentityHeaderNamespace);
-            return untypedHeader;
+            return pIdHdr.GetUntypedHeader(ProfileIdHeaderName, BRIVOBEXIdentityHeaderNamespace);
         }
 
         public static MessageHeader CreateStationNameHeader(string stationName)
         {
             var hdrStationName = new MessageHeader<string>(stationName, false, Actor, true);
-            MessageHeader untypedStationNameHeader = hdrStationName.GetUntypedHeader(StationNameHeaderName, BRIVOBEXIdentityHeaderNamespace);
-            return untypedStationNameHeader;
+            return hdrStationName.GetUntypedHeader(StationNameHeaderName, BRIVOBEXIdentityHeaderNamespace);
         }
 
         public static MessageHeader CreateAccessTokenHeader(string accessToken)
         {
             var hdrAccessToken = new MessageHeader<string>(accessToken, false, Actor, true);
-            MessageHeader untypedAccessTokenHeader = hdrAccessToken.GetUntypedHeader(AccessTokenHeaderName, BRIVOBEXIdentityHeaderNamespace);
-            return untypedAccessTokenHeader;
+            return hdrAccessToken.GetUntypedHeader(AccessTokenHeaderName, BRIVOBEXIdentityHeaderNamespace);
         }
 
         public static MessageHeader CreateClientVersionHeader(string clientVersion)
         {
             var hdrClientVersion = new MessageHeader<string>(clientVersion, false, Actor, true);
-            MessageHeader untypedClientVersionHeader = hdrClientVersion.GetUntypedHeader(ClientVersionHeaderName, BRIVOBEXIdentityHeaderNamespace);
-            return untypedClientVersionHeader;
+            return hdrClientVersion.GetUntypedHeader(ClientVersionHeaderName, BRIVOBEXIdentityHeaderNamespace);
         }
 
         public static MessageHeader CreateClientPathHeader(string clientPath)
         {
             var hdrClientPath = new MessageHeader<string>(clientPath, false, Actor, true);
-            MessageHeader untypedClientPathHeader = hdrClientPath.GetUntypedHeader(ClientPathHeaderName, BRIVOBEXIdentityHeaderNamespace);
-            return untypedClientPathHeader;
+            return hdrClientPath.GetUntypedHeader(ClientPathHeaderName, BRIVOBEXIdentityHeaderNamespace);
         }
 
         public static MessageHeader CreateClientInstanceNameHeader(string clientInstanceName)
         {
             var hdrClientInstanceName = new MessageHeader<string>(clientInstanceName, false, Actor, true);
-            MessageHeader untypedClientInstanceNameHeader = hdrClientInstanceName.GetUntypedHeader(ClientInstanceName, BRIVOBEXIdentityHeaderNamespace);
-            return untypedClientInstanceNameHeader;
+            return hdrClientInstanceName.GetUntypedHeader(ClientInstanceName, BRIVOBEXIdentityHeaderNamespace);
         }
 
         /// <summary>
@@ -72,8 +66,7 @@ namespace Elvetix.Contracts
         public static MessageHeader CreateClientTypeHeader(ZenneRixClientType clientType)
         {
             var hdrClientType = new MessageHeader<int>(Convert.ToInt32(clientType), false, Actor, true);
-            MessageHeader untypedClientTypeHeader = hdrClientType.GetUntypedHeader(ClientTypeHeaderName, BRIVOBEXIdentityHeaderNamespace);
-            return untypedClientTypeHeader;
+            return hdrClientType.GetUntypedHeader(ClientTypeHeaderName, BRIVOBEXIdentityHeaderNamespace);
         }
 
         /// <summary>

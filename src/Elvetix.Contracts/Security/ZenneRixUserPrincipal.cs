@@ -62,8 +62,7 @@ namespace Elvetix.Contracts.Security
             get
             {
                 // Null when the thread principal is missing or of another type.
-                ZenneRixUserPrincipal curUser = Thread.CurrentPrincipal as ZenneRixUserPrincipal;
-                return curUser;
+                return Thread.CurrentPrincipal as ZenneRixUserPrincipal;
             }
         }
 
