@@ -81,13 +81,13 @@ namespace Elvetix.Contracts
 
             // FindHeader matches the name, namespace and Actor, so a header sent with another
             // actor is treated as absent.
-            int intTypeIndex = OperationContext.Current.IncomingMessageHeaders.FindHeader(name, BRIVOBEXIdentityHeaderNamespace, new string[] { Actor });
-            if (intTypeIndex < 0)
+            int headerIndex = OperationContext.Current.IncomingMessageHeaders.FindHeader(name, BRIVOBEXIdentityHeaderNamespace, new string[] { Actor });
+            if (headerIndex < 0)
                 return false;
 
             // Throws if the header body cannot be read as T, for example a string header requested
             // as int.
-            value = OperationContext.Current.IncomingMessageHeaders.GetHeader<T>(intTypeIndex);
+            value = OperationContext.Current.IncomingMessageHeaders.GetHeader<T>(headerIndex);
             return true;
         }
 
