@@ -199,7 +199,7 @@ namespace Elvetix.Contracts.Data.Carrier
             // Invalid relationships describe only their error flags; none of the text below is
             // built for them.
             CarrierRelErrors errors = this.CheckErrors();
-            List<string> strError = new List<string>();
+            List<string> descriptionLines = new List<string>();
             if (errors != CarrierRelErrors.None) {
                 return "Invalid Relationship. Error(s): " + errors.ToString();
             }
@@ -210,7 +210,7 @@ namespace Elvetix.Contracts.Data.Carrier
             } else {
                 if (!String.IsNullOrEmpty(this.Name)) {
                     string strCarrier = "- This relationship is for " + this.Name + " tracking #'s.";
-                    strError.Add(strCarrier);
+                    descriptionLines.Add(strCarrier);
                 }
 
                 string strLength = "- The tracking #";
@@ -222,7 +222,7 @@ namespace Elvetix.Contracts.Data.Carrier
 
                 strLength = strLength + ". ";
 
-                strError.Add(strLength);
+                descriptionLines.Add(strLength);
 
                 if (this.ServicePattern1.IsRequired) {
                     string srcMatch = "";
@@ -230,12 +230,12 @@ namespace Elvetix.Contracts.Data.Carrier
                     srcMatch = srcMatch + ServiceMatchToString(this.ServicePattern1);
 
                     srcMatch = srcMatch + ".";
-                    strError.Add(srcMatch);
+                    descriptionLines.Add(srcMatch);
 
                     if (this.ServicePattern2.IsRequired) {
                         srcMatch = "\t- It also must contain" + ServiceMatchToString(this.ServicePattern2);
                         srcMatch = srcMatch + ".";
-                        strError.Add(srcMatch);
+                        descriptionLines.Add(srcMatch);
                     }
 
                 }
@@ -285,12 +285,12 @@ namespace Elvetix.Contracts.Data.Carrier
 
 
                     strTrunc = strTrunc + ".";
-                    strError.Add(strTrunc);
+                    descriptionLines.Add(strTrunc);
                 }
 
                 // Lines are joined with Environment.NewLine; an empty Name simply omits the
                 // carrier line.
-                str_ret = string.Join(Environment.NewLine, strError.ToArray());
+                str_ret = string.Join(Environment.NewLine, descriptionLines.ToArray());
             }
 
             return str_ret;

@@ -90,12 +90,12 @@ namespace Elvetix.Contracts.Data.Carrier {
 
         private static bool Is34CharFedex(string strValue) {
             int iMultiplyOffset = 1;
-            int iSumOfOddPositions = 0;
+            int iWeightedSum = 0;
 
             // Weights 1, 3, 7 repeat from right to left over positions 32 to 20; the check digit
             // at 33 is the weighted sum modulo 11, then modulo 10.
             for (int iPosition = 32; iPosition >= 20; iPosition--) {
-                iSumOfOddPositions = iSumOfOddPositions + (int.Parse(strValue.Substring(iPosition, 1)) * iMultiplyOffset);
+                iWeightedSum = iWeightedSum + (int.Parse(strValue.Substring(iPosition, 1)) * iMultiplyOffset);
                 if (iMultiplyOffset == 1)
                     iMultiplyOffset = 3;
                 else if (iMultiplyOffset == 3)
@@ -104,7 +104,7 @@ namespace Elvetix.Contracts.Data.Carrier {
                     iMultiplyOffset = 1;
             }
 
-            if ((iSumOfOddPositions % 11) % 10 != int.Parse(strValue.Substring(33, 1)))
+            if ((iWeightedSum % 11) % 10 != int.Parse(strValue.Substring(33, 1)))
                 return false;
 
             return true;
