@@ -116,7 +116,7 @@ namespace Elvetix.Desktop.WebClient.Legacy.Requests.Login
             catch (WebException ex)
             {
                 // Only errors that carry an HTTP response are handled here; other failures, such
-                // as no connection, are rethrown at 838.
+                // as no connection, are rethrown below.
                 if (ex.Response is HttpWebResponse)
                 {
                     var httpWebResponse = (HttpWebResponse)ex.Response;
