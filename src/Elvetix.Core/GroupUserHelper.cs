@@ -13,8 +13,7 @@ namespace Elvetix.Core
 		{
 			SHA1CryptoServiceProvider sha1 = new SHA1CryptoServiceProvider();
 			byte[] hashBytes = sha1.ComputeHash(Encoding.UTF8.GetBytes(plainTextPassword));
-			string hashedPassword = Convert.ToBase64String(hashBytes);
-			return hashedPassword;
+			return Convert.ToBase64String(hashBytes);
 		}
 	}
 }

@@ -34,9 +34,7 @@ namespace Elvetix.Core.Notifications
             phoneNumber = phoneNumber.Replace("(", "");
             phoneNumber = phoneNumber.Replace(")", "");
 
-            var gateway = Gateway.Replace("{number}", phoneNumber);
-
-            return gateway;
+            return Gateway.Replace("{number}", phoneNumber);
         }
     }
 

@@ -12,9 +12,7 @@ namespace Elvetix.Core.Notifications
     {
         public static CellularCarrierCollection GetCarriers()
         {
-            var carriers = GetCarriersUsingXpath("//carrier");
-
-            return carriers;
+            return GetCarriersUsingXpath("//carrier");
         }
 
         /// <summary>
@@ -23,9 +21,7 @@ namespace Elvetix.Core.Notifications
         /// </summary>
         public static CellularCarrierCollection GetCarriers(string region)
         {
-            var carriers = GetCarriersUsingXpath(string.Format("//carrier[region={0}]", ToXpathLiteral(region)));
-
-            return carriers;
+            return GetCarriersUsingXpath(string.Format("//carrier[region={0}]", ToXpathLiteral(region)));
         }
 
         /// <summary>

@@ -51,8 +51,7 @@ namespace Elvetix.Core.ObjectSerializer
 		public static string SerializeObjectToJson( object obj, SerializeOptions options, bool serializeObjectName )
 		{
 			var dict = ObjectHelper.SerializeObject(obj, options, serializeObjectName);
-			var json = JsonConvert.SerializeObject(dict, Formatting.Indented);
-			return json;
+			return JsonConvert.SerializeObject(dict, Formatting.Indented);
 		}
 
 		/// <summary>

@@ -53,8 +53,7 @@ namespace Elvetix.Core.ProcessAutomation
             var type = GetTrigger(triggerType);
             if (type != null)
             {
-                var trigger = (Trigger)Activator.CreateInstance(type);
-                return trigger;
+                return (Trigger)Activator.CreateInstance(type);
             }
             return null;
         }
@@ -64,8 +63,7 @@ namespace Elvetix.Core.ProcessAutomation
             var type = GetCondition(conditionType);
             if (type != null)
             {
-                var condition = (Condition)Activator.CreateInstance(type);
-                return condition;
+                return (Condition)Activator.CreateInstance(type);
             }
             return null;
         }
@@ -79,8 +77,7 @@ namespace Elvetix.Core.ProcessAutomation
             var type = GetAction(actionType);
             if (type != null)
             {
-                var action = (Action)Activator.CreateInstance(type);
-                return action;
+                return (Action)Activator.CreateInstance(type);
             }
             return null;
         }

@@ -421,8 +421,7 @@ namespace Elvetix.Core.ProcessAutomation
 
             var jo = (JObject)triggerToken;
             var t = AutomationHelper.GetTrigger((string)jo.Property(".type").Value);
-            var trigger = (Trigger)jo.ToObject(t);
-            return trigger;
+            return (Trigger)jo.ToObject(t);
         }
 
         private static void ReadActionList(JToken t, ActionList owner)

@@ -96,9 +96,7 @@ namespace Elvetix.Core.Scales
                 string trimmed = status.Trim();
 
                 // Throws FormatException if the reply is not a plain integer.
-                int val = Convert.ToInt32(trimmed);
-
-                return val;
+                return Convert.ToInt32(trimmed);
             }
             finally
             {
