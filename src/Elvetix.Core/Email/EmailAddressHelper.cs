@@ -100,8 +100,7 @@ namespace Elvetix.Core.Email
 			{
 				try
 				{
-					MailAddress m = new MailAddress(address);
-					list.Add(m);
+					list.Add(new MailAddress(address));
 				}
 				catch (Exception)
 				{

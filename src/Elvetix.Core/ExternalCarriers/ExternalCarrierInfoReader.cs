@@ -67,8 +67,7 @@ namespace Elvetix.Core.ExternalCarriers
 				// anything out.
 				if (node.NodeType == XmlNodeType.Element && node.Name.Equals("tracker"))
 				{
-					ExternalCarrierInfo info = ReadExternalCarrierInfoNode(node);
-					carrierInfo.Add(info);
+					carrierInfo.Add(ReadExternalCarrierInfoNode(node));
 				}
 			}
 

@@ -70,8 +70,7 @@ namespace Elvetix.Core.HighlightRules
 				// whitespace, unknown elements) is skipped.
 				if (string.Equals(node.Name, "highlightRule"))
 				{
-					HighlightRule rule = ReadRule(node);
-					rules.Add(rule);
+					rules.Add(ReadRule(node));
 				}
 			}
 

@@ -11,8 +11,7 @@ namespace Elvetix.Core.Json
         {
             // Writes TimeSpan's default constant format, for example "1.02:03:04.5000000", which
             // TimeSpan.Parse reads back.
-            string timeSpanString = value.ToString();
-            writer.WriteValue(timeSpanString);
+            writer.WriteValue(value.ToString());
         }
 
         public override TimeSpan ReadJson(JsonReader reader, Type objectType, TimeSpan existingValue, bool hasExistingValue, JsonSerializer serializer)

@@ -27,8 +27,7 @@ namespace Elvetix.Core.Templates
 
 			foreach (ValueConstructBase construct in this.Children)
 			{
-				object val = construct.Evaluate();
-				lsValues.Add(val);
+				lsValues.Add(construct.Evaluate());
 			}
 
 			return lsValues.ToArray();

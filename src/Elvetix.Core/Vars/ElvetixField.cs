@@ -182,8 +182,7 @@ namespace Elvetix.Core.Vars
                 return 1;
             if (obj is ElvetixField<T>)
             {
-                ElvetixField<T> x2 = (ElvetixField<T>)obj;
-                return Compare(this, x2);
+                return Compare(this, (ElvetixField<T>)obj);
             }
             else if (obj is T)
             {

@@ -212,10 +212,7 @@ namespace Elvetix.Core.Vars
                 }
             }
 
-            string strVarId = varName.Substring(start);
-
-
-            id = Convert.ToInt32(strVarId);
+            id = Convert.ToInt32(varName.Substring(start));
 
             return true;
         }

@@ -97,8 +97,7 @@ namespace Elvetix.Core.ProcessAutomation.Conditions
 				}
 				else
 				{
-					string tostring = serializeCondition(condition);
-					tw.Write(tostring);
+					tw.Write(serializeCondition(condition));
 				}
 			}
 		}

@@ -17,8 +17,7 @@ namespace Elvetix.Core.ProcessAutomation.Engine {
             foreach (string inputField in inputFields) {
                 var matches = VAR_PATTERN.Matches(inputField);
                 foreach (Match match in matches) {
-                    VarToken token = new VarToken(inputField.Substring(match.Index, match.Length), match.Index, match.Length);
-                    varNames.Add(token);
+                    varNames.Add(new VarToken(inputField.Substring(match.Index, match.Length), match.Index, match.Length));
                 }
             }
 
