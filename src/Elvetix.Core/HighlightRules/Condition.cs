@@ -202,10 +202,10 @@ namespace Elvetix.Core.HighlightRules
                 return false;
             }
 
-            string folderName = input[Field];
+            string fieldValue = input[Field];
             // For a null or empty record value only IsEmpty matches. For a non-empty one,
             // NotIsEmpty matches at once without looking at Value.
-            if (string.IsNullOrEmpty(folderName))
+            if (string.IsNullOrEmpty(fieldValue))
             {
                 /* if the value is empty, then match based on operator , this will make highights able to match non-existing/empty values */
                 if (this.ComparisonOperator == ConditionComparisonOperator.IsEmpty)
@@ -254,7 +254,7 @@ namespace Elvetix.Core.HighlightRules
                         {
                             return false;
                         }
-                        if (int.TryParse(folderName, out i))
+                        if (int.TryParse(fieldValue, out i))
                         {
                             switch (ComparisonOperator)
                             {
@@ -281,21 +281,21 @@ namespace Elvetix.Core.HighlightRules
                         }
                         switch (ComparisonOperator)
                         {
-                            case ConditionComparisonOperator.Equals: return string.Equals(folderName, conditionValue, sc);
-                            case ConditionComparisonOperator.NotEquals: return !string.Equals(folderName, conditionValue, sc);
-                            case ConditionComparisonOperator.StartsWith: return folderName.StartsWith(conditionValue, sc);
-                            case ConditionComparisonOperator.NotStartsWith: return !folderName.StartsWith(conditionValue, sc);
-                            case ConditionComparisonOperator.Contains: return folderName.IndexOf(conditionValue, sc) >= 0;
-                            case ConditionComparisonOperator.NotContains: return folderName.IndexOf(conditionValue, sc) < 0;
-                            case ConditionComparisonOperator.EndsWith: return folderName.EndsWith(conditionValue, sc);
-                            case ConditionComparisonOperator.NotEndsWith: return !folderName.EndsWith(conditionValue, sc);
-                            case ConditionComparisonOperator.Like: return RegexLike(folderName, conditionValue);
-                            case ConditionComparisonOperator.NotLike: return !RegexLike(folderName, conditionValue);
+                            case ConditionComparisonOperator.Equals: return string.Equals(fieldValue, conditionValue, sc);
+                            case ConditionComparisonOperator.NotEquals: return !string.Equals(fieldValue, conditionValue, sc);
+                            case ConditionComparisonOperator.StartsWith: return fieldValue.StartsWith(conditionValue, sc);
+                            case ConditionComparisonOperator.NotStartsWith: return !fieldValue.StartsWith(conditionValue, sc);
+                            case ConditionComparisonOperator.Contains: return fieldValue.IndexOf(conditionValue, sc) >= 0;
+                            case ConditionComparisonOperator.NotContains: return fieldValue.IndexOf(conditionValue, sc) < 0;
+                            case ConditionComparisonOperator.EndsWith: return fieldValue.EndsWith(conditionValue, sc);
+                            case ConditionComparisonOperator.NotEndsWith: return !fieldValue.EndsWith(conditionValue, sc);
+                            case ConditionComparisonOperator.Like: return RegexLike(fieldValue, conditionValue);
+                            case ConditionComparisonOperator.NotLike: return !RegexLike(fieldValue, conditionValue);
                             // Ordering on strings is lexical, not numeric: "10" sorts before "9".
-                            case ConditionComparisonOperator.GreaterThan: return string.Compare(folderName, conditionValue, sc) > 0;
-                            case ConditionComparisonOperator.GreatherThanOrEquals: return string.Compare(folderName, conditionValue, sc) >= 0;
-                            case ConditionComparisonOperator.LessThan: return string.Compare(folderName, conditionValue, sc) < 0;
-                            case ConditionComparisonOperator.LessThanOrEquals: return string.Compare(folderName, conditionValue, sc) <= 0;
+                            case ConditionComparisonOperator.GreaterThan: return string.Compare(fieldValue, conditionValue, sc) > 0;
+                            case ConditionComparisonOperator.GreatherThanOrEquals: return string.Compare(fieldValue, conditionValue, sc) >= 0;
+                            case ConditionComparisonOperator.LessThan: return string.Compare(fieldValue, conditionValue, sc) < 0;
+                            case ConditionComparisonOperator.LessThanOrEquals: return string.Compare(fieldValue, conditionValue, sc) <= 0;
                         }
                     }
                     // Value types other than Int32 and String reach this point and never match.

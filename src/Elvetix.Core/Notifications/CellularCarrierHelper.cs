@@ -97,10 +97,10 @@ namespace Elvetix.Core.Notifications
             provider.Region = node.SelectSingleNode("region").InnerText;
 
             // Priority (optional).
-            var bestFit = node.SelectSingleNode("priority");
-            if (bestFit != null)
+            var priorityNode = node.SelectSingleNode("priority");
+            if (priorityNode != null)
             {
-                var xmlPriority = bestFit.InnerText;
+                var xmlPriority = priorityNode.InnerText;
                 if (!string.IsNullOrEmpty(xmlPriority))
                     provider.Priority = Convert.ToInt32(xmlPriority);
             }

@@ -56,22 +56,22 @@ namespace Elvetix.Core.ProcessAutomation {
             for(int index=0; index<this.Tokens.Length; index++) {
                 var tok = this.Tokens[index];
 
-                bool match1 = false;
-                bool match2= false;
+                bool startMatches = false;
+                bool endMatches= false;
 
                 if(inclusiveStart) {
-                    if (position >= tok.Start) match1 = true;
+                    if (position >= tok.Start) startMatches = true;
                 } else {
-                    if (position > tok.Start) match1 = true;
+                    if (position > tok.Start) startMatches = true;
                 }
 
                 if (inclusiveEnd) {
-                    if (position <= tok.End) match2 = true;
+                    if (position <= tok.End) endMatches = true;
                 } else {
-                    if (position < tok.End) match2 = true;
+                    if (position < tok.End) endMatches = true;
                 }
 
-                if(match1 && match2) {
+                if(startMatches && endMatches) {
                     this.Index = index;
                     return true;
                 }

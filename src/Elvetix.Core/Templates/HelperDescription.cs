@@ -137,16 +137,16 @@ namespace Elvetix.Core.Templates
 				// Loop through and find the parameter infos that have attributes.
 				foreach (System.Reflection.ParameterInfo parameter in methodParameters)
 				{
-					HelperParameterAttribute[] temp = (HelperParameterAttribute[])parameter.GetCustomAttributes(typeof(HelperParameterAttribute), false);
+					HelperParameterAttribute[] parameterAttribs = (HelperParameterAttribute[])parameter.GetCustomAttributes(typeof(HelperParameterAttribute), false);
 
 					// Parameters without the attribute are skipped. Entries in Parameters may
 					// therefore not line up with method parameter positions.
-					if (temp != null && temp.Length > 0)
+					if (parameterAttribs != null && parameterAttribs.Length > 0)
 					{
-						HelperParameterAttribute retAttrib = temp[0];
-						retAttrib.ParameterType = parameter.ParameterType;
+						HelperParameterAttribute parameterAttrib = parameterAttribs[0];
+						parameterAttrib.ParameterType = parameter.ParameterType;
 
-						paramAttributes.Add(retAttrib);
+						paramAttributes.Add(parameterAttrib);
 					}
 				}
 

@@ -60,11 +60,11 @@ namespace Elvetix.Core.Templates
 		protected override void RemoveItem(int index)
 		{
 			// Make sure we clear this constructs parent.
-			ITemplateConstruct removedParent = this[index];
+			ITemplateConstruct removedConstruct = this[index];
 			base.RemoveItem(index);
 			// Cleared after the base removal so the removed construct no longer resolves through
 			// this tree.
-			removedParent.Parent = null;
+			removedConstruct.Parent = null;
 		}
 
 		#endregion

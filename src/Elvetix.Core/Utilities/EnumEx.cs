@@ -93,18 +93,18 @@ namespace Elvetix.Core.Utilities
                 // reject, for example "1.5".
                 if (StringEx.IsNumeric((string) value))
                 {
-                    long tempValue;
-                    if (!long.TryParse((string) value, out tempValue))
+                    long longValue;
+                    if (!long.TryParse((string) value, out longValue))
                     {
                         return false;
                     }
                     int i = 0;
 
-                    foreach (var temp in values)
+                    foreach (var enumValue in values)
                     {
-                        if (Convert.ToInt64(temp) == tempValue)
+                        if (Convert.ToInt64(enumValue) == longValue)
                         {
-                            result = (TEnum) temp;
+                            result = (TEnum) enumValue;
                             return true;
                         }
 
@@ -115,9 +115,9 @@ namespace Elvetix.Core.Utilities
                 {
                     int i = 0;
 
-                    foreach (var temp in names)
+                    foreach (var name in names)
                     {
-                        if (string.Equals(temp, (string)value, bIgnoreCase ? StringComparison.OrdinalIgnoreCase : StringComparison.Ordinal))
+                        if (string.Equals(name, (string)value, bIgnoreCase ? StringComparison.OrdinalIgnoreCase : StringComparison.Ordinal))
                         {
                             // Relies on GetNames and GetValues listing members in the same order
                             // so index i pairs a name with its value.
@@ -132,14 +132,14 @@ namespace Elvetix.Core.Utilities
             else
             {
                 // Non-string values must be convertible to Int64, or Convert throws.
-                var tempValue = Convert.ToInt64(value);
+                var longValue = Convert.ToInt64(value);
                 int i = 0;
 
-                foreach (var temp in values)
+                foreach (var enumValue in values)
                 {
-                    if (Convert.ToInt64(temp) == tempValue)
+                    if (Convert.ToInt64(enumValue) == longValue)
                     {
-                        result = (TEnum)temp;
+                        result = (TEnum)enumValue;
                         return true;
                     }
 

@@ -186,15 +186,15 @@ namespace Elvetix.Core.Vars
             }
             else if (obj is T)
             {
-                int archetype = Convert.ToInt32(Field);
-                int objArchetype = Convert.ToInt32(obj);
-                if (archetype == objArchetype)
+                int fieldValue = Convert.ToInt32(Field);
+                int objValue = Convert.ToInt32(obj);
+                if (fieldValue == objValue)
                 {
                     if (!VarId.HasValue)
                         return 0;
                     return 1;
                 }
-                return archetype.CompareTo(objArchetype);
+                return fieldValue.CompareTo(objValue);
             }
             return -1;
         }

@@ -36,16 +36,16 @@ namespace Elvetix.Core.Lang.Matches
             // Only the ASCII digits 0-9 count, unlike char.IsDigit.
             var regex = new System.Text.RegularExpressions.Regex("[0-9]");
 
-            string sb = null;
+            string digits = null;
 
             while (tokenizer.Current != null && regex.IsMatch(tokenizer.Current))
             {
-                sb += tokenizer.Current;
+                digits += tokenizer.Current;
                 tokenizer.Consume();
             }
 
-            if (sb != null)
-                return sb;
+            if (digits != null)
+                return digits;
 
             return null;
         }

@@ -32,12 +32,12 @@ namespace Elvetix.Core.ProcessAutomation.Conditions
 
         public static ConditionAttribute GetAttribute(Type t)
         {
-            ConditionAttribute[] filters = (ConditionAttribute[])t.GetCustomAttributes(typeof(ConditionAttribute), false);
-            if (filters == null || filters.Length == 0)
+            ConditionAttribute[] attributes = (ConditionAttribute[])t.GetCustomAttributes(typeof(ConditionAttribute), false);
+            if (attributes == null || attributes.Length == 0)
             {
                 return null;
             }
-            return filters[0];
+            return attributes[0];
         }
     }
 }

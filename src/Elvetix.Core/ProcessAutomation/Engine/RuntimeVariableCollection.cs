@@ -60,9 +60,9 @@ namespace Elvetix.Core.ProcessAutomation.Engine {
         /// A null or empty varname throws in the RuntimeVariable constructor.
         /// </summary>
         public void Add(string varname, string value) {
-            RuntimeVariable so = new RuntimeVariable(varname);
-            so.Value = value;
-            this.Add(so);
+            RuntimeVariable variable = new RuntimeVariable(varname);
+            variable.Value = value;
+            this.Add(variable);
         }
 
         public void Clear() {

@@ -44,10 +44,10 @@ namespace Elvetix.Core.ProcessAutomation.Conditions.IO
 
 		void ProcessOperator(string op)
 		{
-			var noOpPrecedence = GetPrecedence(op);
+			var opPrecedence = GetPrecedence(op);
 			// Pops while the stacked operator ranks at least as high, which makes operators
 			// left-associative.
-			while (_operatorStack.Count > 0 && noOpPrecedence <= GetPrecedence(_operatorStack.Peek()))
+			while (_operatorStack.Count > 0 && opPrecedence <= GetPrecedence(_operatorStack.Peek()))
 			{
 				ProcessBinaryNode(_operatorStack.Peek());
 				_operatorStack.Pop();
