@@ -342,7 +342,7 @@ namespace Elvetix.Core.HighlightRules
             // unquoted, and IsEmpty and NotIsEmpty end after the operator with a trailing space.
             string ruleDescription = "";
 
-            // append the folder name
+            // append the field name
             ruleDescription += "'" + Field + "'";
             ruleDescription += " ";
 
