@@ -280,9 +280,7 @@ Public Module ZenneRixData
 
         ' The asset id is inserted unchanged. For code AB and asset 123 the result ends in
         ' ?cc=AB&tn=123.
-        Dim url = String.Format("https://tracking.example/track?cc={0}&tn={1}", carrierCode, assetId)
-
-        Return url
+        Return String.Format("https://tracking.example/track?cc={0}&tn={1}", carrierCode, assetId)
     End Function
 
     Public Function GetCarrierCode(carrierName As String) As String
@@ -707,8 +705,7 @@ Public Module ZenneRixData
         If _valueListDescriptions Is Nothing Then Return Nothing
 
         ' Returns Nothing when no description has this id.
-        Dim match = (From va In _valueListDescriptions Where va.ID.Value = valueListId Select va).FirstOrDefault()
-        Return match
+        Return (From va In _valueListDescriptions Where va.ID.Value = valueListId Select va).FirstOrDefault()
     End Function
 
     ''' <summary>
@@ -1562,8 +1559,7 @@ Public Module ZenneRixData
         If imgData Is Nothing OrElse imgData.Length <= 0 Then Return Nothing
 
         ' The stream must stay open for the lifetime of the image, so it is not disposed here.
-        Dim ms = New MemoryStream(imgData)
-        Return Image.FromStream(ms)
+        Return Image.FromStream(New MemoryStream(imgData))
     End Function
 
     ''' <summary>
