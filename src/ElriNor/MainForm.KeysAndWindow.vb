@@ -89,7 +89,7 @@ Partial Public Class MainForm
                     RefreshIntraData() '07-10-2021
                     Exit Select
             End Select
-        ElseIf e.Modifiers = 0 Then
+        ElseIf e.Modifiers = Keys.None Then
             Select Case e.KeyCode
                 Case Keys.F5
                     ' Focus goes back to the asset input before the manifest is submitted.
