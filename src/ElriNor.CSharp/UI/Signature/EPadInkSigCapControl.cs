@@ -202,14 +202,14 @@ namespace ElriNor.UI.Signature
         /// </summary>
         private void InitSigCapHardware()
         {
-            short c = this.axGIIEPad1.GetNumProviders();
+            short providerCount = this.axGIIEPad1.GetNumProviders();
 
             var pList = new List<string>();
             string pad = null;
 
             // Cycle through each of the providers and decide which one is the EPad-Ink
             //
-            for (int i = 0; i < c; i++)
+            for (int i = 0; i < providerCount; i++)
             {
                 string p = this.axGIIEPad1.GetProviderClassID(Convert.ToInt16(i));
                 string desc = this.axGIIEPad1.GetProviderDescription(ref p);
@@ -279,8 +279,7 @@ namespace ElriNor.UI.Signature
             // A zero physical size means no usable connection, so the layout is left unchanged.
             if (x * y != 0)
             {
-                int h = Convert.ToInt32((y / x) * pbSig.Width);
-                pbSig.Height = h;
+                pbSig.Height = Convert.ToInt32((y / x) * pbSig.Width);
                 // This leaves 4 px between the picture and the button, and 4 px below the button.
                 this.Height = pbSig.Height + btnClear.Height + 8;
                 btnClear.Location = new Point(pbSig.Right - btnClear.Width, pbSig.Bottom + 4);
