@@ -340,13 +340,11 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub UpdateSortLabelPrintUi()
-        Dim enabled = ZenneRixData.GetClientSettings().Sort.PrintLabelEnabled
-        printSortMenuTool.Checked = enabled
+        printSortMenuTool.Checked = ZenneRixData.GetClientSettings().Sort.PrintLabelEnabled
     End Sub
 
     Private Sub UpdateReceiveLabelPrintingUi()
-        Dim enabled = ZenneRixData.GetClientSettings().Receive.PrintLabelEnabled
-        printReceiveMenuTool.Checked = enabled
+        printReceiveMenuTool.Checked = ZenneRixData.GetClientSettings().Receive.PrintLabelEnabled
     End Sub
 
     Private Sub UpdateReportPrintUi()

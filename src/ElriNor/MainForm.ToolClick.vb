@@ -214,8 +214,7 @@ Partial Public Class MainForm
                     End If
                     ZenneRixData.GetClientSettingsPerScreen(AssetManifest.Current.Mode).AlternateManifestReportId = layoutId
                 ElseIf e.Tool.Key.StartsWith("ManifestReportExportFormatTool.") Then
-                    Dim layoutId As Integer = Convert.ToInt32(e.Tool.SharedProps.Tag)
-                    ZenneRixData.GetClientSettingsPerScreen(AssetManifest.Current.Mode).ManifestReportFormat = layoutId
+                    ZenneRixData.GetClientSettingsPerScreen(AssetManifest.Current.Mode).ManifestReportFormat = Convert.ToInt32(e.Tool.SharedProps.Tag)
                 End If
         End Select
 
@@ -358,8 +357,7 @@ Partial Public Class MainForm
             ZenneRixUiHelper.ApplyControlTheme(slDlg)
 
             slDlg.ScreenLayoutImage = layout.LayoutImage
-            Dim screenName As String = [ZenneRixData].GetClientSettingsPerScreen(AssetManifest.Current.Mode).ScreenName
-            slDlg.ScreenName = screenName
+            slDlg.ScreenName = [ZenneRixData].GetClientSettingsPerScreen(AssetManifest.Current.Mode).ScreenName
             slDlg.ScreenLayoutName = layout.Name
             slDlg.ScreenLayoutDescription = layout.Description
 

@@ -96,8 +96,7 @@ Partial Public Class MainForm
     Private Sub RemoveToolByKey(key As String)
         ' A key not present in the manager is left alone.
         If IntraToolbarManager.Tools.Exists(key) Then
-            Dim tool = IntraToolbarManager.Tools(key)
-            IntraToolbarManager.Tools.Remove(tool)
+            IntraToolbarManager.Tools.Remove(IntraToolbarManager.Tools(key))
         End If
     End Sub
 
