@@ -640,12 +640,12 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub AssetManifest_ModeChanged(ByVal sender As Object, ByVal e As EventArgs)
-        Dim newMode As String = ZenneRixData.GetClientSettingsPerScreen(AssetManifest.Current.Mode).ScreenName
+        Dim screenName As String = ZenneRixData.GetClientSettingsPerScreen(AssetManifest.Current.Mode).ScreenName
 
         Select Case AssetManifest.Current.Mode
             Case DesktopClientProcessType.Receive
                 toDosWindowTool.SharedProps.Visible = False
-                IntraStatusBar.Panels("SortType").Text = newMode
+                IntraStatusBar.Panels("SortType").Text = screenName
             Case DesktopClientProcessType.Sort
                 toDosWindowTool.SharedProps.Visible = False
                 SetSortMode(ZenneRixData.GetClientSettings().Sort.SortMode)

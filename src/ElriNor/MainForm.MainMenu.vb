@@ -49,7 +49,7 @@ Partial Public Class MainForm
             CType(.Settings, ToolbarSettingsBase).ToolSpacing = 2
         End With
 
-        Dim TempButtonTool As ButtonTool
+        Dim preferencesButtonTool As ButtonTool
         Dim ExitMenuItem As ButtonTool
 
 
@@ -110,24 +110,24 @@ Partial Public Class MainForm
         optionsMenu.SharedProps.AppearancesLarge.Appearance.Image = ZenneRixUiHelper.SelectImage(SharedResourceHelper.ItemVariable_Dark_20x20, SharedResourceHelper.ItemVariable_Dark_HighContrast_20x20)
 
         '*****PREFERENCES****
-        TempButtonTool = New ButtonTool("IntraPreferencesMenuItem")
-        TempButtonTool.InstanceProps.IsFirstInGroup = True
+        preferencesButtonTool = New ButtonTool("IntraPreferencesMenuItem")
+        preferencesButtonTool.InstanceProps.IsFirstInGroup = True
         ' The key hint is only text in the caption, for example "Preferences...     (F4)". No
         ' Shortcut is set on this tool, so it does not bind F4. The same holds for the F11, F5 and
         ' Ctrl-A hints in the captions below.
-        TempButtonTool.SharedProps.Caption = ResourceValuesContext.Instance.GetString("preferences") & "...     (F4)"
-        TempButtonTool.SharedPropsInternal.Category = ResourceValuesContext.Instance.GetString("options")
+        preferencesButtonTool.SharedProps.Caption = ResourceValuesContext.Instance.GetString("preferences") & "...     (F4)"
+        preferencesButtonTool.SharedPropsInternal.Category = ResourceValuesContext.Instance.GetString("options")
         ' Enabled is read from the current principal once, while the menu is built, and nothing
         ' here updates it after a role change. A user without AccessPreferences still sees the
         ' item, grayed out.
-        TempButtonTool.SharedProps.Enabled = ZenneRixUserPrincipal.Current.IsInRole(ZenneRixAccessFunctions.AccessPreferences)
+        preferencesButtonTool.SharedProps.Enabled = ZenneRixUserPrincipal.Current.IsInRole(ZenneRixAccessFunctions.AccessPreferences)
 
         If ZenneRixUiHelper.UseNewTheme Then
-            TempButtonTool.SharedProps.AppearancesLarge.Appearance.Image = UI.ThemeIconHelper.MainMenuDropDown_Icon("{fas-wrench}", 0)
-            TempButtonTool.SharedProps.AppearancesLarge.HotTrackAppearance.Image = UI.ThemeIconHelper.MainMenuDropDown_HotTracked_Icon("{fas-wrench}", 0)
-            TempButtonTool.SharedProps.AppearancesLarge.PressedAppearance.Image = UI.ThemeIconHelper.MainMenuDropDown_Pressed_Icon("{fas-wrench}", 0)
+            preferencesButtonTool.SharedProps.AppearancesLarge.Appearance.Image = UI.ThemeIconHelper.MainMenuDropDown_Icon("{fas-wrench}", 0)
+            preferencesButtonTool.SharedProps.AppearancesLarge.HotTrackAppearance.Image = UI.ThemeIconHelper.MainMenuDropDown_HotTracked_Icon("{fas-wrench}", 0)
+            preferencesButtonTool.SharedProps.AppearancesLarge.PressedAppearance.Image = UI.ThemeIconHelper.MainMenuDropDown_Pressed_Icon("{fas-wrench}", 0)
         Else
-            TempButtonTool.SharedProps.AppearancesLarge.Appearance.Image = SharedResourceHelper.PreferencesButton_Large
+            preferencesButtonTool.SharedProps.AppearancesLarge.Appearance.Image = SharedResourceHelper.PreferencesButton_Large
         End If
 
         toggleFullScreenModeTool = New StateButtonTool("ToggleFullScreenMode")
@@ -140,10 +140,10 @@ Partial Public Class MainForm
         End If
 
         IntraToolbarManager.Tools.Add(optionsMenu)
-        IntraToolbarManager.Tools.Add(TempButtonTool)
+        IntraToolbarManager.Tools.Add(preferencesButtonTool)
         IntraToolbarManager.Tools.Add(toggleFullScreenModeTool)
 
-        optionsMenu.Tools.AddTool(TempButtonTool.Key)
+        optionsMenu.Tools.AddTool(preferencesButtonTool.Key)
         optionsMenu.Tools.AddTool(toggleFullScreenModeTool.Key).InstanceProps.IsFirstInGroup = True
 
         '***********************************************************

@@ -208,11 +208,11 @@ Partial Public Class MainForm
                     End If
                     ZenneRixData.GetClientSettingsPerScreen(AssetManifest.Current.Mode).DefaultScreenLayout = layoutId
                 ElseIf e.Tool.Key.StartsWith("ManifestReportTool.", StringComparison.OrdinalIgnoreCase) Then
-                    Dim layoutId As Integer? = Nothing
+                    Dim reportId As Integer? = Nothing
                     If e.Tool.SharedProps.Tag IsNot Nothing Then
-                        layoutId = CInt(e.Tool.SharedProps.Tag)
+                        reportId = CInt(e.Tool.SharedProps.Tag)
                     End If
-                    ZenneRixData.GetClientSettingsPerScreen(AssetManifest.Current.Mode).AlternateManifestReportId = layoutId
+                    ZenneRixData.GetClientSettingsPerScreen(AssetManifest.Current.Mode).AlternateManifestReportId = reportId
                 ElseIf e.Tool.Key.StartsWith("ManifestReportExportFormatTool.") Then
                     ZenneRixData.GetClientSettingsPerScreen(AssetManifest.Current.Mode).ManifestReportFormat = Convert.ToInt32(e.Tool.SharedProps.Tag)
                 End If
@@ -302,10 +302,10 @@ Partial Public Class MainForm
 
                 Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixLayoutManager.UnlockLayout()
 
-                Dim instanceCaption As Infragistics.Win.UltraWinToolbars.ToolBase = Me.IntraToolbarManager.Tools("ToggleScreenDesigner")
+                Dim toggleDesignerTool As Infragistics.Win.UltraWinToolbars.ToolBase = Me.IntraToolbarManager.Tools("ToggleScreenDesigner")
 
-                instanceCaption.SharedProps.Caption = Intra.Resources.Core.ResourceValuesContext.Instance.GetString("stop_screen_designer")
-                instanceCaption.SharedProps.AppearancesLarge.Appearance.Image = SharedResourceHelper.StopScreenDesigner_Large
+                toggleDesignerTool.SharedProps.Caption = Intra.Resources.Core.ResourceValuesContext.Instance.GetString("stop_screen_designer")
+                toggleDesignerTool.SharedProps.AppearancesLarge.Appearance.Image = SharedResourceHelper.StopScreenDesigner_Large
 
                 Me.intraScreensToolbar.Tools.Item(Me.screenDesignerTool.Key).InstanceProps.Visible = Infragistics.Win.DefaultableBoolean.True
 
@@ -323,9 +323,9 @@ Partial Public Class MainForm
 
                 Elvetix.Core.Win.UI.ElvetixLayoutManager.ElvetixLayoutManager.LockLayout(keepChanges)
 
-                Dim instanceCaption As Infragistics.Win.UltraWinToolbars.ToolBase = Me.IntraToolbarManager.Tools("ToggleScreenDesigner")
-                instanceCaption.SharedProps.Caption = Intra.Resources.Core.ResourceValuesContext.Instance.GetString("start_screen_designer")
-                instanceCaption.SharedProps.AppearancesLarge.Appearance.Image = SharedResourceHelper.StartScreenDesigner_Large
+                Dim toggleDesignerTool As Infragistics.Win.UltraWinToolbars.ToolBase = Me.IntraToolbarManager.Tools("ToggleScreenDesigner")
+                toggleDesignerTool.SharedProps.Caption = Intra.Resources.Core.ResourceValuesContext.Instance.GetString("start_screen_designer")
+                toggleDesignerTool.SharedProps.AppearancesLarge.Appearance.Image = SharedResourceHelper.StartScreenDesigner_Large
                 UpdateToolbarEnabledState()
 
                 ' After locking, the user's chosen theme comes back, or the styling is reset when

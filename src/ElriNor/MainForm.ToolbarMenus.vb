@@ -42,14 +42,14 @@ Partial Public Class MainForm
             Dim avail = If(IntraMainPanel IsNot Nothing, IntraMainPanel.AvailableWindows, SpeedConsoleWindows.None)
             ' Every tool in this menu must be a StateButtonTool whose Tag is a SpeedConsoleWindows
             ' value.
-            For Each mtnu As StateButtonTool In windowMenu.Tools
-                Dim wtype = DirectCast((mtnu).SharedProps.Tag, SpeedConsoleWindows)
+            For Each windowTool As StateButtonTool In windowMenu.Tools
+                Dim wtype = DirectCast((windowTool).SharedProps.Tag, SpeedConsoleWindows)
                 ' Flag test: the item is checked only when all its bits are set in avail, e.g.
                 ' avail = A Or B checks both A and B.
                 If (avail And wtype) = wtype Then
-                    mtnu.Checked = True
+                    windowTool.Checked = True
                 Else
-                    mtnu.Checked = False
+                    windowTool.Checked = False
                 End If
             Next
         Catch ex As Exception

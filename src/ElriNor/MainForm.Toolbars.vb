@@ -49,7 +49,7 @@ Partial Public Class MainForm
         receiveButtonTool.SharedProps.DisplayStyle = Infragistics.Win.UltraWinToolbars.ToolDisplayStyle.TextOnlyAlways
 
         If ZenneRixUiHelper.UseNewTheme Then
-            Dim isWorking As Image = FontIcons.IconFontHelper.GetIcon(IconFont.FontAwesomeRegular, FontAwesomeRegularIcon.FaChartLine, appFontSize.FontSizeNormal)
+            Dim chartLineIcon As Image = FontIcons.IconFontHelper.GetIcon(IconFont.FontAwesomeRegular, FontAwesomeRegularIcon.FaChartLine, appFontSize.FontSizeNormal)
             receiveButtonTool.SharedProps.AppearancesLarge.Appearance.Image = ThemeIconHelper.MainMenu_Icon("{far-clipboard-check}", 20)
             receiveButtonTool.SharedProps.AppearancesLarge.HotTrackAppearance.Image = ThemeIconHelper.MainMenu_HotTracked_Icon("{far-clipboard-check}", 20)
             receiveButtonTool.SharedProps.AppearancesLarge.PressedAppearance.Image = ThemeIconHelper.MainMenu_Pressed_Icon("{far-clipboard-check}", 20)
@@ -437,14 +437,14 @@ Partial Public Class MainForm
                         ' Convert.ToInt32 throws on a DBNull or non-numeric ID, which stops the
                         ' whole toolbar build. Convert.ToString on the two text columns gives an
                         ' empty caption or tooltip for DBNull instead.
-                        Dim reportLabelId As Integer = Convert.ToInt32(dtManifestReport("ID"))
+                        Dim reportId As Integer = Convert.ToInt32(dtManifestReport("ID"))
                         ' The key embeds the report ID, so ID 42 gives "ManifestReportTool.42".
                         ' Two rows with the same ID produce the same key, and Tools.Add rejects a
                         ' duplicate key.
-                        Dim manifestReportTool As New Infragistics.Win.UltraWinToolbars.StateButtonTool("ManifestReportTool." & reportLabelId.ToString)
+                        Dim manifestReportTool As New Infragistics.Win.UltraWinToolbars.StateButtonTool("ManifestReportTool." & reportId.ToString)
                         manifestReportTool.SharedProps.Caption = reportName
                         manifestReportTool.SharedProps.ToolTipText = reportDescription
-                        manifestReportTool.SharedProps.Tag = reportLabelId
+                        manifestReportTool.SharedProps.Tag = reportId
                         manifestReportTool.OptionSet = manifestReportOptionSet
                         IntraToolbarManager.Tools.Add(manifestReportTool)
                         Dim toolBase As Infragistics.Win.UltraWinToolbars.ToolBase = generateManifestReportMenuTool.Tools.AddTool(manifestReportTool.Key)
