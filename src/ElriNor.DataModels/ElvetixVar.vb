@@ -60,8 +60,7 @@ Public MustInherit Class ElvetixVar
     End Property
 
     Protected Sub OnPropertyChanged(ByVal propertyName As String)
-        Dim args As PropertyChangedEventArgs = New PropertyChangedEventArgs(propertyName)
-        RaiseEvent PropertyChanged(Me, args)
+        RaiseEvent PropertyChanged(Me, New PropertyChangedEventArgs(propertyName))
     End Sub
 
     ''' <summary>
