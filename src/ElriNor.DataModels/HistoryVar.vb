@@ -54,8 +54,8 @@ End Class
 Public Class HistoryVarShared
     Inherits ElvetixVarShared
 
-    Public Sub New(hvar As Elvetix.Core.Vars.ElvetixVarDescription)
-        MyBase.New(hvar)
+    Public Sub New(desc As Elvetix.Core.Vars.ElvetixVarDescription)
+        MyBase.New(desc)
 
         _bCanEditValue = True
     End Sub
