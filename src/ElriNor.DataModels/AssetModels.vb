@@ -380,9 +380,8 @@ Public Class AssetFile
                     ' Image.FromFile keeps the file locked until the image is disposed, so the
                     ' source is released as soon as the scaled copy exists. Any failure returns
                     ' Nothing and the preview is attempted again on the next read.
-                    Using imgAwait = Image.FromFile(Me.Filepath)
-                        Dim resizedImage = TalriTia.Windows.Drawing.ImageHelper.ScaleImageProportionately(imgAwait, 320, False)
-                        Me._previewImage = resizedImage
+                    Using sourceImage = Image.FromFile(Me.Filepath)
+                        Me._previewImage = TalriTia.Windows.Drawing.ImageHelper.ScaleImageProportionately(sourceImage, 320, False)
                     End Using
                 Catch ex As Exception
                     Return Nothing
@@ -497,8 +496,8 @@ Public Class AssetFile
 
         '' Get file as stream
         Using oFs As New FileStream(Me.Filepath, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
-            Using offSha256 As New System.Security.Cryptography.SHA256CryptoServiceProvider()
-                Return Convert.ToBase64String(offSha256.ComputeHash(oFs))
+            Using sha256 As New System.Security.Cryptography.SHA256CryptoServiceProvider()
+                Return Convert.ToBase64String(sha256.ComputeHash(oFs))
             End Using
         End Using
 
@@ -511,8 +510,7 @@ Public Class AssetFile
 #Region "INotifyProperty changed"
 
     Private Sub OnPropertyChanged(propertyName As String)
-        Dim propertyChangedArgs As New System.ComponentModel.PropertyChangedEventArgs(propertyName)
-        RaiseEvent PropertyChanged(Me, propertyChangedArgs)
+        RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
     End Sub
 
     Public Event PropertyChanged(sender As Object, e As System.ComponentModel.PropertyChangedEventArgs) Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
@@ -946,8 +944,7 @@ Public Class ParentIdModel
     Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
 
     Protected Overridable Sub OnPropertyChanged(propertyName As String)
-        Dim propertyChangedArgs As New System.ComponentModel.PropertyChangedEventArgs(propertyName)
-        RaiseEvent PropertyChanged(Me, propertyChangedArgs)
+        RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
     End Sub
 #End Region
 
