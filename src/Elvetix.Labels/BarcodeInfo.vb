@@ -251,23 +251,23 @@ Public Class BarcodeInfo
         If Not TypeOf dst Is IBarcodeComponent Then Throw New ArgumentException("Must be an IBarcodeComponent type.")
         ' dst must actually be a BarcodeInfo; CType throws InvalidCastException for any other
         ' type.
-        Dim obj As BarcodeInfo = CType(dst, BarcodeInfo)
+        Dim target As BarcodeInfo = CType(dst, BarcodeInfo)
         ' Each setter only marks the target dirty, so the order of these assignments does not
         ' matter and the copy renders once, at its next paint.
-        obj.BarcodeType = BarcodeType
-        obj.BarcodeData = BarcodeData
-        obj.Rotation = Rotation
-        obj.BarHeight = BarHeight
-        obj.BarWidth = BarWidth
-        obj.BarcodeShowBorder = BarcodeShowBorder
-        obj.BarcodeShowText = BarcodeShowText
-        obj.BarcodeIncludeChecksumDigit = BarcodeIncludeChecksumDigit
-        obj.BarcodeCustomText = BarcodeCustomText
-        obj.IsTemplate = IsTemplate
-        obj.MapTo = MapTo
-        obj.Name = Name
-        obj.Location = Location
-        obj.ScaleFactor = ScaleFactor
+        target.BarcodeType = BarcodeType
+        target.BarcodeData = BarcodeData
+        target.Rotation = Rotation
+        target.BarHeight = BarHeight
+        target.BarWidth = BarWidth
+        target.BarcodeShowBorder = BarcodeShowBorder
+        target.BarcodeShowText = BarcodeShowText
+        target.BarcodeIncludeChecksumDigit = BarcodeIncludeChecksumDigit
+        target.BarcodeCustomText = BarcodeCustomText
+        target.IsTemplate = IsTemplate
+        target.MapTo = MapTo
+        target.Name = Name
+        target.Location = Location
+        target.ScaleFactor = ScaleFactor
     End Sub
 
     Public Property BarcodeCustomText As String Implements IBarcodeComponent.BarcodeCustomText

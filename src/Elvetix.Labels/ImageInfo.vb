@@ -77,11 +77,11 @@ Public Class ImageInfo
     Protected Overrides Sub Dispose(ByVal disposing As Boolean)
         If disposing Then
             'Delete The Images
-            Dim x As Image = MyBase.Image
-            If Not x Is Nothing Then
+            Dim renderedImage As Image = MyBase.Image
+            If Not renderedImage Is Nothing Then
                 MyBase.Image = Nothing
-                x.Dispose()
-                x = Nothing
+                renderedImage.Dispose()
+                renderedImage = Nothing
             End If
 
             If Not components Is Nothing Then
