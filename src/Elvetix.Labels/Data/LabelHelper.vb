@@ -115,8 +115,7 @@ Namespace Data
 					warnings.Add("Template field has invalid field reference of 0")
 					Continue For
 				End If
-				Dim component = CreateComponent(old)
-				printerLabel.Components.Add(component)
+				printerLabel.Components.Add(CreateComponent(old))
 			Next
 			' Sorting happens once, after every component has been added.
 			printerLabel.SortByZIndex()

@@ -21,8 +21,7 @@ Namespace FileUtilities
 					header.LoadHeader(br)
 
 					Dim imgStream As New MemoryStream(header.PImageData)
-					Dim img As Drawing.Image = Drawing.Image.FromStream(imgStream)
-					Return img
+					Return Drawing.Image.FromStream(imgStream)
 				End Using
 			End Using
 		End Function
