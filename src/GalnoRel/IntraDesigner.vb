@@ -1221,15 +1221,13 @@ Public Class IntraDesigner
                 End If
                 SavedLabel = True
             Catch ex As Exception
-                Dim msgstr As String = "There has been an error when trying to save the label to the Database.  Please make sure you have enough space or access rights to the drive you are saving too"
-                LoggingHandler.DisplayAndHandleError(ex, msgstr, "Error Saving File")
+                LoggingHandler.DisplayAndHandleError(ex, "There has been an error when trying to save the label to the Database.  Please make sure you have enough space or access rights to the drive you are saving too", "Error Saving File")
                 retVal = False
                 Return retVal
             End Try
 
         Catch ex As Exception
-            Dim msgstr As String = "There has been an error when trying to save the label to the Database.  Please make sure you have enough space or access rights to the drive you are saving too"
-            LoggingHandler.DisplayAndHandleError(ex, msgstr, "Error Saving File")
+            LoggingHandler.DisplayAndHandleError(ex, "There has been an error when trying to save the label to the Database.  Please make sure you have enough space or access rights to the drive you are saving too", "Error Saving File")
             retVal = False
             Return retVal
 

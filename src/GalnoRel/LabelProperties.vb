@@ -125,8 +125,7 @@ Public Class LabelProperties
         ' Any result other than Cancel applies the chosen font.
         If FontDialog.ShowDialog <> System.Windows.Forms.DialogResult.Cancel Then
             ' For example, "Arial, 8.25".
-            Dim strFont As String = FontDialog.Font.Name & ", " & FontDialog.Font.SizeInPoints.ToString
-            txtFont.Text = strFont
+            txtFont.Text = FontDialog.Font.Name & ", " & FontDialog.Font.SizeInPoints.ToString
             fontPreviewControl.Font = FontDialog.Font
         End If
     End Sub

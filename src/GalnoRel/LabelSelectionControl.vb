@@ -215,9 +215,7 @@ Public Class LabelSelectionControl
             If LabelListGrid.ActiveRow Is Nothing Then
                 Return Nothing
             Else
-                Dim id As Int32
-                id = Convert.ToInt32(LabelListGrid.ActiveRow.GetCellValue("Label_ID"))
-                Return id
+                Return Convert.ToInt32(LabelListGrid.ActiveRow.GetCellValue("Label_ID"))
             End If
         End Get
         Set(value As Integer?)
@@ -252,9 +250,7 @@ Public Class LabelSelectionControl
             If LabelListGrid.ActiveRow Is Nothing Then
                 Return Nothing
             Else
-                Dim labelName As String
-                labelName = Convert.ToString(LabelListGrid.ActiveRow.GetCellValue("Label_Name"))
-                Return labelName
+                Return Convert.ToString(LabelListGrid.ActiveRow.GetCellValue("Label_Name"))
             End If
         End Get
     End Property
@@ -264,8 +260,7 @@ Public Class LabelSelectionControl
             If LabelListGrid.ActiveRow Is Nothing Then
                 Return Nothing
             Else
-                Dim labelDescription As String = Convert.ToString(LabelListGrid.ActiveRow.GetCellValue("Label_Description"))
-                Return labelDescription
+                Return Convert.ToString(LabelListGrid.ActiveRow.GetCellValue("Label_Description"))
             End If
         End Get
     End Property
