@@ -917,7 +917,7 @@ Public Class IntraDesigner
         'User has modified the label size & the new size is actually smaller when displayed on screen?
         'If some portion/area of the current work area is LARGER than
         ' the new PageSize area we need to Move those objects inside.
-        Dim bDoWeMoveDA1 As Boolean = False
+        Dim bItemsMoved As Boolean = False
         workPanel.SuspendLayout()
 
         ' Only the three component classes are checked, compared by exact type. A component
@@ -934,7 +934,7 @@ Public Class IntraDesigner
                 'If WP Smaller then...
                 If crnr.X > wrkpanelcrnr.X Or crnr.Y > wrkpanelcrnr.Y Then
                     'Move Control to the UpperLeft corner of the 'Current' WorkPanel 
-                    bDoWeMoveDA1 = True
+                    bItemsMoved = True
                     c.Location = New Point(0, 0)
                 End If
             End If
@@ -943,7 +943,7 @@ Public Class IntraDesigner
         workPanel.ResumeLayout(False)
 
         'Notify User that we moved something and explain why..
-        If bDoWeMoveDA1 Then
+        If bItemsMoved Then
             MessageBox.Show("Some of the items had to be moved into the label pane since they were off the work area.  Please make corrections as necessary.", "Information", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End If
     End Sub
@@ -986,9 +986,9 @@ Public Class IntraDesigner
             Dim Y As String = ctrl.Location.Y.ToString
             Dim H As String = ctrl.Size.Height.ToString
             Dim W As String = ctrl.Size.Width.ToString
-            Dim key As String = ctrl.Type.ToString
+            Dim componentType As String = ctrl.Type.ToString
 
-            textStatusPanel.Text = "Type: " & key & " X: " & X & " Y: " & Y & " W: " & W & " H: " & H
+            textStatusPanel.Text = "Type: " & componentType & " X: " & X & " Y: " & Y & " W: " & W & " H: " & H
         End If
     End Sub
 
@@ -1707,13 +1707,13 @@ Public Class IntraDesigner
             If f.ShowDialog() <> Windows.Forms.DialogResult.Cancel Then
                 With f.GetBarcode
                     ' get the loaded label properties
-                    Dim dbid As BarcodeInfo = DirectCast(c, BarcodeInfo)
+                    Dim selectedBarcode As BarcodeInfo = DirectCast(c, BarcodeInfo)
 
                     ' suspend the work panels layout
                     workPanel.SuspendLayout()
 
                     ' set the new window properties
-                    .SetProperties(dbid)
+                    .SetProperties(selectedBarcode)
 
                     ' refresh and resume the layout
                     .Refresh()
