@@ -188,7 +188,7 @@ Public Class ElvetixLabelBuilder
 		Get
 			' Each read builds a new ElvetixLabel that shares its objects with this builder;
 			' see the ElvetixLabel constructor.
-			Return New ElvetixLabel(CType(Me, ElvetixLabelBuilder))
+			Return New ElvetixLabel(Me)
 		End Get
 	End Property
 
