@@ -73,9 +73,8 @@ Public Module ZplLabelConverter
 				If lcomp.IsTemplate Then
 					' Look up the template
 					If templateValues.ContainsKey(lcomp.MapTo) Then
-						Dim val As Object = templateValues(lcomp.MapTo)
 						' Convert.ToString gives an empty string for a Nothing value.
-						encodeString = Convert.ToString(val)
+						encodeString = Convert.ToString(templateValues(lcomp.MapTo))
 					End If
 				Else
 					encodeString = bComp.BarcodeData
@@ -148,9 +147,7 @@ Public Module ZplLabelConverter
 				If lcomp.IsTemplate Then
 					' Look up the template
 					If templateValues.ContainsKey(lcomp.MapTo) Then
-						Dim val As Object = templateValues(lcomp.MapTo)
-
-						text = Convert.ToString(val)
+						text = Convert.ToString(templateValues(lcomp.MapTo))
 					End If
 				Else
 					text = tComp.Text
