@@ -41,12 +41,12 @@ Public Module ZplLabelConverter
 		' Add Components in Z order (sort by zindex)
 		Dim zIndexOrderedComponents As ILabelComponent() = lbl.GetComponentsInZIndexOrder()
 		For Each lcomp As ILabelComponent In zIndexOrderedComponents
-			Dim locationInHundOfInch As Point = ConverterHelper.LocationToDots(lcomp.Location, dpi)
+			Dim locationInDots As Point = ConverterHelper.LocationToDots(lcomp.Location, dpi)
 
 			firstSb.Append("^FO")
-			firstSb.Append(locationInHundOfInch.X)
+			firstSb.Append(locationInDots.X)
 			firstSb.Append(",")
-			firstSb.Append(locationInHundOfInch.Y)
+			firstSb.Append(locationInDots.Y)
 
 			If TypeOf lcomp Is IBarcodeComponent Then
 				Dim bComp As IBarcodeComponent = CType(lcomp, IBarcodeComponent)
@@ -229,14 +229,14 @@ Public Module ZplLabelConverter
 			leftTopForDot = endPointInDots
 		End If
 
-		Dim rightBottomForDot As Point
+		Dim topForDot As Point
 		' This is the point with the smaller Y, and only its Y is used, as the top edge for
 		' ^FO. Together with leftTopForDot it gives the top-left corner of the bounding box
 		' even when the shape was drawn right to left or bottom to top.
 		If startPointInDots.Y < endPointInDots.Y Then
-			rightBottomForDot = startPointInDots
+			topForDot = startPointInDots
 		Else
-			rightBottomForDot = endPointInDots
+			topForDot = endPointInDots
 		End If
 
 		Select Case graphic.Type
@@ -279,7 +279,7 @@ Public Module ZplLabelConverter
 				sb.Append("^FO")
 				sb.Append(leftTopForDot.X)
 				sb.Append(",")
-				sb.Append(rightBottomForDot.Y)
+				sb.Append(topForDot.Y)
 				sb.Append("^GD")
 				sb.Append(w)
 				sb.Append(",")
@@ -301,7 +301,7 @@ DrawRectangle:
 				sb.Append("^FO")
 				sb.Append(leftTopForDot.X)
 				sb.Append(",")
-				sb.Append(rightBottomForDot.Y)
+				sb.Append(topForDot.Y)
 				sb.Append("^GB")
 				sb.Append(w)
 				sb.Append(",")
@@ -323,7 +323,7 @@ DrawRectangle:
 				sb.Append("^FO")
 				sb.Append(leftTopForDot.X)
 				sb.Append(",")
-				sb.Append(rightBottomForDot.Y)
+				sb.Append(topForDot.Y)
 				sb.Append("^GE")
 				sb.Append(Math.Abs(startPointInDots.X - endPointInDots.X))
 				sb.Append(",")
