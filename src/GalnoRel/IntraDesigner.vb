@@ -2122,27 +2122,27 @@ Public Class IntraDesigner
 
                 ' The preview pen uses the width selected in the size box, the same width
                 ' MouseUp stores with the shape.
-                Using gdiBrush As New Pen(Color.Black, ShapeWidth)
+                Using gdiPen As New Pen(Color.Black, ShapeWidth)
                     Select Case m_GdiShapeType
                         Case EntryType.Line
                             Dim lineGP As New System.Drawing.Drawing2D.GraphicsPath
                             lineGP.AddLine(m_GDIStart.X, m_GDIStart.Y, realTimeCurrPoint.X, realTimeCurrPoint.Y)
                             ' Dashed only while previewing; ReDrawLines draws the saved line
                             ' solid.
-                            gdiBrush.DashStyle = Drawing2D.DashStyle.Dash
-                            g.DrawPath(gdiBrush, lineGP)
+                            gdiPen.DashStyle = Drawing2D.DashStyle.Dash
+                            g.DrawPath(gdiPen, lineGP)
                         Case EntryType.Rectangle
-                            g.DrawRectangle(gdiBrush, GetUserDrawRectangle(m_GDIStart, realTimeCurrPoint))
+                            g.DrawRectangle(gdiPen, GetUserDrawRectangle(m_GDIStart, realTimeCurrPoint))
                         Case EntryType.Ellipse
                             If (ModifierKeys And Keys.Shift) = Keys.Shift Then
                                 ' Same circle rule as in MouseUp: the start point is the
                                 ' top-left of a square whose side is the straight-line drag
                                 ' length.
                                 Dim edgeDistance As Single = CSng(Math.Sqrt((realTimeCurrPoint.X - m_GDIStart.X) ^ 2 + (realTimeCurrPoint.Y - m_GDIStart.Y) ^ 2))
-                                g.DrawEllipse(gdiBrush, CSng(m_GDIStart.X), CSng(m_GDIStart.Y), edgeDistance, edgeDistance)
+                                g.DrawEllipse(gdiPen, CSng(m_GDIStart.X), CSng(m_GDIStart.Y), edgeDistance, edgeDistance)
                             Else
                                 Dim enclosingRectangle As New Rectangle(m_GDIStart.X, m_GDIStart.Y, realTimeCurrPoint.X - m_GDIStart.X, realTimeCurrPoint.Y - m_GDIStart.Y)
-                                g.DrawEllipse(gdiBrush, enclosingRectangle)
+                                g.DrawEllipse(gdiPen, enclosingRectangle)
                             End If
                     End Select
                 End Using
@@ -2287,14 +2287,14 @@ Public Class IntraDesigner
             For Each drawInfo As DrawInfo In al_DrawingPoints
                 ' Each shape keeps its own width and colour name, so changing the size box
                 ' later does not alter shapes already drawn.
-                Using paintBrush As New Pen(Color.FromName(drawInfo.ColorName), drawInfo.Width)
+                Using paintPen As New Pen(Color.FromName(drawInfo.ColorName), drawInfo.Width)
                     Select Case drawInfo.Type
                         Case EntryType.Line
-                            g.DrawLine(paintBrush, drawInfo.StartX, drawInfo.StartY, drawInfo.EndX, drawInfo.EndY)
+                            g.DrawLine(paintPen, drawInfo.StartX, drawInfo.StartY, drawInfo.EndX, drawInfo.EndY)
                         Case EntryType.Rectangle
-                            g.DrawRectangle(paintBrush, drawInfo.StartX, drawInfo.StartY, drawInfo.EndX - drawInfo.StartX, drawInfo.EndY - drawInfo.StartY)
+                            g.DrawRectangle(paintPen, drawInfo.StartX, drawInfo.StartY, drawInfo.EndX - drawInfo.StartX, drawInfo.EndY - drawInfo.StartY)
                         Case EntryType.Ellipse
-                            g.DrawEllipse(paintBrush, drawInfo.StartX, drawInfo.StartY, drawInfo.EndX - drawInfo.StartX, drawInfo.EndY - drawInfo.StartY)
+                            g.DrawEllipse(paintPen, drawInfo.StartX, drawInfo.StartY, drawInfo.EndX - drawInfo.StartX, drawInfo.EndY - drawInfo.StartY)
                     End Select
                 End Using
             Next
