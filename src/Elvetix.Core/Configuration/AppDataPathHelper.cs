@@ -84,8 +84,7 @@ namespace Elvetix.Core.Configuration
         private static string GetAppDirectory(Assembly assembly)
         {
             // A dynamic assembly has an empty Location, which makes this null.
-            string sourceDirectoryName = Path.GetDirectoryName(assembly.Location);
-            return sourceDirectoryName;
+            return Path.GetDirectoryName(assembly.Location);
         }
 
         private static string GetUniqueDirectoryForInstance(string baseDirectory, Assembly appAssembly)

@@ -236,10 +236,9 @@ namespace Elvetix.Core.Configuration.Descriptions
 			tempNode = node.SelectSingleNode("./typeInfo");
 			if (tempNode != null)
 			{
-				var typeInfoInfo = ReadTypeInfoNode(tempNode);
 				// Must run before the valueList step, because list-typed values take their item
 				// type from TypeInfo.ListType.
-				desc.TypeInfo = new TypeInfo(typeInfoInfo);
+				desc.TypeInfo = new TypeInfo(ReadTypeInfoNode(tempNode));
 			}
 
 			tempNode = node.SelectSingleNode("./valueList");

@@ -58,11 +58,10 @@ namespace Elvetix.Core.Configuration.Providers {
 				val = null;
 			}
 
-			ZenneRixSettingPropertyValue keyValue = new ZenneRixSettingPropertyValue(key)
+			return new ZenneRixSettingPropertyValue(key)
 			{
 				Value = val
 			};
-			return keyValue; 
 		}
 
 		public void SetValue(string key, string value)
