@@ -114,8 +114,7 @@ namespace Elvetix.Core.ConfigurationSets
                         sb.Append(paramChar);
                     }
 
-                    ParsedParameter parsedParameter = new ParsedParameter(sb.ToString(), start);
-                    parameters.Add(parsedParameter);
+                    parameters.Add(new ParsedParameter(sb.ToString(), start));
                 }
             }
 
@@ -227,8 +226,7 @@ namespace Elvetix.Core.ConfigurationSets
 
                 if (parameters.ContainsKey(param.ParameterName))
                 {
-                    string realParamValue = parameters[param.ParameterName].ToSqlString();
-                    sb.Append(realParamValue);
+                    sb.Append(parameters[param.ParameterName].ToSqlString());
                 }
                 else
                 {

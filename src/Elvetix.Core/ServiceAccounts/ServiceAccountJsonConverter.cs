@@ -39,8 +39,7 @@ namespace Elvetix.Core.ServiceAccounts
                     Type type = ServiceAccountHelper.GetServiceAccountType(accountType);
                     if (type != null)
                     {
-                        var deserializedServiceAccount = item.ToObject(type);
-                        return deserializedServiceAccount;
+                        return item.ToObject(type);
                     }
                     else
                     {

@@ -102,9 +102,7 @@ namespace Elvetix.Core.AdvancedRelationships.ActionType
 
         public Dictionary<AssetField, string> GetValues()
         {
-            string text = this.AssetFieldValues1 + this.AssetFieldValues2;
-
-            return ParseValues(text);
+            return ParseValues(this.AssetFieldValues1 + this.AssetFieldValues2);
         }
 
         public string ReplaceTokens(string tokenizedString)

@@ -61,8 +61,7 @@ namespace Elvetix.Core.Scheduler.Collection
             // is detached from this set.
             TreeSet<T> result = new TreeSet<T>(Comparer);
 
-            IDirectedCollectionValue<T> tRange = RangeFrom(limit);
-            result.AddAll(tRange);
+            result.AddAll(RangeFrom(limit));
 
             return result;
         }

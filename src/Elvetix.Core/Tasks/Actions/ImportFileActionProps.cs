@@ -29,8 +29,7 @@ namespace Elvetix.Core.Tasks.Actions
         {
             get
             {
-                var extension = Path.GetExtension(Location);
-                return extension;
+                return Path.GetExtension(Location);
             }
         }
     }

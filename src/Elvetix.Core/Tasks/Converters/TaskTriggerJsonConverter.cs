@@ -38,8 +38,7 @@ namespace Elvetix.Core.Tasks.Converters
                 // a base object.
                 if (type != null)
                 {
-                    var deserializedTaskTrigger = item.ToObject(type);
-                    return deserializedTaskTrigger;
+                    return item.ToObject(type);
                 }
                 else
                 {
@@ -57,9 +56,8 @@ namespace Elvetix.Core.Tasks.Converters
         {
             // The "$type" key is added after serializing, so the written object ends with it.
             JObject item = JObject.FromObject(value);
-            var triggerType = ((TaskTriggerPropertiesBase) value).TriggerType;
             // This throws if the serialized object already has a "$type" property.
-            item.Add("$type", triggerType);
+            item.Add("$type", ((TaskTriggerPropertiesBase) value).TriggerType);
             item.WriteTo(writer);
         }
     }

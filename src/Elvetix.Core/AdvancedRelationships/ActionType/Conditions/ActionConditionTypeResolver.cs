@@ -23,9 +23,7 @@ namespace Elvetix.Core.AdvancedRelationships.ActionType.Conditions
 
             // A cast, so a ".name" value that is not a string throws here.
             string name = (string)data[".name"];
-            Type analysisDateType = ObjectHelper.GetSerializableObject(types, name);
-
-            return analysisDateType;
+            return ObjectHelper.GetSerializableObject(types, name);
         }
     }
 }

@@ -30,7 +30,7 @@ namespace Elvetix.Core.ServiceAccounts.Accounts.SAML
         /// </summary>
         public static IEnumerable<SamlRequestedAttribute> BuildDefaultAttributeList()
         {
-            List<SamlRequestedAttribute> attributeList = new List<SamlRequestedAttribute>
+            return new List<SamlRequestedAttribute>
             {
                 new SamlRequestedAttribute
                 {
@@ -90,8 +90,6 @@ namespace Elvetix.Core.ServiceAccounts.Accounts.SAML
                     IsRequired = false
                 }
             };
-
-            return attributeList;
         }
     }
 }
