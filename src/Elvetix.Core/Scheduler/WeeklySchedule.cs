@@ -261,11 +261,11 @@ namespace Elvetix.Core.Scheduler
 
         public override string ToString()
         {
-            string to = ScheduleUtils.EnumValueToString(DaysOfWeek);
+            string days = ScheduleUtils.EnumValueToString(DaysOfWeek);
 
             // Output uses the DaysOfWeek flag names, so the same text can be read back by
             // TryParse.
-            return string.Format("Every {0} week{1} on {2}", Weeks, Weeks > 1 ? "s" : string.Empty, to);
+            return string.Format("Every {0} week{1} on {2}", Weeks, Weeks > 1 ? "s" : string.Empty, days);
         }
 
         public static bool TryParse(string expression, out ISchedule schedule)

@@ -12,12 +12,12 @@ namespace Elvetix.Core.Configuration.AppSettings
 		/// The assembly is stored as AppAssembly for the provider, as in the other service settings
 		/// classes. The parameter name does not limit which exe may be passed.
 		/// </summary>
-		public ServiceManagerAppSettings(System.Reflection.Assembly emailServiceExe)
+		public ServiceManagerAppSettings(System.Reflection.Assembly serviceManagerExe)
 			: base()
 		{
 			// Must be set before the first setting read so that the provider can locate the
 			// settings store.
-			this.Context.Add("AppAssembly", emailServiceExe);
+			this.Context.Add("AppAssembly", serviceManagerExe);
 		}
 
         #region ServiceManager Specific App Settings

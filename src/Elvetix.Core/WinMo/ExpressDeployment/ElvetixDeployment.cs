@@ -176,17 +176,17 @@ namespace Elvetix.Core.WinMo.ExpressDeployment
             start = end + 1;
             end = data.IndexOf(DELIMITER, start);
 
-            string data4;
+            string useShellExecuteText;
             if (end == -1)
-                data4 = data.Substring(start);
+                useShellExecuteText = data.Substring(start);
             else
-                data4 = data.Substring(start, end - start);
+                useShellExecuteText = data.Substring(start, end - start);
 
-            if (data4.Length == 1)
+            if (useShellExecuteText.Length == 1)
             {
                 try
                 {
-                    _process.UseShellExecute = Convert.ToBoolean(Convert.ToInt32(data4));
+                    _process.UseShellExecute = Convert.ToBoolean(Convert.ToInt32(useShellExecuteText));
                 }
                 catch (Exception)
                 {
