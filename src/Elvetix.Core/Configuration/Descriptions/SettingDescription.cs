@@ -305,16 +305,16 @@ namespace Elvetix.Core.Configuration.Descriptions
                             if (value is System.Collections.IEnumerable)
                             {
                                 System.Collections.IEnumerable collVal = (System.Collections.IEnumerable)value;
-                                string temp = null;
+                                string joinedValues = null;
                                 foreach (var cv in collVal)
                                 {
-                                    temp += (Convert.ToString(cv) + this.TypeInfo.ListType.Separator);
+                                    joinedValues += (Convert.ToString(cv) + this.TypeInfo.ListType.Separator);
                                 }
-                                if (temp != null && temp.Length > 0)
+                                if (joinedValues != null && joinedValues.Length > 0)
                                 {
-                                    temp = temp.Substring(0, (temp.Length - this.TypeInfo.ListType.Separator.Length));
+                                    joinedValues = joinedValues.Substring(0, (joinedValues.Length - this.TypeInfo.ListType.Separator.Length));
                                 }
-                                return temp;
+                                return joinedValues;
                             }
                         }
                         break;

@@ -266,15 +266,15 @@ namespace Elvetix.Core.Configuration.Descriptions
 			attribute = valueListNode.Attributes["specialValueListType"];
 			if (attribute != null)
 			{
-				SpecialValueListType tmp = SpecialValueListType.None;
+				SpecialValueListType specialValueListType = SpecialValueListType.None;
 				if (Enum.IsDefined(typeof(SpecialValueListType), attribute.Value))
 				{
-					tmp = (SpecialValueListType)Enum.Parse(typeof(SpecialValueListType), attribute.Value, true);
+					specialValueListType = (SpecialValueListType)Enum.Parse(typeof(SpecialValueListType), attribute.Value, true);
 				}
-				// An unrecognised name leaves tmp as the value TryParse writes on failure, rather
-				// than the result of the Enum.Parse above.
-				EnumEx.TryParse(attribute.Value, true, out tmp);
-				valueList.SpecialValueListType = tmp;
+				// An unrecognised name leaves specialValueListType as the value TryParse writes on
+				// failure, rather than the result of the Enum.Parse above.
+				EnumEx.TryParse(attribute.Value, true, out specialValueListType);
+				valueList.SpecialValueListType = specialValueListType;
 			}
 
 			attribute = valueListNode.Attributes["specialValueListArg"];
@@ -352,17 +352,17 @@ namespace Elvetix.Core.Configuration.Descriptions
 		{
 			// The first matching kind wins, in the order numeric range, list, string. A typeInfo
 			// with several children reports only one of them.
-			object temp = ReadNumericRangeType(typeInfoNode);
-			if (temp != null)
-				return temp;
+			object typeInfo = ReadNumericRangeType(typeInfoNode);
+			if (typeInfo != null)
+				return typeInfo;
 
-			temp = ReadListType(typeInfoNode);
-			if (temp != null)
-				return temp;
+			typeInfo = ReadListType(typeInfoNode);
+			if (typeInfo != null)
+				return typeInfo;
 
-			temp = ReadStringType(typeInfoNode);
-			if (temp != null)
-				return temp;
+			typeInfo = ReadStringType(typeInfoNode);
+			if (typeInfo != null)
+				return typeInfo;
 
 			return null;
 		}
