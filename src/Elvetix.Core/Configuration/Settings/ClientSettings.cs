@@ -24,7 +24,7 @@ namespace Elvetix.Core.Configuration.Settings
 		/// </summary>
 		public ClientSettings(int profileID, DataTable dtClientConfig) : base(profileID, SettingHelper.GetDesktopSettingDescriptions(), dtClientConfig, "Client_Setting", "Client_Value", "Setting_VarId") { }
 
-		#region Setting subword 
+		#region Setting Groups 
 
 		/// <summary>
 		/// Each group wrapper is created on first access and reused afterwards. The
