@@ -36,20 +36,20 @@ namespace Elvetix.Contracts.Data.Search
 
       JToken tObject = JToken.ReadFrom(reader);
 
-      String strSearchCriteriaType = null;
+      String strSearchDateRangeType = null;
       if (tObject["$type"] != null)
       {
-        strSearchCriteriaType = tObject["$type"].ToString();
+        strSearchDateRangeType = tObject["$type"].ToString();
 
-        if (_hshSearchDateRangeTypes.ContainsKey(strSearchCriteriaType))
+        if (_hshSearchDateRangeTypes.ContainsKey(strSearchDateRangeType))
         {
-          var type = _hshSearchDateRangeTypes[strSearchCriteriaType];
+          var type = _hshSearchDateRangeTypes[strSearchDateRangeType];
           // ToObject fills the internal fields only if the default serializer can reach them.
           return tObject.ToObject(type);
         }
         else
         {
-          throw new ArgumentException("Could not find Search Date Range type: " + strSearchCriteriaType);
+          throw new ArgumentException("Could not find Search Date Range type: " + strSearchDateRangeType);
         }
       }
       else
