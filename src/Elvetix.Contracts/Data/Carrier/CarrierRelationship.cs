@@ -124,7 +124,7 @@ namespace Elvetix.Contracts.Data.Carrier
         public static CarrierRelationship FromSqlScript(int builtInId, string code, string name, int? idSize, int? serviceStart, int? serviceLength, string serviceValue, int? serviceStart2, int? serviceLength2, string serviceValue2, string serviceDescription, int? senderAccountStart, int? senderAccountLength, int? truncStart, int? truncEnd, TruncationType truncType) {
             // The initializer assigns new parameter objects through the setters, which attach them
             // to this relationship in place of the ones the constructor made.
-            CarrierRelationship newRel = new CarrierRelationship {
+            return new CarrierRelationship {
                 Id = builtInId,
                 BuiltInId = builtInId,
                 Code = code,
@@ -145,7 +145,6 @@ namespace Elvetix.Contracts.Data.Carrier
                     Type = truncType
                 }
             };
-            return newRel;
         }
 
         #endregion Constructors
@@ -209,8 +208,7 @@ namespace Elvetix.Contracts.Data.Carrier
                 str_ret += "This relationship does not match against any tracking numbers.  It is only used to allow the selection of the carrier " + Name + ".";
             } else {
                 if (!String.IsNullOrEmpty(this.Name)) {
-                    string strCarrier = "- This relationship is for " + this.Name + " tracking #'s.";
-                    descriptionLines.Add(strCarrier);
+                    descriptionLines.Add("- This relationship is for " + this.Name + " tracking #'s.");
                 }
 
                 string strLength = "- The tracking #";

@@ -40,10 +40,9 @@ namespace Elvetix.Contracts.Data.Search
 
         if (_hshSearchCriteriaTypes.ContainsKey(strSearchCriteriaType))
         {
-          var type = _hshSearchCriteriaTypes[strSearchCriteriaType];
           // ToObject uses a default serializer, not the one passed in, so its settings and
           // converters do not apply here.
-          return tObject.ToObject(type);
+          return tObject.ToObject(_hshSearchCriteriaTypes[strSearchCriteriaType]);
         }
         else
         {

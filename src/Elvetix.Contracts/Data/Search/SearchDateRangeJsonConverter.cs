@@ -43,9 +43,8 @@ namespace Elvetix.Contracts.Data.Search
 
         if (_hshSearchDateRangeTypes.ContainsKey(strSearchDateRangeType))
         {
-          var type = _hshSearchDateRangeTypes[strSearchDateRangeType];
           // ToObject fills the internal fields only if the default serializer can reach them.
-          return tObject.ToObject(type);
+          return tObject.ToObject(_hshSearchDateRangeTypes[strSearchDateRangeType]);
         }
         else
         {
