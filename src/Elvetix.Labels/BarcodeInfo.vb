@@ -77,7 +77,7 @@ Public Class BarcodeInfo
             .InitialZIndex = ibl.TopMost
             ' Like every other setter here, this only marks the image dirty, so nothing is
             ' rendered until the control paints.
-            .Font = New Font(ibl.FontName, CType(ibl.FontSize, Single), CType(ibl.FontStyle, FontStyle))
+            .Font = New Font(ibl.FontName, ibl.FontSize, CType(ibl.FontStyle, FontStyle))
         End With
         Return bc
     End Function

@@ -273,8 +273,8 @@ Public Module ZplLabelConverter
 
 				' The ^GD box spans the line's extent, e.g. a line from 10,10 to 110,60 gives
 				' 100 × 50 dots.
-				Dim w As Integer = Convert.ToInt32(Math.Abs(startPointInDots.X - endPointInDots.X))
-				Dim h As Integer = Convert.ToInt32(Math.Abs(startPointInDots.Y - endPointInDots.Y))
+				Dim w As Integer = Math.Abs(startPointInDots.X - endPointInDots.X)
+				Dim h As Integer = Math.Abs(startPointInDots.Y - endPointInDots.Y)
 
 				sb.Append("^FO")
 				sb.Append(leftTopForDot.X)
@@ -295,8 +295,8 @@ Public Module ZplLabelConverter
 
 			Case EntryType.EXDraw_RECTANGLE
 DrawRectangle:
-				Dim w As Integer = Convert.ToInt32(Math.Abs(startPointInDots.X - endPointInDots.X))
-				Dim h As Integer = Convert.ToInt32(Math.Abs(startPointInDots.Y - endPointInDots.Y))
+				Dim w As Integer = Math.Abs(startPointInDots.X - endPointInDots.X)
+				Dim h As Integer = Math.Abs(startPointInDots.Y - endPointInDots.Y)
 
 				sb.Append("^FO")
 				sb.Append(leftTopForDot.X)
