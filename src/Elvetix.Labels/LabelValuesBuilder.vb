@@ -320,8 +320,7 @@ Public Class LabelValuesBuilder
         ' for an equal key.
         If Not recip.RecipVars Is Nothing Then
             For Each rv As Elvetix.Core.Vars.ElvetixVarValue In recip.RecipVars
-                Dim fld As New LabelField(LabelTemplateKey.DestinationRecipVar, rv.ID)
-                AddValue(output, fld, rv.Value)
+                AddValue(output, New LabelField(LabelTemplateKey.DestinationRecipVar, rv.ID), rv.Value)
             Next
         End If
         Return output
@@ -384,8 +383,7 @@ Public Class LabelValuesBuilder
                 AddValue(output, New LabelField(LabelTemplateKey.DestinationEmailAddress), dest.EmailAddress)
                 ' Only var IDs 1 through 10 are filled; higher IDs get no value from this record.
                 For varId As Integer = 1 To 10
-                    Dim fld = New LabelField(LabelTemplateKey.DestinationRecipVar, varId)
-                    AddValue(output, fld, dest.RecipVars.GetValue(varId))
+                    AddValue(output, New LabelField(LabelTemplateKey.DestinationRecipVar, varId), dest.RecipVars.GetValue(varId))
                 Next
             End If
         Catch ex As Exception
@@ -402,8 +400,7 @@ Public Class LabelValuesBuilder
                 AddValue(output, New LabelField(LabelTemplateKey.OwnerLastName), owner.LastName)
                 AddValue(output, New LabelField(LabelTemplateKey.OwnerEmailAddress), owner.EmailAddress)
                 For varId As Integer = 1 To 10
-                    Dim fld = New LabelField(LabelTemplateKey.OwnerRecipVar, varId)
-                    AddValue(output, fld, owner.RecipVars.GetValue(varId))
+                    AddValue(output, New LabelField(LabelTemplateKey.OwnerRecipVar, varId), owner.RecipVars.GetValue(varId))
                 Next
             End If
         Catch ex As Exception
@@ -420,8 +417,7 @@ Public Class LabelValuesBuilder
                 AddValue(output, New LabelField(LabelTemplateKey.CurrentFullName), curr.FullName)
                 AddValue(output, New LabelField(LabelTemplateKey.CurrentEmailAddress), curr.EmailAddress)
                 For varId As Integer = 1 To 10
-                    Dim fld = New LabelField(LabelTemplateKey.CurrentRecipVar, varId)
-                    AddValue(output, fld, curr.RecipVars.GetValue(varId))
+                    AddValue(output, New LabelField(LabelTemplateKey.CurrentRecipVar, varId), curr.RecipVars.GetValue(varId))
                 Next
             End If
         Catch ex As Exception

@@ -504,8 +504,7 @@ DrawRectangle:
 			bmp.UnlockBits(data)
 
 			' Make sure memory is being deallocated before we exit
-			Dim retBmp As Bitmap = newBmp
-			Return retBmp
+			Return newBmp
 		Catch ex As Exception
 			Throw
 		Finally
