@@ -276,7 +276,7 @@ Public Module EplLabelConverter
         ' 1.
         If bmp Is Nothing Then Throw New ArgumentNullException("bmp")
         ' Lock a 1 bbp bitmap.
-        Dim Unlock As Boolean = False
+        Dim disposeBmp As Boolean = False
         Dim bmpData As BitmapData = Nothing
         Dim bmpScaled As Bitmap = Nothing
         Try
@@ -286,11 +286,11 @@ Public Module EplLabelConverter
 
             If bmpScaled.PixelFormat <> PixelFormat.Format1bppIndexed Then
                 ' ScaleImage returns a new 32bpp bitmap, so this conversion runs on every
-                ' call. bmp now refers to the converted copy, and Unlock marks it for disposal
+                ' call. bmp now refers to the converted copy, and disposeBmp marks it for disposal
                 ' in Finally.
                 bmp = PcxConverter.ConvertTo1bppBitmap(bmpScaled)
                 bmpScaled.Dispose() : bmpScaled = Nothing 'dispose of the scaled temporary bitmap.
-                Unlock = True
+                disposeBmp = True
             End If
             ' Locked read-only as 1bpp: eight pixels per byte, with the leftmost pixel in the
             ' high bit.
@@ -334,7 +334,7 @@ Public Module EplLabelConverter
         Finally
             'Unlock bits
             If bmpData IsNot Nothing Then bmp.UnlockBits(bmpData)
-            If Unlock Then
+            If disposeBmp Then
                 bmp.Dispose()
                 bmp = Nothing
             End If

@@ -24,12 +24,12 @@ Public Class LabelField
     ''' </summary>
     Public Shared Function GetLabelFieldFromKey(key As String) As LabelField
         Try
-            Dim tempAttr As LabelTemplateKey = GetTemplateKeyFromText(key)
+            Dim templateKey As LabelTemplateKey = GetTemplateKeyFromText(key)
 
-            If tempAttr = LabelTemplateKey.None Then
+            If templateKey = LabelTemplateKey.None Then
                 Return New LabelField(key)
             End If
-            Return New LabelField(tempAttr)
+            Return New LabelField(templateKey)
         Catch ex As Exception
             Return New LabelField(key)
         End Try
