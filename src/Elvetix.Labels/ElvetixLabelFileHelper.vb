@@ -82,7 +82,7 @@ Public Module ElvetixLabelFileHelper
             Dim lb = label.Components(i)
             If TypeOf lb Is ImageInfo Then
                 If im = 0 Then
-                    imLen = 18 + If(hdr.PImageData Is Nothing, 0, hdr.PImageData.Length) + (457 * (label.Components.Length + custGraphicLen))
+                    imLen = hdr.PImageOffset + If(hdr.PImageData Is Nothing, 0, hdr.PImageData.Length) + (457 * (label.Components.Length + custGraphicLen))
                 Else
                     imLen += imgSizes(im - 1)
                 End If
