@@ -1080,10 +1080,9 @@ Public Class IntraDesigner
             resizer.LabelSize = PageSize
 
             If resizer.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                Dim newLabelSize = resizer.LabelSize
                 ' The new, empty label goes through LoadLabel, which clears components and
                 ' shapes before sizing the panel.
-                Dim builder As New IntraLabelBuilder(newLabelSize)
+                Dim builder As New IntraLabelBuilder(resizer.LabelSize)
                 LoadLabel(builder.Label)
                 loadedLabelRec = Nothing
                 loadedLabelLocation = Nothing
@@ -1258,8 +1257,6 @@ Public Class IntraDesigner
 
     Private Sub ImportLabel()
         Using fOpen As New OpenFileDialog()
-            Dim fileLabel As String = Nothing
-
             fOpen.DefaultExt = "ibl"
             fOpen.Filter = "Intra Label Files (*.ibl)|*.ibl"
             fOpen.ShowDialog()
@@ -1267,8 +1264,7 @@ Public Class IntraDesigner
             ' FileNames is empty when the dialog is cancelled, which leaves the current label
             ' untouched. The title is rewritten from fileTitleName only when a file is chosen.
             If (fOpen.FileNames.Length > 0) Then
-                fileLabel = fOpen.FileName
-                LoadLabel(fileLabel)
+                LoadLabel(fOpen.FileName)
 
                 Me.Text = "GalnoRel - " & fileTitleName
             End If
@@ -1287,10 +1283,7 @@ Public Class IntraDesigner
             fSave.RestoreDirectory = True
 
             If fSave.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                Dim filePath As String = fSave.FileName
-                Dim labelData As IntraLabel = GenerateIntraLabel()
-
-                ExportLabel(filePath, labelData)
+                ExportLabel(fSave.FileName, GenerateIntraLabel())
             End If
         End Using
 
@@ -1629,9 +1622,7 @@ Public Class IntraDesigner
     End Sub
 
     Private Sub DeleteControl()
-        Dim c As Control = pc.GetSelectedControl
-
-        DeleteControl(c)
+        DeleteControl(pc.GetSelectedControl)
     End Sub
 
     Private Sub DeleteControl(c As Control)
@@ -2008,8 +1999,7 @@ Public Class IntraDesigner
                             Dim newSize As Single = labelComponent.Font.Size
                             newSize += 1
                             Dim oldF As Font = labelComponent.Font
-                            Dim newF As New Font(oldF.FontFamily, newSize, oldF.Style)
-                            labelComponent.Font = newF
+                            labelComponent.Font = New Font(oldF.FontFamily, newSize, oldF.Style)
                             CType(labelComponent, Control).Refresh()
                             workPanel.ResumeLayout(False)
                         End If
@@ -2022,8 +2012,7 @@ Public Class IntraDesigner
                             ' Shrinks by one point, never below 1, and rounds with
                             ' Convert.ToInt32, which rounds halves to the even number. 8.25
                             ' becomes 7, and 9.5 becomes 8.
-                            Dim newF As New Font(oldF.FontFamily, Convert.ToInt32(If(newSize - 1 < 1, 1, newSize - 1)), oldF.Style)
-                            labelComponent.Font = newF
+                            labelComponent.Font = New Font(oldF.FontFamily, Convert.ToInt32(If(newSize - 1 < 1, 1, newSize - 1)), oldF.Style)
                             CType(labelComponent, Control).Refresh()
                             workPanel.ResumeLayout(False)
                         End If
