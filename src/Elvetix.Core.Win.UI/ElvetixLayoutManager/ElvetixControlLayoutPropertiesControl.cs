@@ -334,9 +334,7 @@ namespace Elvetix.Core.Win.UI.ElvetixLayoutManager
             {
                 // Assumes the selected item came from RefreshLayoutManager, so its value is a
                 // container ID.
-                var enumVal = (ElvetixControlContainerID)(cboParent.Value);
-                ElvetixControlContainer newParent = ElvetixLayoutManager.Containers[enumVal];
-                ElvetixControl.ChangeParent(newParent);
+                ElvetixControl.ChangeParent(ElvetixLayoutManager.Containers[(ElvetixControlContainerID)(cboParent.Value)]);
             }
             else if (sender == cboAnchor)
             {

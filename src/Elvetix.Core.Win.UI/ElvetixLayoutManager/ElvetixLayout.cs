@@ -240,8 +240,7 @@ namespace Elvetix.Core.Win.UI.ElvetixLayoutManager
                 {
                     // TProp must have a public constructor taking a TProp; if it lacks one, this
                     // throws at runtime, since the generic constraint cannot express it.
-                    TProp prop = (TProp)Activator.CreateInstance(typeof(TProp), pair.Value);
-                    hshDestination.Add(pair.Key, prop);
+                    hshDestination.Add(pair.Key, (TProp)Activator.CreateInstance(typeof(TProp), pair.Value));
                 }
             }
         }
