@@ -143,9 +143,8 @@ namespace Elvetix.Core.Win.UI.HighlightRules
                 dlg.SetConditionValueList(_conditionAllowedFields, _bAllowConditionUserDefinedField);
                 if (dlg.ShowDialog(this) == System.Windows.Forms.DialogResult.OK)
                 {
-                    Condition newCondition = dlg.Condition;
                     // A condition is added only when the dialog returns OK.
-                    _conditions.Add(newCondition);
+                    _conditions.Add(dlg.Condition);
                     conditionsGrid.DataBind();
                 }
             }
@@ -209,8 +208,7 @@ namespace Elvetix.Core.Win.UI.HighlightRules
                     // object.
                     foreach (UltraGridRow row in selectedRows)
                     {
-                        Condition condition = (Condition)row.ListObject;
-                        _conditions.Remove(condition);
+                        _conditions.Remove((Condition)row.ListObject);
                     }
                 }
             }
@@ -226,7 +224,6 @@ namespace Elvetix.Core.Win.UI.HighlightRules
             Condition condition = (Condition)row.ListObject;
 
             //Set the Display
-            UltraGridCell cell = row.Cells[COL_DISPLAY];
             // The description text comes from Condition.ToString().
             row.Cells[COL_DISPLAY].Value = condition.ToString();
         }
