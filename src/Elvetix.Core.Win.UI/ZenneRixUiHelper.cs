@@ -665,8 +665,7 @@ namespace Elvetix.Core.Win.UI
         {
             // Every control gets the container background, whichever theme is active. Extra
             // system-colour overrides follow only in high contrast.
-            Color backColor = ContainerBackgroundColor;
-            ctl.BackColor = backColor;
+            ctl.BackColor = ContainerBackgroundColor;
 
             if (!UseTheme)
             {

@@ -242,8 +242,7 @@ namespace Elvetix.Core.Win.UI.Controls {
         }
 
         private void opRecipientType_ValueChanged(object sender, EventArgs e) {
-            var tmpType = (RecipientType)opRecipientType.CheckedItem.DataValue;
-            RecipientType = tmpType;
+            RecipientType = (RecipientType)opRecipientType.CheckedItem.DataValue;
         }
 
         private void ConfirmInput() {

@@ -58,12 +58,10 @@ namespace Elvetix.Core.Win.UI.FontIcons {
 
 		public static void With(IconFontDescriptor fontModule) {
 			IconInfo iconInfo = new IconInfo();
-			FontFamily fontFamily = null;
 			// On unsupported systems a module is skipped entirely, so no icons resolve and every
 			// lookup returns the placeholder.
 			if(IsOtfFontSupported) {
-				fontFamily = LoadFont(_pfc, fontModule.TtfFont);
-				iconInfo.Font = fontFamily;
+				iconInfo.Font = LoadFont(_pfc, fontModule.TtfFont);
 				foreach(IconValue set in fontModule.Icons) {
 					// Add throws on a duplicate key within one module; keys compare without regard
 					// to case.

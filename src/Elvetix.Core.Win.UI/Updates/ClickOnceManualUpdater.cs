@@ -62,8 +62,7 @@ namespace Elvetix.Core.Win.UI.Updates
             {
                 // Shows bytes in MB to one decimal place, e.g. 5242880 of 10485760 bytes gives
                 // "5.0MB out of 10.0MB downloaded".
-                var text = string.Format("{0:0.0}MB out of {1:0.0}MB downloaded", e.BytesCompleted / 1024.0 / 1024.0, e.BytesTotal / 1024.0 / 1024.0);
-                _updateProgressForm.ProgressBarText = text;
+                _updateProgressForm.ProgressBarText = string.Format("{0:0.0}MB out of {1:0.0}MB downloaded", e.BytesCompleted / 1024.0 / 1024.0, e.BytesTotal / 1024.0 / 1024.0);
                 this.ProgressPercentage = e.ProgressPercentage;
                 _updateProgressForm.ProgressPercentage = e.ProgressPercentage;
             }
