@@ -83,7 +83,7 @@ namespace Elvetix.Core.Win.UI.Scheduler
                 cboDaysOfMonth.ValueList.ValueListItems.Add(i, i.ToString());
             }
             // Last is stored as -1 so it can sit in the same int list as days 1 to 31.
-            cboDaysOfMonth.ValueList.ValueListItems.Add(-1, "Last");
+            cboDaysOfMonth.ValueList.ValueListItems.Add(MonthlySchedule.ScheduleByDaysOfMonthParameters.LASTDAY, "Last");
 
             // Setting Checked raises CheckedChanged because the handler is already wired, but the
             // explicit call below also covers the case where no change event fires.
@@ -186,7 +186,7 @@ namespace Elvetix.Core.Win.UI.Scheduler
                 MonthlySchedule monthlySchedule = new MonthlySchedule();
 
                 //Get checked months.
-                MonthsOfYear months = 0;
+                MonthsOfYear months = MonthsOfYear.None;
                 foreach (ValueListItem valueListItem in cboMonths.CheckedItems)
                 {
                     // For example, January and March checked gives January | March.
