@@ -145,7 +145,7 @@ namespace Elvetix.Core.Win.UI.Controls
 			using (SolidBrush backBrush = new SolidBrush(this.BackColor))
 				_gx.FillRectangle(backBrush, 0, 0, width, height);
 
-            var logoToDarkenPercent = 0.4;
+            var logoOversizePercent = 0.4;
 
             // Shift the logo by 25%.
             var shiftLogoByPercent = 0.25;
@@ -154,7 +154,7 @@ namespace Elvetix.Core.Win.UI.Controls
             // The logo is 40% taller than the control and raised by a fifth of the height, so it
             // overflows top and bottom equally. For a height of 180 it is 252 tall and drawn at y
             // = -36.
-            var logoHeight = (int)((1.0 + logoToDarkenPercent) * height);
+            var logoHeight = (int)((1.0 + logoOversizePercent) * height);
             var logoWidth = (int)(Math.Round((double)(logo.Width / logo.Height) * logoHeight));
 			var colorMatrix = new System.Drawing.Imaging.ColorMatrix();
 			var imageAttr = new System.Drawing.Imaging.ImageAttributes();
@@ -164,7 +164,7 @@ namespace Elvetix.Core.Win.UI.Controls
 			imageAttr.SetColorMatrix(colorMatrix);
             _gx.DrawImage(logo,
 	            new Rectangle((int)(width * (1.0 + (shiftLogoByPercent / 2.0))) - logoWidth,
-		            (int)(-height * (logoToDarkenPercent / 2.0)),
+		            (int)(-height * (logoOversizePercent / 2.0)),
 		            logoHeight,
 		            logoWidth),
 	            0,

@@ -62,10 +62,10 @@ namespace Elvetix.Core.Win.UI.FontIcons {
 			// lookup returns the placeholder.
 			if(IsOtfFontSupported) {
 				iconInfo.Font = LoadFont(_pfc, fontModule.TtfFont);
-				foreach(IconValue set in fontModule.Icons) {
+				foreach(IconValue icon in fontModule.Icons) {
 					// Add throws on a duplicate key within one module; keys compare without regard
 					// to case.
-					iconInfo.Icons.Add(set.Key, set);
+					iconInfo.Icons.Add(icon.Key, icon);
 				}
 				_lsIconModules.Add(iconInfo);
 			}
