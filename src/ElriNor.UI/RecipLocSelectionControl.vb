@@ -998,7 +998,7 @@ Partial Public Class RecipLocSelectionControl
     Dim LRGrid As UltraGrid = DirectCast(sender, UltraGrid)
 
 
-    ' CR 3536 - Only display the context menu for the Recip grid if the right mouse button is pressed.
+    ' Only display the context menu for the Recip grid if the right mouse button is pressed.
     If (e.Button = MouseButtons.Right) Then
       ' Do not display the context menu for adding alerts etc on the Add New row
       Dim activeRow As UltraGridRow = UltraGridHelper.GetLastEnteredRow(LRGrid)

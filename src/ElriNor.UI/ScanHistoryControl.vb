@@ -62,7 +62,7 @@ Public Class ScanHistoryControl
             For Each row In HistoryAssetGrid.Rows
                 Dim record As AssetRecord = DirectCast(row.ListObject, AssetRecord)
                 ' Contains matches by the record type's Equals. The active row is chosen by
-                ' reference identity at 177.
+                ' reference identity below.
                 If submitedList.Contains(record) Then
                     row.Selected = True
                     If Object.ReferenceEquals(currentSelection, record) Then

@@ -166,7 +166,6 @@ Public Class ToDoControl
                     lBandColumn.Hidden = True
                 Else
                     lBandColumn.Hidden = False
-                    'for PAL-21
                     If String.Equals(lBandColumn.Key, "AssetID", StringComparison.OrdinalIgnoreCase) Then
                         lBandColumn.Style = Infragistics.Win.UltraWinGrid.ColumnStyle.URL
                     End If
@@ -230,7 +229,6 @@ Public Class ToDoControl
         End If
         Dim str As String
 
-        'AL-17190
         If Not AssetManifest.Current.ToDos.HasItems Then
             ' The link target is the localized caption itself. lblNoTodos_LinkClicked acts on it
             ' only when it equals "Search" or "Submit", ignoring case.
