@@ -233,10 +233,10 @@ Partial Public Class RecipLocSelectionControl
     End If
   End Sub
 
-  Private Sub AdvRelProcessor_SetFieldAction(obj As ActionType.SetDesktopFieldAction)
+  Private Sub AdvRelProcessor_SetFieldAction(action As ActionType.SetDesktopFieldAction)
     Dim gridColumnName As String = ""
 
-    Select Case obj.Field.Field
+    Select Case action.Field.Field
       Case Desktop.AdvRelsDesktopSetField_ID.RecipName
         gridColumnName = "FullName"
       Case Desktop.AdvRelsDesktopSetField_ID.RecipSpeedCode
@@ -245,7 +245,7 @@ Partial Public Class RecipLocSelectionControl
         gridColumnName = "EmailAddress"
       Case Desktop.AdvRelsDesktopSetField_ID.RecipVar
         ' RecipVar fields must carry a VarId. Value throws when it is empty.
-        gridColumnName = "RecipVar" & obj.Field.VarId.Value.ToString
+        gridColumnName = "RecipVar" & action.Field.VarId.Value.ToString
       Case Else
         Return
     End Select
@@ -256,22 +256,22 @@ Partial Public Class RecipLocSelectionControl
     If DirectCast(RecipLocGrid.Rows.FilterRow, UltraGridRow).Cells.Exists(gridColumnName) Then
       filterCell = CType(RecipLocGrid.Rows.FilterRow.Cells(gridColumnName), UltraGridFilterCell)
       Dim sVal As String = Nothing
-      If obj.TryTranslateValue(sVal) Then
+      If action.TryTranslateValue(sVal) Then
         filterCell.Value = sVal
         filterCell.ApplyFilters()
       End If
     End If
   End Sub
 
-  Private Sub AdvRelProcessor_FocusFieldAction(obj As ActionType.FocusDesktopFieldAction)
+  Private Sub AdvRelProcessor_FocusFieldAction(action As ActionType.FocusDesktopFieldAction)
     Dim gridColumnName As String = ""
-    Select Case obj.Field.Field
+    Select Case action.Field.Field
       Case ActionType.FocusDesktopFieldAction.FocusFields.RecipName
         gridColumnName = "FullName"
       Case ActionType.FocusDesktopFieldAction.FocusFields.RecipSpeedCode
         gridColumnName = "Dynamic"
       Case ActionType.FocusDesktopFieldAction.FocusFields.RecipVar
-        gridColumnName = "RecipVar" & obj.Field.VarId.ToString
+        gridColumnName = "RecipVar" & action.Field.VarId.ToString
     End Select
 
     ' We found the column name to filter
@@ -281,7 +281,7 @@ Partial Public Class RecipLocSelectionControl
       RecipLocGrid.PerformAction(UltraGridAction.EnterEditMode)
       ' The cell must be in edit mode before its text can be selected, so activation and entering
       ' edit mode come first.
-      AdvRelProcessor.SelectText(filterCell, obj.Selection)
+      AdvRelProcessor.SelectText(filterCell, action.Selection)
     End If
   End Sub
 

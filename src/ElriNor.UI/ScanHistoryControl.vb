@@ -220,8 +220,8 @@ Public Class ScanHistoryControl
 
 
         Try
-            Dim itemVars As IntraVarDescriptionCollection = ZenneRixData.GetHistoryVars()
-            For Each var As IntraVarDescription In itemVars
+            Dim historyVars As IntraVarDescriptionCollection = ZenneRixData.GetHistoryVars()
+            For Each var As IntraVarDescription In historyVars
                 If var.Enabled Then
                     If band.Columns.Exists(var.VarName) = False Then
                         column = band.Columns.Add(var.VarName)

@@ -215,7 +215,7 @@ Public Class SearchDialog2
     Private Sub progressControl_Cancel(sender As Object, e As EventArgs)
         Try
             Me.CancelSearch()
-        Catch ex2 As Exception
+        Catch ex As Exception
         End Try
     End Sub
 
@@ -326,7 +326,7 @@ Public Class SearchDialog2
         If Me.searchThread IsNot Nothing Then
             Try
                 Core.ZenneRixData.CancelSearch(Me._searchId)
-            Catch ex2 As Exception
+            Catch ex As Exception
             End Try
 
             Try

@@ -146,11 +146,11 @@ Public Class SearchOptionsControl
     End Property
 
     Private Function BuildSearchOptionsObject() As SearchOptions
-        Dim criteria = New SearchOptions()
-        criteria.AssetSearchType = DirectCast(Me.cboAssetSearchType.Value, AssetSearchType)
+        Dim options = New SearchOptions()
+        options.AssetSearchType = DirectCast(Me.cboAssetSearchType.Value, AssetSearchType)
         ' The designer limits this editor to 0 through 100000.
-        criteria.MaxNumReturnRecords = Convert.ToInt32(Me.neMaxNumberRecords.Value)
-        Return criteria
+        options.MaxNumReturnRecords = Convert.ToInt32(Me.neMaxNumberRecords.Value)
+        Return options
     End Function
 
     Private Sub btnSelectSavedSearch_DroppingDown(sender As Object, e As CancelEventArgs) Handles btnSelectSavedSearch.DroppingDown

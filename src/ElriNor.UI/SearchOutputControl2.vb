@@ -271,7 +271,7 @@ Public Class SearchOutputControl2
     ''' <param name="outputFields">The output fields to move</param>
     ''' <returns>Always False</returns>
     Private Function AssignOutputFields(ParamArray outputFields() As SearchOutputField) As Boolean
-        Dim ds = DirectCast(gridOutputFields.DataSource, DataTable)
+        Dim outputTable = DirectCast(gridOutputFields.DataSource, DataTable)
 
         ' Clearing first means only the fields moved by this call end up selected in the output
         ' list.
@@ -291,7 +291,7 @@ Public Class SearchOutputControl2
                     ' The row stays in the table in the Deleted state, and its dictionary entry is
                     ' kept so it can be restored later.
                     dr.Delete()
-                    Dim drNew As DataRow = ds.Rows.Add(name, f)
+                    Dim drNew As DataRow = outputTable.Rows.Add(name, f)
                     _hshOutputFields.Add(f, drNew)
 
                     ' The new DataRow's grid row is looked up so that the fields just added are
@@ -328,7 +328,7 @@ Public Class SearchOutputControl2
     ''' </summary>
     ''' <param name="outputFields">The output fields to remove</param>
     Private Sub RemoveOutputFields(ParamArray outputFields() As SearchOutputField)
-        Dim ds = DirectCast(gridOutputFields.DataSource, DataTable)
+        Dim outputTable = DirectCast(gridOutputFields.DataSource, DataTable)
         ' Only the rows restored by this call end up selected in the available list.
         ClearGridSelections(gridAvailableFields)
 
@@ -357,7 +357,7 @@ Public Class SearchOutputControl2
 
         ' Commits the output-side deletions so that removed rows are gone from the table and not
         ' just marked.
-        ds.AcceptChanges()
+        outputTable.AcceptChanges()
 
         ' The restored rows stay selected on the available side, while the output list is left
         ' with no selection.

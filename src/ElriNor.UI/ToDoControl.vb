@@ -227,20 +227,20 @@ Public Class ToDoControl
             lblNoTodos.Anchor = AnchorStyles.Left Or AnchorStyles.Top Or AnchorStyles.Right Or AnchorStyles.Bottom
             lblNoTodos.Hide()
         End If
-        Dim str As String
+        Dim linkMarkup As String
 
         If Not AssetManifest.Current.ToDos.HasItems Then
             ' The link target is the localized caption itself. lblNoTodos_LinkClicked acts on it
             ' only when it equals "Search" or "Submit", ignoring case.
-            str = String.Format("<a href=""{0}"">{0}</a>", Intra.Resources.Core.ResourceValuesContext.Instance.GetString("search"))
-            lblNoTodos.Value = Intra.Resources.Core.ResourceValuesContext.Instance.GetString("todo_please_enter_id", ZenneRixData.GetClientSettings.ToDo.ScreenName, str)
+            linkMarkup = String.Format("<a href=""{0}"">{0}</a>", Intra.Resources.Core.ResourceValuesContext.Instance.GetString("search"))
+            lblNoTodos.Value = Intra.Resources.Core.ResourceValuesContext.Instance.GetString("todo_please_enter_id", ZenneRixData.GetClientSettings.ToDo.ScreenName, linkMarkup)
             Status = Intra.Resources.Core.ResourceValuesContext.Instance.GetString("waiting_for_input") & "..."
             lblNoTodos.Show()
             ResizeNoToDosView()
 
         ElseIf AssetManifest.Current.ToDos.AreAllItemsProcessed Then
-            str = String.Format("<a href=""{0}"">{0}</a>", Intra.Resources.Core.ResourceValuesContext.Instance.GetString("submit"))
-            lblNoTodos.Value = Intra.Resources.Core.ResourceValuesContext.Instance.GetString("todo_all_items_processed") & str
+            linkMarkup = String.Format("<a href=""{0}"">{0}</a>", Intra.Resources.Core.ResourceValuesContext.Instance.GetString("submit"))
+            lblNoTodos.Value = Intra.Resources.Core.ResourceValuesContext.Instance.GetString("todo_all_items_processed") & linkMarkup
             Status = Intra.Resources.Core.ResourceValuesContext.Instance.GetString("submit_the_manifest")
             lblNoTodos.Show()
             ResizeNoToDosView()
@@ -456,9 +456,9 @@ Public Class ToDoControl
 
 
     Private Sub UltraToolbarsManager1_ToolClick(sender As Object, e As ToolClickEventArgs) Handles UltraToolbarsManager1.ToolClick
-        Dim tool As String = e.Tool.Key
+        Dim toolKey As String = e.Tool.Key
 
-        Select Case tool
+        Select Case toolKey
             Case printGridTool.Key
                 PrintToDoGrid()
             Case addItemToManifest.Key
