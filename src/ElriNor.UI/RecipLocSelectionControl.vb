@@ -447,8 +447,7 @@ Partial Public Class RecipLocSelectionControl
         ' pass only the EmpID.
         If activeRow.IsDataRow AndAlso IsCustomViewSelected Then
           Dim currentRecipRow As DataRow = DirectCast(RecipLocGrid.ActiveRow.ListObject, DataRowView).Row
-          Dim recRecord As New RecipientRecord(currentRecipRow)
-          AssetManifest.Current.CustomRecipient = recRecord
+          AssetManifest.Current.CustomRecipient = New RecipientRecord(currentRecipRow)
         End If
       End If
     End If
@@ -721,8 +720,7 @@ Partial Public Class RecipLocSelectionControl
       Dim nConfigurationSet As Int32 = ZenneRixData.GetClientSettings.Main.RecipientCustomViewConfigurationSet.Value
       Dim ds As DataSet = IntraDesktopServiceProxy.Instance.Service.GetCustomRepientViewData(nConfigurationSet, cvParams)
       ' Only the first table of the result is shown.
-      Dim dv As New DataView(ds.Tables(0))
-      RecipLocGrid.DataSource = dv
+      RecipLocGrid.DataSource = New DataView(ds.Tables(0))
     Catch ex As Exception
       MessageBoxHelper.ShowErrorMessage(Me, "An error occurred while loading custom recipient view data.", ex)
     End Try
@@ -1104,8 +1102,7 @@ Partial Public Class RecipLocSelectionControl
         If (RecipLocGrid.ActiveRow IsNot Nothing) Then
           Dim ds As DataSet = Nothing
           Dim searchCriteria As New GeneralSearchCriteria()
-          Dim ownerId As String = Convert.ToString(RecipLocGrid.ActiveRow.GetCellValue("EmpID"))
-          searchCriteria.OwnerId = ownerId
+          searchCriteria.OwnerId = Convert.ToString(RecipLocGrid.ActiveRow.GetCellValue("EmpID"))
 
           Dim searchDescriptor As String = Nothing
           Select Case sKey
@@ -1279,8 +1276,7 @@ Partial Public Class RecipLocSelectionControl
   End Sub
 
   Private Sub SelectDefaultTab()
-    Dim sDefaultTab As String = ZenneRixData.GetClientSettings.Main.RecipientViewDefault
-    SelectedRecipView = sDefaultTab
+    SelectedRecipView = ZenneRixData.GetClientSettings.Main.RecipientViewDefault
   End Sub
 
   Private Sub SelectTab(key As String)

@@ -355,8 +355,7 @@ Public Class RecipientLocationSelectorControl
                 ' Saving first and reloading after the query keeps the user's columns, sort order
                 ' and filter row text.
                 ugRecipLoc.DisplayLayout.Save(ms, PropertyCategories.Bands Or PropertyCategories.SortedColumns Or PropertyCategories.ColumnFilters)
-                Dim filters As RecipientFilterClause() = DynamicRecipientLoader.BuildRecipientFilter(ugRecipLoc)
-                Dim filterList As List(Of RecipientFilterClause) = New List(Of RecipientFilterClause)(filters)
+                Dim filterList As List(Of RecipientFilterClause) = New List(Of RecipientFilterClause)(DynamicRecipientLoader.BuildRecipientFilter(ugRecipLoc))
                 If addFilters IsNot Nothing AndAlso addFilters.Length > 0 Then
                     filterList.AddRange(addFilters)
                 End If

@@ -28,10 +28,9 @@ Public Class ReportSelector
         Icon = IconEx.FromImage(Win.UI.SharedResourceHelper.ReportsButton_Small)
         ' Add any initialization after the InitializeComponent() call.
 
-        Dim ds As DataSet = ZenneRixData.GetReportNames()
         ' Binding the data raises InitializeLayout and InitializeRow. Both expect table 0 to have
         ' ReportName, ReportDescription and ReportArea columns.
-        ReportGrid.DataSource = ds
+        ReportGrid.DataSource = ZenneRixData.GetReportNames()
 
         InitResourceStrings()
     End Sub

@@ -161,8 +161,7 @@ Public Class SearchOptionsControl
         ' the tool list would grow on every open.
         Dim tEnumerator = savedSearchPopupMenuTool.Tools.GetEnumerator()
         While tEnumerator.MoveNext()
-            Dim tool = tEnumerator.Current
-            Me.UltraToolbarsManager1.Tools.Remove(tool)
+            Me.UltraToolbarsManager1.Tools.Remove(tEnumerator.Current)
         End While
         savedSearchPopupMenuTool.Tools.Clear()
         For Each savedSearch In savedSearches

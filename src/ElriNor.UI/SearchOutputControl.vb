@@ -54,14 +54,11 @@ Public Class SearchOutputControl
             End If
         Next
 
-        Dim varDescsIVAR As IntraVarDescriptionCollection = ZenneRixData.GetItemVars()
-        InitIntraVarControls(Me.ItemVarGroupBox, varDescsIVAR, SearchOutputFields.CustomIVar)
+        InitIntraVarControls(Me.ItemVarGroupBox, ZenneRixData.GetItemVars(), SearchOutputFields.CustomIVar)
 
-        Dim varDescsHVAR As IntraVarDescriptionCollection = ZenneRixData.GetHistoryVars()
-        InitIntraVarControls(Me.HistoryVarGroupBox, varDescsHVAR, SearchOutputFields.CustomHVar)
+        InitIntraVarControls(Me.HistoryVarGroupBox, ZenneRixData.GetHistoryVars(), SearchOutputFields.CustomHVar)
 
-        Dim varDescsRVAR As IntraVarDescriptionCollection = ZenneRixData.GetRecipVars()
-        InitIntraVarControls(Me.RecipientLocationGroupBox, varDescsRVAR, SearchOutputFields.CustomAVar)
+        InitIntraVarControls(Me.RecipientLocationGroupBox, ZenneRixData.GetRecipVars(), SearchOutputFields.CustomAVar)
 
         ' Must come last, because defaults that name a var box can only be ticked once that box is
         ' in the dictionary.

@@ -587,8 +587,7 @@ Public Class SearchOutputControl2
             If lDefaults IsNot Nothing AndAlso lDefaults.Length > 0 Then
                 Dim defaultOutputsList = New List(Of SearchOutputField)(lDefaults.Length)
                 For Each sFld In lDefaults
-                    Dim f As SearchOutputField = New SearchOutputField(sFld)
-                    defaultOutputsList.Add(f)
+                    defaultOutputsList.Add(New SearchOutputField(sFld))
                 Next
                 Return defaultOutputsList.ToArray()
             End If

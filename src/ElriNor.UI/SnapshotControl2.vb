@@ -501,8 +501,7 @@ Public Class SnapshotControl2
     End Sub
 
     Public Sub ShowAddAsAttachmentDialog()
-        Dim attachOption As ValueAssignmentOptions = ApplyToAssetsDialog.PromptUser()
-        AddFile(attachOption)
+        AddFile(ApplyToAssetsDialog.PromptUser())
     End Sub
 
 
@@ -557,8 +556,7 @@ Public Class SnapshotControl2
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
             Dim files() As String = CType(e.Data.GetData(DataFormats.FileDrop), String())
 
-            Dim imgfile As String = GetFirstImageFile(files)
-            SelectExistingImageFile(imgfile)
+            SelectExistingImageFile(GetFirstImageFile(files))
         End If
     End Sub
 

@@ -497,8 +497,7 @@ Public Class SnapshotControlAviCap
    Sub ShowAddAsAttachmentDialog()
       ' The option chosen in the dialog is passed straight to AddFile, which does nothing if there
       ' is no current photo.
-      Dim attachmentOption As ValueAssignmentOptions = ApplyToAssetsDialog.PromptUser()
-      AddFile(attachmentOption)
+      AddFile(ApplyToAssetsDialog.PromptUser())
    End Sub
 
    Private Function IsImageFile(filename As String) As Boolean
@@ -554,8 +553,7 @@ Public Class SnapshotControlAviCap
       If e.Data.GetDataPresent(DataFormats.FileDrop) Then
          Dim files() As String = CType(e.Data.GetData(DataFormats.FileDrop), String())
 
-         Dim fileToImport As String = GetFirstImageFile(files)
-         SelectExistingImageFile(fileToImport)
+         SelectExistingImageFile(GetFirstImageFile(files))
       End If
    End Sub
 End Class
