@@ -207,7 +207,7 @@ Partial Public Class RecipLocSelectionControl
 
       ' -1 means the current operator is kept. Other values are cast by number, so they apply only
       ' when FilterComparisionOperator defines that number.
-      If (Not act.FilterComparisonType = ActionType.GridFilterType.Default) AndAlso (System.Enum.IsDefined(GetType(FilterComparisionOperator), Convert.ToInt32(CType(act.FilterComparisonType, Integer)))) Then
+      If (Not act.FilterComparisonType = ActionType.GridFilterType.Default) AndAlso (System.Enum.IsDefined(GetType(FilterComparisionOperator), CType(act.FilterComparisonType, Integer))) Then
         Dim cfgFilterComparisonType As Infragistics.Win.UltraWinGrid.FilterComparisionOperator = CType(Convert.ToInt32(act.FilterComparisonType), Infragistics.Win.UltraWinGrid.FilterComparisionOperator)
         CType(RecipLocGrid.Rows.FilterRow.Cells(gridColumnName), UltraGridFilterCell).FilterOperator = cfgFilterComparisonType
       End If

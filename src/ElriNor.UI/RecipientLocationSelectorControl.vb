@@ -515,7 +515,7 @@ Public Class RecipientLocationSelectorControl
                     LabelPrinter.NumCopies = 1
                     LabelPrinter.LoadLabel(dialog.LabelID.Value)
                     For Each row As UltraGridRow In selectedRows
-                        LabelPrinter.PrintLabel(DirectCast(LabelPrinter.GetRecipientLabelValues(New Elvetix.Contracts.Data.Recipient.RecipientRecord(DirectCast(row.ListObject, DataRowView).Row)), Dictionary(Of LabelField, Object)))
+                        LabelPrinter.PrintLabel(LabelPrinter.GetRecipientLabelValues(New Elvetix.Contracts.Data.Recipient.RecipientRecord(DirectCast(row.ListObject, DataRowView).Row)))
                     Next
                 End If
             End Using
