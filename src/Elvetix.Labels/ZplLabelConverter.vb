@@ -264,7 +264,7 @@ Public Module ZplLabelConverter
 						direction = "R"
 					End If
 				Else
-					If endPointInDots.Y < startPointInDots.Y Then
+					If startPointInDots.Y < endPointInDots.Y Then
 						direction = "R"
 					Else
 						direction = "L"
@@ -287,6 +287,9 @@ Public Module ZplLabelConverter
 				sb.Append(",")
 				sb.Append(ConverterHelper.SizeToDots(Convert.ToInt32(graphic.Width), dpi))
 				' width in dots. 1 pixel is 8 dot. 1 pixel is minimum
+				sb.Append(",")
+				' Line colour B (black), then the direction: ^GD takes w,h,t,c,o.
+				sb.Append("B")
 				sb.Append(",")
 				sb.Append(direction)
 				sb.AppendLine("^FS")

@@ -76,6 +76,18 @@ Namespace Labels
         End Sub
 
         <Fact>
+        Public Sub ZplDiagonalLineDrawnRightToLeftKeepsItsSlope()
+            Dim builder As New ElvetixLabelBuilder(400, 200)
+            ' Both drawn from the right end: the first rises to the right (/), the second falls (\).
+            builder.CustGraphics.Add(New DrawInfo(EntryType.Line, 200, 10, 10, 100, 1, "Black"))
+            builder.CustGraphics.Add(New DrawInfo(EntryType.Line, 200, 100, 10, 10, 1, "Black"))
+
+            Dim zpl = ZplLabelConverter.Create(builder.Label, 203, New Dictionary(Of LabelField, Object), Nothing)
+
+            Assert.Contains("^FO20,20^GD386,183,2,B,R^FS" & Environment.NewLine & "^FO20,20^GD386,183,2,B,L^FS", zpl)
+        End Sub
+
+        <Fact>
         Public Sub TemplateFieldIsFilledFromTheItemsValues()
             Dim asset As New AssetRecord With {.AssetID = "TRK-0042", .DestinationID = "EMP-1002"}
             asset.ItemVars.Add(3, "Fragile")
