@@ -19,7 +19,7 @@ namespace Elvetix.Core.Templates
        
         /// <summary>
         /// Matchers are rebuilt on each Lex call; whitespace tokens are dropped and the loop ends
-        /// at EOF or when no matcher fits.
+        /// at EOF.
         /// </summary>
         public IEnumerable<Token> Lex()
         {
@@ -46,8 +46,15 @@ namespace Elvetix.Core.Templates
             }
 
             // The first matcher in list order that yields a token wins, so list order sets
-            // precedence.
-            return (from c in (from match in Matchers select new { match, token = match.IsMatch(this.Tokenizer) }) where c.token != null select c.token).FirstOrDefault();            
+            // precedence. A character that no matcher fits, such as '}' or plain text, becomes a
+            // one-character Literal token, so the rest of the source is still lexed.
+            var token = (from c in (from match in Matchers select new { match, token = match.IsMatch(this.Tokenizer) }) where c.token != null select c.token).FirstOrDefault();
+            if (token == null)
+            {
+                token = new Token(TokenType.Literal, this.Tokenizer.Current);
+                this.Tokenizer.Consume();
+            }
+            return token;
         }
         
 
@@ -58,6 +65,7 @@ namespace Elvetix.Core.Templates
 
             var matchHelperStart = new MatchKeyword(TokenType.LBracket, "{");
 
+            matchers.Add(new MatchWhitespace());
             matchers.Add(new MatchString(("\"")));
             matchers.Add(new MatchString(("'")));
             

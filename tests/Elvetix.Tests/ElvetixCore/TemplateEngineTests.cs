@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
 using Elvetix.Core.Templates;
 using Xunit;
 
@@ -22,6 +23,14 @@ namespace Elvetix.Tests.ElvetixCore
             Assert.Equal("Hello Ann: box letter (VIP)", engine.Execute(data));
             // Without data the loop's list is unresolved: an error, as for a plain {{name}}.
             Assert.Throws<Exception>(() => new TemplateEngine("{{#each items}} {{label}}{{/each}}").Execute(null));
+        }
+
+        [Fact]
+        public void LexerReadsPastSpacesBracesAndText()
+        {
+            var tokens = new TemplateLexer("{ 12 }x").Lex().Select(t => t.ToString());
+
+            Assert.Equal(new[] { "LBracket: {", "Int: 12", "Literal: }", "Literal: x" }, tokens);
         }
     }
 }
