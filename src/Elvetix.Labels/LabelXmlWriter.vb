@@ -43,8 +43,11 @@ Public Class LabelXmlWriter
 			Throw New ArgumentNullException("lbl")
 		End If
 
-		' Attributes go onto the element the caller has already opened. An XmlWriter with no
-		' open start element throws here.
+		' Attributes go onto the element the caller has already opened. A writer with nothing
+		' written yet, as the filename, stream and text writer forms create, gets its own label
+		' element, closed and flushed at the end.
+		Dim ownElement As Boolean = _xw.WriteState = WriteState.Start
+		If ownElement Then _xw.WriteStartElement("label")
 		Me.WriteLabelProperties(lbl)
 
 		Me.WriteComponents(lbl.Components)
@@ -52,6 +55,10 @@ Public Class LabelXmlWriter
 		Me.WriteGraphics(lbl.CustGraphics)
 
 		Me.WritePreviewImage(lbl.PreviewImage)
+		If ownElement Then
+			_xw.WriteEndElement()
+			_xw.Flush()
+		End If
 	End Sub
 
 	Private Sub WriteLabelProperties(ByVal label As ElvetixLabel)

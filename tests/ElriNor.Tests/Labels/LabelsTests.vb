@@ -88,6 +88,18 @@ Namespace Labels
         End Sub
 
         <Fact>
+        Public Sub LabelXmlWriterOnAStreamWritesALabelElementThatReadsBack()
+            Using ms As New MemoryStream()
+                Call New LabelXmlWriter(ms).Write(BuildLabel().Label)
+
+                Dim root = XElement.Load(New MemoryStream(ms.ToArray()))
+                Assert.Equal("400", root.@width)
+                Assert.Equal("200", root.@height)
+                Assert.Equal({"text", "barcode"}, root.Elements().Select(Function(e) e.Name.LocalName))
+            End Using
+        End Sub
+
+        <Fact>
         Public Sub TemplateFieldIsFilledFromTheItemsValues()
             Dim asset As New AssetRecord With {.AssetID = "TRK-0042", .DestinationID = "EMP-1002"}
             asset.ItemVars.Add(3, "Fragile")
