@@ -236,6 +236,10 @@ namespace Elvetix.Core.Vars
             string c = Field.ToString();
             if (VarId != null)
             {
+                // A name or number ending in a digit would run into the var id, so the numeric
+                // key with its separator is written instead, which Parse reads back.
+                if (char.IsDigit(c[c.Length - 1]))
+                    c = Convert.ToInt32(Field).ToString() + SeparatorChar;
                 c += VarId.Value.ToString();
             }
             return c;
