@@ -129,8 +129,6 @@ namespace Elvetix.Core.Notifications
             if (string.IsNullOrEmpty(item.Region))
                 throw new ArgumentException("The Cellular Carriers Region cannot be null");
 
-            _lsCarriers.Add(item);
-
             // make sure we have the index for this region
             if (!_hshCarrierByKey.ContainsKey(item.Region))
                 _hshCarrierByKey.Add(item.Region, new Dictionary<string, CellularCarrier>(StringComparer.OrdinalIgnoreCase));
@@ -140,6 +138,7 @@ namespace Elvetix.Core.Notifications
                 throw new ArgumentException(string.Format("The cellular carrier with key '{0}' already exists.", item.Key));
 
             _hshCarrierByKey[item.Region].Add(item.Key, item);
+            _lsCarriers.Add(item);
         }
 
         /// <summary>
