@@ -51,5 +51,13 @@ namespace Elvetix.Tests.ElvetixCore
             comparison.ComparisonType = ConditionComparisonType.LessThan;
             Assert.True(comparison.Evaluate(new ConditionEvaluationContext(setField)));
         }
+
+        [Fact]
+        public void IsEmptyConditionTestsTheLeftValue()
+        {
+            var context = new ConditionEvaluationContext(new AdvRelActionList(null) { new SetDesktopFieldAction() }[0]);
+            Assert.True(new ComparisonCondition("", ConditionComparisonType.IsEmpty, null).Evaluate(context));
+            Assert.False(new ComparisonCondition("ABC", ConditionComparisonType.IsEmpty, null).Evaluate(context));
+        }
     }
 }

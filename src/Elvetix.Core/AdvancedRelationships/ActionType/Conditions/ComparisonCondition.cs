@@ -111,6 +111,9 @@ namespace Elvetix.Core.AdvancedRelationships.ActionType.Conditions
                     }
                     bResult = String.Compare(left, right) <= 0;
                     break;
+                case ConditionComparisonType.IsEmpty:
+                    bResult = left.Length == 0;
+                    break;
                 default:
                     throw new NotImplementedException("Condition Comparison Type: " + this.ComparisonType.ToString() + " not supported.");
             }
