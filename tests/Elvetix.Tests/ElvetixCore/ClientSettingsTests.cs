@@ -1,4 +1,6 @@
 using System.Data;
+using System.IO;
+using Elvetix.Core.Configuration.Descriptions;
 using Elvetix.Core.Configuration.Settings;
 using Xunit;
 
@@ -34,6 +36,13 @@ namespace Elvetix.Tests.ElvetixCore
 
             Assert.Equal("changed", dt.Select("Client_Setting = 'Sort.DefaultValue.ItemVar' AND Setting_VarId = 1")[0]["Client_Value"]);
             Assert.Equal("second", dt.Select("Client_Setting = 'Sort.DefaultValue.ItemVar' AND Setting_VarId = 2")[0]["Client_Value"]);
+        }
+
+        [Fact]
+        public void BooleanSettingWithoutADefaultHasNoDefaultValue()
+        {
+            var map = new SettingDescriptionsMap(new StringReader("<clientSettings><setting key='Main.Beep' type='Boolean'/></clientSettings>"));
+            Assert.Null(map["Main.Beep"].GetDefaultValue());
         }
     }
 }

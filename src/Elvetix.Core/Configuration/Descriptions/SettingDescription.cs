@@ -219,9 +219,9 @@ namespace Elvetix.Core.Configuration.Descriptions
 
 
         /// <summary>
-        /// Unlike ConvertValue, this returns null for an empty Int32 or Recipient value whether or
-        /// not the setting is nullable, and Boolean uses Convert.ToBoolean, which accepts only
-        /// "True" or "False".
+        /// Unlike ConvertValue, this returns null for an empty Int32, Recipient or Boolean value
+        /// whether or not the setting is nullable, and Boolean otherwise uses Convert.ToBoolean,
+        /// which accepts only "True" or "False".
         /// </summary>
         public static object ConvertToSettingValue(SettingDescription setting, string value)
         {
@@ -237,6 +237,7 @@ namespace Elvetix.Core.Configuration.Descriptions
                     return value;
 
                 case SettingValueType.Boolean:
+                    if (string.IsNullOrEmpty(value)) { return null; }
                     return Convert.ToBoolean(value);
 
                 default:
