@@ -438,13 +438,15 @@ namespace Elvetix.Core.ProcessAutomation
                 var jo = (JObject)t;
                 var type = AutomationHelper.GetAction((string)jo.Property(".type").Value);
                 // A condition is built by hand so its branches fill the instance's own TruePart
-                // and FalsePart, which keep it as Owner. Only Id, Condition and the branches are
-                // read.
+                // and FalsePart, which keep it as Owner. Only Id, Comment, Condition and the
+                // branches are read.
                 if (typeof(ActionCondition).IsAssignableFrom(type))
                 {
                     var action = (ActionCondition)Activator.CreateInstance(type);
                     if (jo.Property("Id") != null)
                         action.Id = (string)jo.Property("Id").Value;
+                    if (jo.Property("Comment") != null)
+                        action.Comment = (string)jo.Property("Comment").Value;
                     var conditionToken = jo.Property("Condition").Value;
                     action.Condition = ReadCondition(conditionToken);
 
