@@ -299,6 +299,7 @@ namespace Elvetix.Core.Templates {
 				} else if (token.Command.Equals(HELPER_LOG)) {
 					var logConstruct = new LogConstruct();
 					this.ParseValueConstruct(logConstruct, token.Parameters, token.StartIndex);
+					current.Children.Add(logConstruct);
 
 				} else {
 					// Handle any variable substitutions and helper calls.

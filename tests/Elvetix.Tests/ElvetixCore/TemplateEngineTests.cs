@@ -32,5 +32,14 @@ namespace Elvetix.Tests.ElvetixCore
 
             Assert.Equal(new[] { "LBracket: {", "Int: 12", "Literal: }", "Literal: x" }, tokens);
         }
+
+        [Fact]
+        public void LogCommandWritesToTheEngineLogger()
+        {
+            var engine = new TemplateEngine("{{log \"checked\"}}done");
+
+            Assert.Equal("done", engine.Execute(null));
+            Assert.Equal("checked", engine.Settings.Logger.ToString());
+        }
     }
 }
