@@ -1395,7 +1395,7 @@ Partial Public Class AssetDetailsControl
                         editor.FormatString = System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern
                         cellValue.EditorComponent = editor
                     Case Elvetix.Core.Vars.ElvetixVarValueType.Numeric
-                        cellValue.Style = ColumnStyle.DateTime
+                        cellValue.Style = ColumnStyle.Integer
                     Case Elvetix.Core.Vars.ElvetixVarValueType.Link
                         cellValue.Style = ColumnStyle.ImageWithShadow
                     Case Else 'case string
