@@ -287,9 +287,9 @@ Partial Public Class AssetDetailsControl
             ' values as UTC, so 14:00 shows as 09:00 on a machine at UTC-5.
             record.ScanDate = record.ScanDate.Value.ToLocalTime()
         Next
-        ' The service's order decides which record counts as current. When History is empty this
-        ' is Nothing.
-        _currentAsset = _asset.History?.FirstOrDefault()
+        ' The service's order decides which record counts as current. When History is empty an
+        ' empty record stands in, so the tabs show blank fields.
+        _currentAsset = If(_asset.History?.FirstOrDefault(), New AssetHistoryDetailsDto With {.HistoryVars = New Dictionary(Of Integer, Object)})
 
         InitializeItems()
     End Sub
