@@ -231,7 +231,7 @@ Public Class ToDoControl
 
         If Not AssetManifest.Current.ToDos.HasItems Then
             ' The link target is the localized caption itself. lblNoTodos_LinkClicked acts on it
-            ' only when it equals "Search" or "Submit", ignoring case.
+            ' only when it equals the localized "search" or "submit" caption, ignoring case.
             linkMarkup = String.Format("<a href=""{0}"">{0}</a>", Intra.Resources.Core.ResourceValuesContext.Instance.GetString("search"))
             lblNoTodos.Value = Intra.Resources.Core.ResourceValuesContext.Instance.GetString("todo_please_enter_id", ZenneRixData.GetClientSettings.ToDo.ScreenName, linkMarkup)
             Status = Intra.Resources.Core.ResourceValuesContext.Instance.GetString("waiting_for_input") & "..."
@@ -260,10 +260,10 @@ Public Class ToDoControl
     Dim _bIgnoreToDoLabelClick As Boolean = False
     Private Sub lblNoTodos_LinkClicked(sender As Object, e As Infragistics.Win.FormattedLinkLabel.LinkClickedEventArgs)
         _bIgnoreToDoLabelClick = True
-        If String.Equals(e.LinkRef, "Search", StringComparison.OrdinalIgnoreCase) Then
+        If String.Equals(e.LinkRef, Intra.Resources.Core.ResourceValuesContext.Instance.GetString("search"), StringComparison.OrdinalIgnoreCase) Then
             IntraRuntimeHelper.ShowSearchDialog(Me)
 
-        ElseIf String.Equals(e.LinkRef, "Submit", StringComparison.OrdinalIgnoreCase) Then
+        ElseIf String.Equals(e.LinkRef, Intra.Resources.Core.ResourceValuesContext.Instance.GetString("submit"), StringComparison.OrdinalIgnoreCase) Then
             AssetManifest.Current.Submit()
 
         End If

@@ -76,6 +76,41 @@ Namespace Search
             End Using
         End Sub
 
+        ''' <summary>The English strings, with "search" in another language.</summary>
+        Private Class OtherLanguageStrings
+            Inherits Resources.ResourceManager
+            Public Sub New()
+                MyBase.New("Elvetix.Core.Win.UI.Resources.RTemplate", GetType(Elvetix.DesktopClient.Resources.RTemplate).Assembly)
+            End Sub
+            Public Overrides Function GetString(name As String, culture As Globalization.CultureInfo) As String
+                Return If(name = "search", "Suchen", MyBase.GetString(name, culture))
+            End Function
+        End Class
+
+        ' The To-Do pane's Search link, shown while there are no to-dos, opens the search dialog in another language too.
+        <Fact>
+        Public Sub ToDoSearchLink_InAnotherLanguage_OpensTheSearchDialog()
+            Using session As New UI.StandinSession()
+                session.LogIn()
+                Dim english = Elvetix.Resources.Core.ResourceValuesContext.Instance
+                Elvetix.Resources.Core.ResourceValuesContext.Instance = New Elvetix.Resources.Core.ResourceValuesContext(New OtherLanguageStrings(), Globalization.CultureInfo.InvariantCulture)
+                Try
+                    Using form As New Form()
+                        Dim todo As New ToDoControl()
+                        form.Controls.Add(todo)
+                        form.Show()
+                        Dim link = todo.Controls.OfType(Of Infragistics.Win.FormattedLinkLabel.UltraFormattedLinkLabel)().Single()
+                        GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(link, {New LinkLabelLinkClickedEventArgs(link.Links(0))})
+                        Dim search = Application.OpenForms.OfType(Of SearchDialog2)().SingleOrDefault()
+                        Assert.NotNull(search)
+                        search.Close()
+                    End Using
+                Finally
+                    Elvetix.Resources.Core.ResourceValuesContext.Instance = english
+                End Try
+            End Using
+        End Sub
+
         <Fact>
         Public Sub SavedSearch_ComesBackFromGetSavedSearches_AndRuns()
             Using session As New UI.StandinSession()
