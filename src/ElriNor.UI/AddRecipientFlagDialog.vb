@@ -234,6 +234,8 @@ Partial Public Class AddRecipientFlagDialog
 
             Dim searchButton As New Infragistics.Win.UltraWinEditors.EditorButton("search")
             searchButton.Appearance.Image = SharedResourceHelper.Search_Dark_HighContrast_13x13
+            ' As the combo is read-only, the search is offered only where the recipient may change.
+            searchButton.Visible = Me.CanEditRecipient
             textbox.ButtonsRight.Add(searchButton)
 
             AddHandler searchButton.Click, Sub(sender2, e2)

@@ -47,5 +47,18 @@ Namespace Alerts
                     Assert.Same(alert, AssetManifest.Current.Flags.Single())
                 End Sub)
         End Sub
+
+        ' With recipients loaded lazily, the dialog offers no recipient search where the recipient may not change.
+        <Fact>
+        Public Sub LazyLoadedRecipientBox_OffersNoSearch_WhereTheRecipientMayNotChange()
+            Using session As New UI.StandinSession()
+                session.LogIn()
+                Using dlg As New Global.ElriNor.UI.AddRecipientFlagDialog With {.CanEditRecipient = False, .LazyLoadRecips = True}
+                    dlg.Show()
+                    Dim box = dlg.Controls.Find("layoutMain", True).Single().Controls.OfType(Of Infragistics.Win.UltraWinEditors.UltraTextEditor)().Single(Function(t) t.ButtonsRight.Count > 0)
+                    Assert.False(box.ButtonsRight("search").Visible)
+                End Using
+            End Using
+        End Sub
     End Class
 End Namespace
