@@ -382,8 +382,10 @@ namespace Elvetix.Core.Scheduler
         protected override DateTimeOffset? GetNextOccurrenceInternal(DateTimeOffset baseTime, DateTimeOffset endTime, bool bIsRecursive)
         {
             bool bNeedToParseNextMonth = false;
-            // No months or unusable parameters means the schedule never occurs.
-            if (_lsMonths == null || _lsMonths.Count == 0 || Parameters == null || !Parameters.IsValid)
+            // No months or unusable parameters means the schedule never occurs; so does a day list
+            // that none of the months holds even at its longest (2000 is a leap year).
+            if (_lsMonths == null || _lsMonths.Count == 0 || Parameters == null || !Parameters.IsValid
+                || !_lsMonths.Any(m => Parameters.GetValidDays(2000, m, TimeSpan.Zero).Count > 0))
                 return null;
 
             if (_lsMonths.Contains(baseTime.Month))

@@ -25,5 +25,14 @@ namespace Elvetix.Tests.ElvetixCore
             cron.TimeZone = TimeZoneInfo.Utc;
             Assert.Equal(new DateTimeOffset(2024, 1, 8, 9, 30, 0, TimeSpan.Zero), cron.GetNextOccurrence(saturday));
         }
+
+        [Fact]
+        public void SchedulesThatCanNeverOccurGiveNothing()
+        {
+            // April has no 31st, so the schedule never occurs.
+            ISchedule april31 = new MonthlySchedule(MonthsOfYear.April, 31);
+            april31.TimeZone = TimeZoneInfo.Utc;
+            Assert.Null(april31.GetNextOccurrence(new DateTimeOffset(2024, 1, 6, 10, 0, 0, TimeSpan.Zero)));
+        }
     }
 }
