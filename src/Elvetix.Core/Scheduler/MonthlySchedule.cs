@@ -410,7 +410,7 @@ namespace Elvetix.Core.Scheduler
                     }
                     else if (day.Date > baseTime.Date)
                     {
-                        return (DateTimeOffset)day;
+                        return new DateTimeOffset(day, TimeZone.GetUtcOffset(day));
                     }
                 }
 

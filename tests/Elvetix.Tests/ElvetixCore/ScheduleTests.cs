@@ -24,6 +24,11 @@ namespace Elvetix.Tests.ElvetixCore
             Assert.Equal(ScheduleType.Cron, cron.ScheduleType);
             cron.TimeZone = TimeZoneInfo.Utc;
             Assert.Equal(new DateTimeOffset(2024, 1, 8, 9, 30, 0, TimeSpan.Zero), cron.GetNextOccurrence(saturday));
+
+            // A monthly schedule gives its time in its own zone (UTC+2 here), not the machine's.
+            var plusTwo = new DateTimeOffset(2024, 1, 1, 9, 0, 0, TimeSpan.FromHours(2));
+            ISchedule monthly = new MonthlySchedule(MonthsOfYear.January, 15) { TimeZone = TimeZoneInfo.FindSystemTimeZoneById("Etc/GMT-2"), Starts = plusTwo };
+            Assert.Equal(plusTwo.AddDays(14), monthly.GetNextOccurrence(saturday));
         }
 
         [Fact]
