@@ -330,7 +330,9 @@ namespace Elvetix.Core.Scheduler
                 return false;
             }
 
-            // A week count of 0 makes the Weeks setter throw instead of returning false.
+            // A week count of 0 is refused here, as the Weeks setter would throw.
+            if (weeks <= 0) { return false; }
+
             schedule = new WeeklySchedule(dow, weeks);
 
             return true;

@@ -38,6 +38,8 @@ namespace Elvetix.Tests.ElvetixCore
             ISchedule april31 = new MonthlySchedule(MonthsOfYear.April, 31);
             april31.TimeZone = TimeZoneInfo.Utc;
             Assert.Null(april31.GetNextOccurrence(new DateTimeOffset(2024, 1, 6, 10, 0, 0, TimeSpan.Zero)));
+            // Nor does one every 0 weeks: its text doesn't parse.
+            Assert.False(WeeklySchedule.TryParse("Every 0 weeks on Monday", out WeeklySchedule weekly));
         }
     }
 }
