@@ -40,6 +40,7 @@ namespace Elvetix.Tests.TalriTiaCore
             CryptoHelper.DecryptSymmetricToStream(new MemoryStream(cipherWithGivenIV.ToArray()), "AES", key, givenIV).CopyTo(decryptedWithGivenIV);
             Assert.Equal(plain, decryptedWithGivenIV.ToArray());
             Assert.Equal("900150983CD24FB0D6963F7D28E17F72", CryptoHelper.GenerateMD5("abc"));
+            Assert.NotEqual(CryptoHelper.GenerateMD5("caf\u00e9"), CryptoHelper.GenerateMD5("caf\u00e8"));
         }
 
         [Fact]

@@ -16,9 +16,9 @@ namespace TalriTia.Core.Security.Cryptography
         public static string GenerateMD5( string str )
         {
             MD5 md5 = new MD5CryptoServiceProvider( );
-            // Encoding.ASCII turns every non-ASCII character into '?' before hashing. A null str
-            // throws here.
-            byte[] bytesToGenerate = Encoding.ASCII.GetBytes( str );
+            // UTF-8 keeps non-ASCII characters apart; ASCII text has the same bytes in UTF-8 as in
+            // ASCII. A null str throws here.
+            byte[] bytesToGenerate = Encoding.UTF8.GetBytes( str );
             bytesToGenerate = md5.ComputeHash( bytesToGenerate );
             return StringEx.ByteArrayToString( bytesToGenerate );
         }
