@@ -78,6 +78,7 @@ namespace ElriNor.StandinServer
             { 127, "ProfileId" }, { 128, "CurrentLocationEmailAddress" }, { 129, "DestinationEmailAddress" }, { 130, "OwnerEmailAddress" },
             { 132, "CurrentLocationId" }, { 133, "CurrentLocationFirstName" }, { 134, "DestinationFirstName" }, { 135, "OwnerFirstName" },
             { 136, "CurrentLocationLastName" }, { 137, "DestinationLastName" }, { 138, "OwnerLastName" }, { 139, "CurrentLocationName" },
+            { 140, "StatusCategory" },
         };
         static readonly string[] DefaultColumns = { "AssetId", "Status", "CurrentDate", "OwnerName", "DestinationName", "ExternalCarrier", "CurrentInternalCarrier", "ManifestId" };
 

@@ -5,6 +5,7 @@ using Elvetix.Contracts.Data.DesktopClient;
 using Elvetix.Contracts.Data.Labels;
 using Elvetix.Contracts.Data.License;
 using Elvetix.Contracts.Data.Recipient;
+using Elvetix.Contracts.Data.Search;
 using Elvetix.Core.Vars;
 using Newtonsoft.Json;
 using Xunit;
@@ -79,6 +80,15 @@ namespace Elvetix.Tests.Contracts
             Assert.Equal("Receive", copy.Name);
             Assert.Equal("4x6", copy.Description);
             Assert.Equal(label.Data, copy.Data);
+        }
+
+        [Fact]
+        public void StatusCategoryFilterFieldSurvivesJsonApartFromOwnerEmail()
+        {
+            SearchFilterField copy = JsonRoundTrip(new SearchFilterField(SearchFilterFields.StatusCategory));
+
+            Assert.Equal(SearchFilterFields.StatusCategory, copy.Field);
+            Assert.NotEqual(SearchFilterFields.OwnerEmailAddress, copy.Field);
         }
     }
 }

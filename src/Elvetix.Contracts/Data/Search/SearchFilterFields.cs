@@ -264,11 +264,11 @@ namespace Elvetix.Contracts.Data.Search
 		ManifestID,
 
 		/// <summary>
-		/// StatusCategory and OwnerEmailAddress both equal 130, so a received 130 cannot tell the
-		/// two apart and either name formats as the same value.
+		/// StatusCategory takes 140, the first value free after the explicit run 126 to 139 below,
+		/// so it stays apart from OwnerEmailAddress at 130.
 		/// </summary>
 		[EnumMember]
-		StatusCategory = 130,
+		StatusCategory = 140,
 
 		[EnumMember]
 		FirstScanDate = 126,
