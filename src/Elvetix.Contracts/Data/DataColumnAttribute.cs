@@ -164,7 +164,10 @@ namespace Elvetix.Contracts.Data
 
                 Type destType = null;
                 if (mi is FieldInfo)
+                {
                     destType = ((FieldInfo)mi).FieldType;
+                    bWritable = !((FieldInfo)mi).IsInitOnly;
+                }
                 else if (mi is PropertyInfo)
                 {
                     PropertyInfo pi = (PropertyInfo)mi;
@@ -174,9 +177,10 @@ namespace Elvetix.Contracts.Data
 
                 object val = null;
                 object objVal = null;
-                // Array members are filled element by element only when the member is read-only,
-                // so the array must already exist with enough slots. A writable array member
-                // instead goes through the single-column branch using the bare column name.
+                // Array members are filled element by element only when the member is read-only
+                // (a readonly field or a property without a setter), so the array must already
+                // exist with enough slots. A writable array member instead goes through the
+                // single-column branch using the bare column name.
                 if (destType.IsArray && !bWritable)
                 {
                     destType = destType.GetElementType();

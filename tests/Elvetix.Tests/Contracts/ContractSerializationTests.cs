@@ -1,6 +1,7 @@
 using System.Data;
 using System.IO;
 using System.Runtime.Serialization;
+using Elvetix.Contracts.Data;
 using Elvetix.Contracts.Data.DesktopClient;
 using Elvetix.Contracts.Data.Labels;
 using Elvetix.Contracts.Data.License;
@@ -67,6 +68,29 @@ namespace Elvetix.Tests.Contracts
             Assert.Equal("ann@example.com", copy.EmailAddress);
             Assert.Equal(RecipientType.Person, copy.RecipientType);
             Assert.Equal("Floor 3", copy.RecipVars.GetValue(2));
+        }
+
+        class NumberedVars
+        {
+            [DataColumn("Var", MinArrayIndex = 1, MaxArrayIndex = 2)]
+            public readonly string[] Vars = new string[3];
+        }
+
+        [Fact]
+        public void ReadOnlyArrayFieldTakesTheNumberedColumnsItWrites()
+        {
+            var t = new DataTable();
+            t.Columns.Add("Var1", typeof(string));
+            t.Columns.Add("Var2", typeof(string));
+            DataRow row = t.Rows.Add("", "");
+            var source = new NumberedVars();
+            source.Vars[1] = "Floor 3";
+            source.Vars[2] = "R-12";
+            DataColumnAttribute.SetDataRow(row, source);
+
+            NumberedVars copy = DataColumnAttribute.SetObject<NumberedVars>(row);
+
+            Assert.Equal(new[] { null, "Floor 3", "R-12" }, copy.Vars);
         }
 
         [Fact]
