@@ -95,6 +95,8 @@ Partial Public Class RecipLocSelectionControl
       Me.PlaceTabPage.Tab.SelectedAppearance.Image = ZenneRixUiHelper.SelectImage(SharedResourceHelper.Recip_Place_Dark_Small, SharedResourceHelper.Recip_Place_Dark_HighContrast_Small)
     End If
 
+    InitResourceStrings()
+
     ' The custom tab appears only when it is enabled and has a configuration set. A non-empty
     ' caption from the settings replaces the resource string.
     If (ZenneRixData.GetClientSettings().Main.RecipientCustomViewEnabled) Then
@@ -134,8 +136,6 @@ Partial Public Class RecipLocSelectionControl
     AddHandler AssetManifest.Current.PropertyChanged, AddressOf AssetManifest_PropertyChanged
     ' Any tab change this causes goes through SelectedTabChanged, and so through AssignData.
     SelectedRecipView = TAB_ALL
-
-    InitResourceStrings()
 
   End Sub
 

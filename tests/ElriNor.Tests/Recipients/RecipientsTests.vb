@@ -41,5 +41,26 @@ Namespace Recipients
             End Using
         End Sub
 
+        ' The recipient selector titles its custom view tab with the caption from the client
+        ' settings, not with the resource string.
+        <Fact>
+        Public Sub RecipientSelector_ShowsTheConfiguredCustomViewCaption()
+            Using session As New UI.StandinSession()
+                session.LogIn()
+                Dim main = ZenneRixData.GetClientSettings().Main
+                main.RecipientCustomViewEnabled = True
+                main.RecipientCustomViewConfigurationSet = 1
+                main.RecipientCustomViewCaption = "Mailroom view"
+                Try
+                    Using selector As New Global.ElriNor.UI.RecipLocSelectionControl()
+                        Dim tabs = DirectCast(selector.Controls.Find("UltraTabControl1", True).Single(), Infragistics.Win.UltraWinTabControl.UltraTabControl)
+                        Assert.Equal("Mailroom view", tabs.Tabs.Item(Global.ElriNor.UI.RecipLocSelectionControl.TAB_CUSTOM).Text)
+                    End Using
+                Finally
+                    main.RecipientCustomViewEnabled = False
+                End Try
+            End Using
+        End Sub
+
     End Class
 End Namespace
