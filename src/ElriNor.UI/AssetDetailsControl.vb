@@ -1397,7 +1397,7 @@ Partial Public Class AssetDetailsControl
                     Case Elvetix.Core.Vars.ElvetixVarValueType.Numeric
                         cellValue.Style = ColumnStyle.Integer
                     Case Elvetix.Core.Vars.ElvetixVarValueType.Link
-                        cellValue.Style = ColumnStyle.ImageWithShadow
+                        cellValue.Style = ColumnStyle.URL
                     Case Else 'case string
                         ' With predefined values the style is DropDown, not DropDownList, so text
                         ' outside the list can still be typed. Without them the cell is a plain
