@@ -426,9 +426,10 @@ namespace Elvetix.Core.Templates
         public string DateTimeToString(DateTime dt)
         {
             DateTime adjustedDateTime = dt;
-            // When enabled, the date is converted to TimeZone first, then formatted by the format
-            // function or the culture's full date/time pattern.
-            if (this.TimeZoneAdjustDateTime)
+            // When enabled, a Local or Utc date is converted to TimeZone first, then formatted by
+            // the format function or the culture's full date/time pattern. An Unspecified date is
+            // taken as already in TimeZone, as Now, Today and Tomorrow return it.
+            if (this.TimeZoneAdjustDateTime && dt.Kind != DateTimeKind.Unspecified)
             {
                 adjustedDateTime = ConvertDateTime(dt);
             }

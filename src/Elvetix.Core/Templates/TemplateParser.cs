@@ -645,7 +645,7 @@ namespace Elvetix.Core.Templates {
 							// Numbers with a fraction become double. Whole numbers become int, and
 							// fall back to long when int overflows, for example 3000000000.
 							if (num.Contains(".")) {
-								number = Convert.ToDouble(num);
+								number = Convert.ToDouble(num, System.Globalization.CultureInfo.InvariantCulture);
 							} else {
 								try {
 									number = int.Parse(num);
