@@ -325,11 +325,14 @@ namespace TalriTia.Infragistics.Win.Editors
                 currentValue = Value.Value;
 
                 var newValue = currentValue + 1;
-                // A step that would leave the range leaves the value as it is. Incrementing never
-                // wraps.
                 if (IsWithinRange(newValue))
                 {
                     Value = newValue;
+                }
+                else if (WrapValuesAround)
+                {
+                    // A value already at the maximum wraps to the minimum.
+                    Value = MinValue;
                 }
             }
             else
