@@ -1,5 +1,7 @@
+using System.Collections.Generic;
 using System.Configuration;
 using System.Data;
+using System.IO;
 using Elvetix.Core.Configuration.Descriptions;
 using Elvetix.Core.Configuration.Providers;
 using Elvetix.Core.Configuration.Settings;
@@ -40,6 +42,27 @@ namespace Elvetix.Tests.Library
             Assert.Equal(1, dt.Rows[1]["ProfileID"]);
             var byKey = new DataTableSettingsProvider2(1, "Client_Setting", "Client_Value") { Table = dt };
             Assert.Equal("4", byKey.GetValue("Designer.DefaultLabelSize.Width").Value);
+        }
+
+        [Fact]
+        public void AppSettingsAreSavedIntoAConfigWithoutAnAppSettingsSection()
+        {
+            string path = Path.GetTempFileName();
+            try
+            {
+                File.WriteAllText(path, "<configuration />");
+                AppSettingsHelper.SaveAppSettings(path, new Dictionary<string, string> { { "host", "localhost" } });
+                AppSettingsHelper.SaveAppSettings(path, new Dictionary<string, string> { { "HOST", "server2" } });
+
+                var doc = new System.Xml.XmlDocument();
+                doc.Load(path);
+                Assert.Equal("server2", doc.SelectSingleNode("/configuration/appSettings/add[@key='host']/@value").Value);
+                Assert.Single(doc.SelectNodes("//add"));
+            }
+            finally
+            {
+                File.Delete(path);
+            }
         }
     }
 }

@@ -159,8 +159,10 @@ namespace Elvetix.Core.Configuration.Providers
 					XmlDocument doc = new XmlDocument();
 					doc.Load(configFilepath);
 
-					// find the app settings node
+					// find the app settings node, adding it under the root when the file has none
 					XmlNode node = doc.SelectSingleNode("//appSettings");
+					if (node == null)
+						node = doc.DocumentElement.AppendChild(doc.CreateElement("appSettings"));
 
 					// update the app settings nodes
 					foreach (var setting in settings)
