@@ -17,6 +17,16 @@ namespace TalriTia.Camera.Win.Controls
             {
                 components.Dispose();
             }
+            if (disposing)
+            {
+                // A running preview is ended, and the display bitmap is taken from the box and
+                // released unless it is the acquired photo, which the caller may still hold.
+                StopPreview();
+                System.Drawing.Bitmap btmp = synchronizedPictureBox1.DisplayBitmap;
+                synchronizedPictureBox1.DisplayBitmap = null;
+                if (btmp != _acquiredPhoto)
+                    btmp?.Dispose();
+            }
             base.Dispose(disposing);
         }
 

@@ -32,6 +32,22 @@ namespace Elvetix.Tests.Camera
             }
         }
 
+        [Fact]
+        public void ClosingTheFormEndsARunningPreview()
+        {
+            var cam = new WebcamControl();
+            using (var form = new Form())
+            {
+                form.Controls.Add(cam);
+                form.Show();
+                Assert.True(cam.SetCameraByIndex(0));
+                cam.StartPreview();
+                Pump(() => false, 300);
+            }
+
+            Assert.False(cam.IsPreviewRunning);
+        }
+
         static void Pump(Func<bool> done, int milliseconds)
         {
             var clock = Stopwatch.StartNew();
