@@ -605,15 +605,18 @@ namespace TalriTia.Windows.Web.IIS
 
         public void SetAspNetVersion()
         {
-            // Passes the running CLR version; the argument itself is not used by
-            // SetAspNetVersion(string).
+            // Passes the running CLR version.
             SetAspNetVersion(Environment.Version.ToString());
         }
 
         public void SetAspNetVersion(string version)
         {
             // http://smallbasic.wordpress.com/2009/12/16/scripting-aspnet_regiis-exe/
-            string aspNetRegIISPath = GetAspNetRegIISPath();
+            // aspnet_regiis registers its own version, so the one in the framework folder named
+            // after the requested version is run (4.0.30319.42000 gives v4.0.30319).
+            Version v = new Version(version);
+            string aspNetRegIISPath = Path.Combine(Path.GetDirectoryName(Path.GetDirectoryName(GetAspNetRegIISPath())),
+                string.Format("v{0}.{1}.{2}", v.Major, v.Minor, v.Build), "aspnet_regiis.exe");
 
             // http://msdn.microsoft.com/en-us/library/system.diagnostics.process.aspx
             Process proc = new Process();
